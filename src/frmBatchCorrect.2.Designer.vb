@@ -1,0 +1,62 @@
+Partial Class frmBatchCorrect
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
+    Friend WithEvents radFormatTiff As System.Windows.Forms.RadioButton
+    Friend WithEvents radFormatFits As System.Windows.Forms.RadioButton
+    Friend WithEvents radFormatSame As System.Windows.Forms.RadioButton
+    Friend WithEvents Label6 As System.Windows.Forms.Label
+    Friend WithEvents btnRefOutputFolder As System.Windows.Forms.Button
+    Friend WithEvents chkFlat As System.Windows.Forms.CheckBox
+    Friend WithEvents chkShading As System.Windows.Forms.CheckBox
+    Friend WithEvents chkDark As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAutoDebayer As System.Windows.Forms.CheckBox
+    Friend WithEvents chkAutoGradient As System.Windows.Forms.CheckBox
+    Friend WithEvents txtOutputFolder As System.Windows.Forms.TextBox
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents btnAdd1 As System.Windows.Forms.Button
+    Friend WithEvents btnClose As System.Windows.Forms.Button
+    Friend WithEvents btnExecute As System.Windows.Forms.Button
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents rtxLog As System.Windows.Forms.RichTextBox
+    Friend WithEvents lvDark As System.Windows.Forms.ListView
+    Friend WithEvents ColumnFilename As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColmnFullpath As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColmnFilter As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColmnSize As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnTemp As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnExposure As System.Windows.Forms.ColumnHeader
+    Friend WithEvents lvFlat As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader1 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader2 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader3 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader4 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader5 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader6 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents btnAdd3 As System.Windows.Forms.Button
+    Friend WithEvents lvShading As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader7 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader8 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader9 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader10 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader11 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader12 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents Label5 As System.Windows.Forms.Label
+    Friend WithEvents lvLight As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader13 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader14 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader15 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader16 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader17 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader18 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents btnAdd2 As System.Windows.Forms.Button
+    Friend WithEvents btnAdd4 As System.Windows.Forms.Button
+    Friend WithEvents FolderBrowserDialog1 As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents btnMakeShading As System.Windows.Forms.Button
+    Friend WithEvents chkBias As System.Windows.Forms.CheckBox
+    Friend WithEvents lvBias As System.Windows.Forms.ListView
+    Friend WithEvents ColumnHeader19 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader20 As System.Windows.Forms.ColumnHeader
+
+End Class

@@ -1,0 +1,54 @@
+Partial Class frmBatchCorrect
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ColumnHeader21 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader22 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader23 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader24 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents btnAdd0 As System.Windows.Forms.Button
+    Friend WithEvents AbortButton As System.Windows.Forms.Button
+    Friend WithEvents ContextMenuStripLight As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmDeleteLight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmAvgLight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStripDark As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmDeleteDark As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmAvgDark As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStripFlat As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmDeleteFlat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmAvgFlat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStripShading As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmDeleteShading As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmAvgShading As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmClearDark As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmClearFlat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmClearShading As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmClearLight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ContextMenuStripDrop As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmClearAndAdd As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmAddList As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmMakeShading As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ColumnImageType As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnCorrent As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader29 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader30 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader27 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader28 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader31 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader32 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader25 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents ColumnHeader26 As System.Windows.Forms.ColumnHeader
+    Friend WithEvents chkOverWrite As System.Windows.Forms.CheckBox
+    Friend WithEvents cboBayerPattern As System.Windows.Forms.ComboBox
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmMakeMasterDark As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmMakeMasterFlat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ContextMenuStripBias As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents tsmDeleteBias As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmClearBias As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents tsmAvgBias As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmMakeMasterBias As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmSelectAllDark As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,61 @@
+Partial Class frmBatchCorrect
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tsmSelectAllFlat As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmSelectAllShading As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmSelectAllBias As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsmSelectAllLight As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents btnSelectAll0 As System.Windows.Forms.Button
+    Friend WithEvents btnClear0 As System.Windows.Forms.Button
+    Friend WithEvents btnClear1 As System.Windows.Forms.Button
+    Friend WithEvents btnSelectAll1 As System.Windows.Forms.Button
+    Friend WithEvents btnClear2 As System.Windows.Forms.Button
+    Friend WithEvents btnSelectAll2 As System.Windows.Forms.Button
+    Friend WithEvents btnClear3 As System.Windows.Forms.Button
+    Friend WithEvents btnSelectAll3 As System.Windows.Forms.Button
+    Friend WithEvents btnClear4 As System.Windows.Forms.Button
+    Friend WithEvents btnSelectAll4 As System.Windows.Forms.Button
+    Friend WithEvents ガウスぼかし適用ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents chkTriming As System.Windows.Forms.CheckBox
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents Panel3 As System.Windows.Forms.Panel
+    Friend WithEvents radMonochrome As System.Windows.Forms.RadioButton
+    Friend WithEvents radColor As System.Windows.Forms.RadioButton
+    Friend WithEvents nudLeftMergin As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudTopMergin As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudBottomMergin As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudRightMergin As System.Windows.Forms.NumericUpDown
+    Friend WithEvents ProgressBar1 As System.Windows.Forms.ProgressBar
+    Friend WithEvents chkCalc As System.Windows.Forms.CheckBox
+    Friend WithEvents txtCalcNumber As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents cboCalc As System.Windows.Forms.ComboBox
+    Friend WithEvents chkShadingByDivide As System.Windows.Forms.CheckBox
+    Friend WithEvents メディアンフィルター適用ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents cboPreset As System.Windows.Forms.ComboBox
+    Friend WithEvents btnPreset As System.Windows.Forms.Button
+    Friend WithEvents chkCoolPixel As System.Windows.Forms.CheckBox
+    Friend WithEvents nudCoolPixelIteration As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudHotPixelIteration As System.Windows.Forms.NumericUpDown
+    Friend WithEvents chkHotPixel As System.Windows.Forms.CheckBox
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents nudCoolThreshold As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudHotThreshold As System.Windows.Forms.NumericUpDown
+    Friend WithEvents Label15 As System.Windows.Forms.Label
+    Friend WithEvents Label16 As System.Windows.Forms.Label
+    Friend WithEvents ContextMenuStripPreset As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents 現在の内容でプリセット更新ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 名前変更ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents 新しいプリセットに保存ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents プリセット削除ToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+
+End Class
