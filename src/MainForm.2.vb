@@ -7,11 +7,9 @@ Partial Public Class MainForm
 	'------------------------------------------------
 	Private PanelPictures As PanelPicture() = New PanelPicture(2) {}
 	Private Emphasize As Double = 1.0	' Emphasize Value
-	Private Property CmdStat As New CmdStatusClass	' Command Status
 
 	' Member variables for cosmetic correction
     '------------------------------------------------
-    Private Property Edge As New cEdge
 	Public SpoitMode As Boolean = False
 	Public RepairMode As eRepairMode = eRepairMode.Auto ' repair mode
 	Private request_cancel As Boolean = False	' request cancel the processing

@@ -5,8 +5,8 @@ Partial Public Class MainForm
     ''' WithEvents lets Handles clauses bind to these objects' events. Assigning a new instance
     ''' moves those handlers to it, and setting the field to Nothing detaches them.
     ''' </summary>
-    Private WithEvents CmdStat As CmdStatusClass
-    Private WithEvents Edge As cEdge
+    Private WithEvents CmdStat As New CmdStatusClass
+    Private WithEvents Edge As New cEdge
     Private WithEvents CorrectGuideErr As cCorrectGuideErr
 
 End Class

@@ -455,7 +455,7 @@ Partial Public Class MainForm
     End Sub
 
 
-    Private Sub cmdToneCurve()
+    Private Sub cmdToneCurve() Handles mnuToneCurve.Click, tsmToneCurve.Click, mbtToneCurve.Click
         ToneCurveForm = New frmToneCurve
         ToneCurveForm.cboTarget.SelectedIndex = CurIndex
         With ToneCurveForm
@@ -515,10 +515,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub mbtStarDetect_Load(sender As Object, e As EventArgs) Handles mbtStarDetect.Load
-
-    End Sub
-
-    Private Sub cmdToneCurve(sender As Object, e As EventArgs) Handles mnuToneCurve.Click, tsmToneCurve.Click, mbtToneCurve.Click
 
     End Sub
 
@@ -663,15 +659,7 @@ Partial Public Class MainForm
         frmBatchCorrect.Show()
     End Sub
 
-    Private Sub cmdBliurAll(sender As Object, e As EventArgs) Handles mnuBlurAll.Click, tsmBlurAll.Click, mbtBlurAll.Click
-
-    End Sub
-
     Private Sub cmdStarSharp(sender As Object, e As EventArgs) Handles mnuStarSharp.Click, tsmStarSharp.Click, mbtStarSharp.Click
-
-    End Sub
-
-    Private Sub cmdLevelStretch(sender As Object, e As EventArgs) Handles mnuLevelStretch.Click, tsmLevelStretch.Click, mbtLevelStretch.Click
 
     End Sub
 
@@ -680,18 +668,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub cmdStarDetect(sender As Object, e As EventArgs) Handles mnuStarDetect.Click, tsmStarDetect.Click, mbtStarDetect.Click
-
-    End Sub
-
-    Private Sub cmdGenerateShading(sender As Object, e As EventArgs) Handles mnuGenerateShading.Click, tsmGenerateShading.Click, mbtGenerateShading.Click
-
-    End Sub
-
-    Private Sub cmdSaveAs(sender As Object, e As EventArgs) Handles mnuSaveAs.Click, mbtSave.Click, tsmSave.Click
-
-    End Sub
-
-    Private Sub cmdLoad(sender As Object, e As EventArgs) Handles mnuLoad.Click, mbtLoad.Click, tsmLoad.Click
 
     End Sub
 
@@ -704,10 +680,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub mbtCorrectGuideErr_Load(sender As Object, e As EventArgs) Handles mbtCorrectGuideErr.Load
-
-    End Sub
-
-    Private Sub cmdShadingCorrect(sender As Object, e As EventArgs) Handles mnuShadingCorrect.Click, tsmShadingCorrect.Click, mbtShadingCorrect.Click
 
     End Sub
 
