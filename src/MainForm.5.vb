@@ -517,7 +517,21 @@ Partial Public Class MainForm
 
 #Region "外部エディタ選択ボタン"
 
-    Private Sub mbtExternalEditor_Click(sender As Object, e As EventArgs) Handles mbtExternalEdit.Click
+    ''' <summary>
+    ''' Saves the image when it has no file yet and opens it in the editor named by My.Settings.Editor;
+    ''' Timer1_Tick reloads it when the editor changes the file.
+    ''' </summary>
+    Private Sub mbtExternalEditor_Click(sender As Object, e As EventArgs) Handles mbtExternalEdit.Click, mnuExternalEdit.Click, tsmExternalEdit.Click
+        Dim pp As PanelPicture = CurPanelPicture
+        If pp Is Nothing OrElse pp.IsEmpty Then Exit Sub
+        If Not File.Exists(My.Settings.Editor) Then mnuExternalEditorSetting_Click(sender, e)
+        If Not File.Exists(My.Settings.Editor) Then Exit Sub
+        If Not pp.IsSaved OrElse Not File.Exists(pp.FileName) Then SaveImage(pp)
+        If Not pp.IsSaved Then Exit Sub
+        pp.LastWriteTime = File.GetLastWriteTime(pp.FileName)
+        pp.ExternalEditting = True
+        CheckExternalEdited = True
+        Process.Start(New ProcessStartInfo(My.Settings.Editor, """" & pp.FileName & """") With {.UseShellExecute = False})
     End Sub
 
 #End Region
@@ -726,6 +740,8 @@ Partial Public Class MainForm
         mbtRestoreSaturation.Enabled = Checked
     End Sub
     Private Sub CmdStat_MakeEdgeImageEnabledChanged(sender As Object, Checked As Boolean) Handles CmdStat.MakeEdgeImageEnabledChanged
+        mnuMakeEdgeTiff.Enabled = Checked
+        tsmMakeEdgeTiff.Enabled = Checked
     End Sub
 
 
@@ -843,7 +859,7 @@ Partial Public Class MainForm
     ''' <summary>
     ''' Keeps the second and third tab pages the same size as the first.
     ''' </summary>
-    Private Sub TabPage1_SizeChanged(sender As Object, e As EventArgs)
+    Private Sub TabPage1_SizeChanged(sender As Object, e As EventArgs) Handles TabPage1.SizeChanged
         TabPage2.Size = TabPage1.Size
         TabPage3.Size = TabPage1.Size
     End Sub

@@ -159,7 +159,7 @@ Partial Public Class MainForm
 
         For i As Integer = 0 To 2
             With PanelPictures(i)
-                If Not .IsEmpty AndAlso .ExternalEditting Then
+                If Not .IsEmpty AndAlso .ExternalEditting AndAlso mnuAutoReload.Checked Then
                     Try
                         ' If reading the timestamp throws, ExternalEditting stays set and the
                         ' check repeats on the next tick.

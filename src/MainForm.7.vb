@@ -222,7 +222,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub SectionChartForm_VisibleChanged(sender As Object, e As EventArgs)
+    Private Sub SectionChartForm_VisibleChanged(sender As Object, e As EventArgs) Handles SectionChartForm.VisibleChanged
         ' Keeps the menu check in step when the chart is shown or hidden by other means.
         tsmSectionChart.Checked = SectionChartForm.Visible
     End Sub
@@ -231,7 +231,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub CurrentTiff_BeginRefreshImage(sender As Object, e As EventArgs)
+    Private Sub CurrentTiff_BeginRefreshImage(sender As Object, e As EventArgs) Handles CurrentTiff.BeginRefreshImage
         Cursor = Cursors.WaitCursor
         lblLoadOrSave.Text = "ビットマップ更新中..."
         ' Refresh and DoEvents make the status text paint before the long work blocks the UI
@@ -240,18 +240,18 @@ Partial Public Class MainForm
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
-    Private Sub CurrentTiff_EndRefreshImage(sender As Object, e As EventArgs)
+    Private Sub CurrentTiff_EndRefreshImage(sender As Object, e As EventArgs) Handles CurrentTiff.EndRefreshImage
         Cursor = Cursors.Default
         lblLoadOrSave.Text = ""
         StatusStrip1.Refresh()
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
-    Private Sub CurrentTiff_BeginApplyImage(sender As Object, e As EventArgs)
+    Private Sub CurrentTiff_BeginApplyImage(sender As Object, e As EventArgs) Handles CurrentTiff.BeginApplyImage
         Cursor = Cursors.WaitCursor
     End Sub
 
-    Private Sub CurrentTiff_EndApplyImage(sender As Object, e As EventArgs)
+    Private Sub CurrentTiff_EndApplyImage(sender As Object, e As EventArgs) Handles CurrentTiff.EndApplyImage
         Cursor = Cursors.Default
     End Sub
 
@@ -657,18 +657,6 @@ Partial Public Class MainForm
 
     Private Sub BatchShadingToolStripMenuItem_Click(sender As Object, e As EventArgs)
         frmBatchCorrect.Show()
-    End Sub
-
-    Private Sub cmdStarSharp(sender As Object, e As EventArgs) Handles mnuStarSharp.Click, tsmStarSharp.Click, mbtStarSharp.Click
-
-    End Sub
-
-    Private Sub cmdRemoveStar(sender As Object, e As EventArgs) Handles mnuRemoveStar.Click, tsmRemoveStar.Click, mbtRemoveStar.Click
-
-    End Sub
-
-    Private Sub cmdStarDetect(sender As Object, e As EventArgs) Handles mnuStarDetect.Click, tsmStarDetect.Click, mbtStarDetect.Click
-
     End Sub
 
     Private Sub mbtShadingCorrect_Load(sender As Object, e As EventArgs) Handles mbtShadingCorrect.Load

@@ -65,7 +65,7 @@ Partial Public Class MainForm
     ''' <remarks></remarks>
     Private mSeizoShokyoZumi As Boolean
     Private CheckExternalEdited As Boolean  '外部編集後の更新を監視する
-    Private mSampleSqureSize As Boolean
+    Private mSampleSqureSize As Integer
     Friend WithEvents tmpTiff As cTiff
     Friend WithEvents CopyForm As frmBlendCopy
     ''' <summary>
