@@ -10,6 +10,8 @@ Public Enum eCorrentionMethod
     Division
     Substruction
     SubstructionOffset
+    _Division = Division
+    _Substruction = Substruction
 End Enum
 REM EnumDragMode.HandScroll:スクロールモード、
 REM EnumDragMode.SelectTrimArea:切り取りモード、
