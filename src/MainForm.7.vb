@@ -82,7 +82,7 @@ Partial Public Class MainForm
         If Hue > newtral + 180 Then Hue -= 360
 
         Dim OutHue As Double
-        OutHue = CDbl(hueStretchSpline.Item(Hue))
+        OutHue = CDbl(hueStretchSpline.Value(Hue))
 
         '色相Outが-を表示する場合があるので直す。
         If OutHue < 0 Then

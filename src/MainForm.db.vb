@@ -2,27 +2,33 @@ Partial Public Class MainForm
     Inherits Form
 
     Partial Friend NotInheritable Class db
-        Public ul As cTiff()
-        Public um As Double(,,)
-        Public un As cTiff
+        Public Tiff As cTiff()
+        Public Blend As Double(,,)
+        Public Tiff3 As cTiff
 
         ''' <summary>
-        ''' Fills row y of un: each of its three output samples is a weighted sum of every
-        ''' sample of ul(0) and ul(1) at that pixel. ul(1) must be at least ul(0).Width wide,
-        ''' and un must have three samples.
+        ''' The argument is not used.
         ''' </summary>
-        Friend Sub uo(y As Integer)
-            For x As Integer = 0 To ul(0).Width - 1
+        Public Sub New(owner As Object)
+        End Sub
+
+        ''' <summary>
+        ''' Fills row y of Tiff3: each of its three output samples is a weighted sum of every
+        ''' sample of Tiff(0) and Tiff(1) at that pixel. Tiff(1) must be at least Tiff(0).Width wide,
+        ''' and Tiff3 must have three samples.
+        ''' </summary>
+        Friend Sub Parallel1(y As Integer)
+            For x As Integer = 0 To Tiff(0).Width - 1
                 For dstSmpl As Integer = 0 To 2
                     Dim sum As Single = 0
                     For srcIdx As Integer = 0 To 1
-                        For srcSmpl As Integer = 0 To ul(srcIdx).SamplesPerPixel - 1
-                            ' um(srcIdx, srcSmpl, dstSmpl) is the weight; e.g. um(1, 0, 2) =
-                            ' 0.5 adds half of ul(1) sample 0 into output sample 2.
-                            sum = CSng(sum + ul(srcIdx).Img(x, y, srcSmpl) * um(srcIdx, srcSmpl, dstSmpl))
+                        For srcSmpl As Integer = 0 To Tiff(srcIdx).SamplesPerPixel - 1
+                            ' Blend(srcIdx, srcSmpl, dstSmpl) is the weight; e.g. Blend(1, 0, 2) =
+                            ' 0.5 adds half of Tiff(1) sample 0 into output sample 2.
+                            sum = CSng(sum + Tiff(srcIdx).Img(x, y, srcSmpl) * Blend(srcIdx, srcSmpl, dstSmpl))
                         Next
                     Next
-                    un.Img(x, y, dstSmpl) = sum
+                    Tiff3.Img(x, y, dstSmpl) = sum
                 Next
             Next
         End Sub
