@@ -139,25 +139,22 @@ Partial Public Class MainForm
 
         Me.Cursor = Cursors.WaitCursor
         Dim tiff3 As cTiff = New cTiff(tiff2.Width, tiff2.Height, 16, tiff2.SamplesPerPixel, False)
-        Dim y As Integer
-        Dim Sample1 As Integer
         Dim isAborting As Boolean
         Edge_ProgressStart("星のみ画像作成中", 0, tiff2.Height, False, True)
-        y = 0
 
         ' When the sample counts differ, no pixels are written, and the blank image is returned as
         ' created.
         If tiff1.SamplesPerPixel = tiff2.SamplesPerPixel Then
-            Parallel.For(0, tiff1.ImageLength, Sub(x)
-                                                   For x = 0 To tiff1.ImageWidth - 1
+            ' Each call fills the row y it is given; the rows run in parallel.
+            Parallel.For(0, tiff1.ImageLength, Sub(y)
+                                                   For x As Integer = 0 To tiff1.ImageWidth - 1
                                                        For ch = 0 To tiff1.SamplesPerPixel - 1
-                                                           Sample1 = tiff1.GetPixel(x, y, ch) - tiff2.GetPixel(x, y, ch)
+                                                           Dim Sample1 As Integer = tiff1.GetPixel(x, y, ch) - tiff2.GetPixel(x, y, ch)
                                                            If Sample1 < 0 Then Sample1 = 0
                                                            tiff3.SetPixel(x, y, Sample1, ch)
                                                        Next
                                                    Next
                                                    isAborting = Edge_Progress("...", y, isAborting)
-                                                   y = y + 1
                                                End Sub)
         End If
 

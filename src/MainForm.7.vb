@@ -546,7 +546,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ファイル名連番一括変更ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ファイル名連番一括変更ToolStripMenuItem.Click
+    Private Sub ファイル名連番一括変更ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ファイル名連番一括変更ToolStripMenuItem.Click, ToolStripMenuItem16.Click
         frmRenameFile.Show()
     End Sub
 
