@@ -353,8 +353,8 @@ Partial Public Class MainForm
             My.Settings.Upgrade()
             My.Settings.UpdateRequired = False
         End If
-        Dim bounds As New Rectangle(My.Settings.MainWindowPos, My.Settings.MainWindowSize)
-        If Not bounds.Size.IsEmpty AndAlso Screen.AllScreens.Any(Function(s) s.WorkingArea.IntersectsWith(bounds)) Then Me.Bounds = bounds
+        Dim saved As New Rectangle(My.Settings.MainWindowPos, My.Settings.MainWindowSize)
+        If Not saved.Size.IsEmpty AndAlso Screen.AllScreens.Any(Function(s) s.WorkingArea.IntersectsWith(saved)) Then Bounds = saved
         mnuAutoReload.Checked = My.Settings.AutoReload
         tsmFitsNeverAutoBaseLevel.Checked = My.Settings.FitsNeverAutoBaseLevel
         cTiff.FitsNeverAutoBaseLevel = My.Settings.FitsNeverAutoBaseLevel
