@@ -437,7 +437,7 @@ Public Class cTiff
 
     Public Function GetPixelColor(ByVal x As Integer, ByVal y As Integer, Optional ByVal showMask As Boolean = False) As Color
         Dim r, g, b As Integer
-        RenderPixel(x, y, True, showMask, False, r, g, b)
+        RenderPixel(x, y, mLastLevelEnabled, showMask, False, r, g, b)
         Return Color.FromArgb(r, g, b)
     End Function
 
@@ -703,44 +703,210 @@ Public Class cTiff
 #End Region
 
 #Region "表示変換（レベル・DDP・ガンマ・彩度）"
-    ''' <summary>1 値の表示変換。出力は 0..65535 の表示尺度。</summary>
+    ''' <summary>1 値の表示変換（レベル→マスターレベル→DDP→ガンマ→強調）。出力は 0..65535 の表示尺度。</summary>
     Public Sub ApplyColor(ByVal v As Double, ByRef out As Double)
-        out = TransferChannel(v, 0) * 65535
+        out = Clamp01(TransferMono(v)) * 65535
     End Sub
 
+    ''' <summary>RGB の表示変換（レベル→マスターレベル→DDP→ガンマ→彩度→強調）。出力は 0..65535 の表示尺度。</summary>
     Public Sub ApplyColor(ByVal r As Double, ByVal g As Double, ByVal b As Double, ByRef outR As Double, ByRef outG As Double, ByRef outB As Double)
         Dim nr, ng, nb As Double
         TransferRGB(r, g, b, nr, ng, nb)
         outR = nr * 65535 : outG = ng * 65535 : outB = nb * 65535
     End Sub
 
-    ''' <summary>DDP 曲線（無効なら恒等）</summary>
+    Private ReadOnly Property DDPActive As Boolean
+        Get
+            Return mDDPEnabled AndAlso mDDPMethod <> eDDPMEthod.none
+        End Get
+    End Property
+
+    ' DDP の "a"（背景レベル）を 0..1 で。DDPThreshold は 0..65535 の尺度、DDPEnhance(c) は % で a を小さく（強く）する
+    Private Function DDPa(ByVal c As Integer) As Double
+        Dim a As Double = Math.Max(mDDPThreshold, 1.0F) / 65535
+        Dim e As Double = 0
+        If DDPEnhance IsNot Nothing AndAlso c >= 0 AndAlso c < DDPEnhance.Length Then e = DDPEnhance(c)
+        a = a * 100 / Math.Max(1, 100 + e)
+        Return Math.Max(a, 0.000001)
+    End Function
+
+    ' DDP 曲線 f(x) = x(1+a)/(x+a)：0→0, 1→1、単調増加。負側は原点の傾きで直線延長。
+    Private Shared Function DDPCurve(ByVal x As Double, ByVal a As Double) As Double
+        If x < 0 Then Return x * (1 + a) / a
+        Return x * (1 + a) / (x + a)
+    End Function
+
+    Private Shared Function DDPCurveReverse(ByVal y As Double, ByVal a As Double) As Double
+        If y < 0 Then Return y * a / (1 + a)
+        Dim lim As Double = (1 + a) * (1 - 0.000000000001)
+        If y > lim Then y = lim
+        Return a * y / (1 + a - y)
+    End Function
+
+    Private ReadOnly Property BlendRatio As Double
+        Get
+            Dim b As Double = mDDPBlendRatio
+            If b > 1 Then b /= 100
+            If b < 0 Then b = 0
+            Return b
+        End Get
+    End Property
+
+    ''' <summary>DDP 曲線（ImgBuf の尺度、DDP 無効なら恒等）</summary>
     Public Function DDPL(ByVal v As Double) As Double
-        Return v
+        If Not DDPActive Then Return v
+        Return DDPCurve(v / 65535, DDPa(0)) * 65535
     End Function
 
     ''' <summary>DDPL の逆関数</summary>
     Public Function DDPL_reverce(ByVal v As Double) As Double
-        Return v
+        If Not DDPActive Then Return v
+        Return DDPCurveReverse(v / 65535, DDPa(0)) * 65535
     End Function
 
-    ' 0..1 に正規化した単チャンネルの表示変換（クランプ前）
-    Private Function TransferChannel(ByVal v As Double, ByVal c As Integer) As Double
+    Private Function LevelNormalize(ByVal v As Double, ByVal c As Integer) As Double
         Dim lo As Double = mLevelMin(c), hi As Double = mLevelMax(c)
-        Dim n As Double = If(hi <> lo, (v - lo) / (hi - lo), 0)
+        Dim n As Double = If(hi <> lo, (v - lo) / (hi - lo), If(v >= hi, 1, 0))
+        ' マスター（輝度）レベル
+        Dim lo3 As Double = mLevelMin(3), hi3 As Double = mLevelMax(3)
+        If lo3 <> 0 OrElse hi3 <> 65535 Then
+            n = If(hi3 <> lo3, (n * 65535 - lo3) / (hi3 - lo3), If(n * 65535 >= hi3, 1, 0))
+        End If
         Return n
     End Function
 
+    Private Function GammaEnhance(ByVal n As Double) As Double
+        If mGammaCorrectEnabled AndAlso mGammaValue > 0 AndAlso mGammaValue <> 1 AndAlso n > 0 Then
+            n = Math.Pow(n, 1 / mGammaValue)
+        End If
+        Return n
+    End Function
+
+    Private Function Enhance(ByVal n As Double) As Double
+        If mEnhanceRatio <> 1 AndAlso mEnhanceRatio > 0 Then n = (n - 0.5) * mEnhanceRatio + 0.5
+        Return n
+    End Function
+
+    Private Shared Function Clamp01(ByVal n As Double) As Double
+        If Double.IsNaN(n) OrElse n < 0 Then Return 0
+        If n > 1 Then Return 1
+        Return n
+    End Function
+
+    ' 単チャンネル（モノクロ）の表示変換、0..1（クランプ前）
+    Private Function TransferMono(ByVal v As Double) As Double
+        Dim n As Double = LevelNormalize(v, 0)
+        If DDPActive Then
+            Dim d As Double = DDPCurve(n, DDPa(0))
+            Dim br As Double = BlendRatio
+            n = br * d + (1 - br) * n
+        End If
+        Return Enhance(GammaEnhance(n))
+    End Function
+
+    ' RGB の表示変換、結果は 0..1 にクランプ済み
     Private Sub TransferRGB(ByVal r As Double, ByVal g As Double, ByVal b As Double, ByRef nr As Double, ByRef ng As Double, ByRef nb As Double)
-        nr = TransferChannel(r, 0)
-        ng = TransferChannel(g, 1)
-        nb = TransferChannel(b, 2)
+        nr = LevelNormalize(r, 0)
+        ng = LevelNormalize(g, 1)
+        nb = LevelNormalize(b, 2)
+        If DDPActive Then
+            ' 各色ごとの DDP
+            Dim cr As Double = DDPCurve(nr, DDPa(0)), cg As Double = DDPCurve(ng, DDPa(1)), cb As Double = DDPCurve(nb, DDPa(2))
+            ' 輝度に DDP をかけて色比を保つ DDPL
+            Dim lr As Double = cr, lg As Double = cg, lb As Double = cb
+            If mDDPMethod <> eDDPMEthod.DDP Then
+                Dim l As Double = 0.299 * nr + 0.587 * ng + 0.114 * nb
+                If l > 0 Then
+                    Dim k As Double = DDPCurve(l, DDPa(0)) / l
+                    lr = nr * k : lg = ng * k : lb = nb * k
+                End If
+            End If
+            Dim dr, dg, db As Double
+            Select Case mDDPMethod
+                Case eDDPMEthod.DDP
+                    dr = cr : dg = cg : db = cb
+                Case eDDPMEthod.DDPL
+                    dr = lr : dg = lg : db = lb
+                Case Else
+                    Dim lrt As Double = Math.Min(1, Math.Max(0, mDDPLRatio))
+                    dr = lrt * lr + (1 - lrt) * cr
+                    dg = lrt * lg + (1 - lrt) * cg
+                    db = lrt * lb + (1 - lrt) * cb
+            End Select
+            Dim br As Double = BlendRatio
+            nr = br * dr + (1 - br) * nr
+            ng = br * dg + (1 - br) * ng
+            nb = br * db + (1 - br) * nb
+        End If
+        nr = GammaEnhance(nr) : ng = GammaEnhance(ng) : nb = GammaEnhance(nb)
+        If mSaturationValue <> 1 Then
+            Dim sr As Single = CSng(Clamp01(nr) * 65535), sg As Single = CSng(Clamp01(ng) * 65535), sb As Single = CSng(Clamp01(nb) * 65535)
+            HLS_SaturationChange(sr, sg, sb, CSng(mSaturationValue))
+            nr = sr / 65535 : ng = sg / 65535 : nb = sb / 65535
+        End If
+        nr = Clamp01(Enhance(nr)) : ng = Clamp01(Enhance(ng)) : nb = Clamp01(Enhance(nb))
     End Sub
 
+    ''' <summary>現在の表示変換（レベル・DDP・ガンマ・彩度）を ImgBuf に焼き込み、レベルを既定に戻す。</summary>
     Public Sub ApplyLevel()
+        If IsEmpty OrElse ImgBuf Is Nothing OrElse mNoImageData Then Return
+        RaiseEvent BeginApplyImage(Me, EventArgs.Empty)
+        RaiseEvent BeginProgress(Me, "レベル適用中")
+        Try
+            Dim spp As Integer = mSamplesPerPixel
+            Dim w As Integer = mWidth
+            ForRows(mHeight, Sub(y As Integer)
+                                 For x As Integer = 0 To w - 1
+                                     Dim i As Integer = (y * w + x) * spp
+                                     If spp = 3 Then
+                                         Dim r, g, b As Double
+                                         ApplyColor(ImgBuf(i), ImgBuf(i + 1), ImgBuf(i + 2), r, g, b)
+                                         ImgBuf(i) = CSng(r) : ImgBuf(i + 1) = CSng(g) : ImgBuf(i + 2) = CSng(b)
+                                     Else
+                                         Dim v As Double
+                                         ApplyColor(ImgBuf(i), v)
+                                         ImgBuf(i) = CSng(v)
+                                     End If
+                                 Next
+                             End Sub, True)
+            For i As Integer = 0 To 3
+                mLevelMin(i) = 0
+                mLevelMax(i) = 65535
+            Next
+            mIsSaved = False
+            ClearBmpBuf()
+        Finally
+            RaiseEvent EndProgress(Me)
+            RaiseEvent EndApplyImage(Me, EventArgs.Empty)
+        End Try
+        RaiseEvent LevelChanged(Me, EventArgs.Empty)
     End Sub
 
+    ''' <summary>統計（cTiffStat の RangeMin/RangeMax）から各チャンネルの表示レベルを自動設定する。</summary>
     Public Sub NormalizeLevel()
+        If IsEmpty OrElse ImgBuf Is Nothing OrElse mNoImageData Then Return
+        Dim st As New cTiffStat(Me)
+        For c As Integer = 0 To mSamplesPerPixel - 1
+            If st.RangeMax(c) > st.RangeMin(c) Then
+                mLevelMin(c) = CSng(st.RangeMin(c))
+                mLevelMax(c) = CSng(st.RangeMax(c))
+            End If
+        Next
+        mLevelMin(3) = 0
+        mLevelMax(3) = 65535
+        ClearBmpBuf()
+        RaiseEvent LevelChanged(Me, EventArgs.Empty)
+    End Sub
+
+    ' 行ごとの処理を Parallel.For で行う。進捗は呼び出しスレッドから 10% ごとに出す。
+    Private Sub ForRows(ByVal rows As Integer, ByVal body As Action(Of Integer), Optional ByVal report As Boolean = False)
+        Const CHUNKS As Integer = 10
+        For k As Integer = 0 To CHUNKS - 1
+            Dim y0 As Integer = CInt(CLng(rows) * k \ CHUNKS)
+            Dim y1 As Integer = CInt(CLng(rows) * (k + 1) \ CHUNKS)
+            If y1 > y0 Then Parallel.For(y0, y1, body)
+            If report Then RaiseEvent Progress(Me, (k + 1) * 100 \ CHUNKS)
+        Next
     End Sub
 #End Region
 
@@ -835,23 +1001,66 @@ Public Class cTiff
 #End Region
 
 #Region "描画"
+    Private ReadOnly mRenderLock As New Object
+    Private mLastLevelEnabled As Boolean = True
+
     Public ReadOnly Property Bmp As Bitmap
         Get
             Return mBmp
         End Get
     End Property
 
+    ''' <summary>
+    ''' 表示用ビットマップ。BmpBuf が無い（または BitmapCondition=None）ときだけ描画し直し、
+    ''' mBmp が無いときは BmpBuf から作り直す。それ以外はキャッシュをそのまま返す。
+    ''' </summary>
     Public Function GetBitmap(Optional ByVal showMask As Boolean = False, Optional ByVal hilightWarning As Boolean = False) As Bitmap
-        Return mBmp
+        If IsEmpty OrElse mNoImageData Then Return mBmp
+        SyncLock mRenderLock
+            If BmpBuf Is Nothing OrElse mBitmapCondition = eBitmapCondition.None Then
+                RaiseEvent BeginRefreshImage(Me, EventArgs.Empty)
+                RenderBmpBuf(mLastLevelEnabled, showMask, hilightWarning, Me.Rectangle)
+                BuildBitmap()
+                RaiseEvent EndRefreshImage(Me, EventArgs.Empty)
+            ElseIf mBmp Is Nothing Then
+                BuildBitmap()
+            End If
+            Return mBmp
+        End SyncLock
     End Function
 
+    ''' <summary>ImgBuf から BmpBuf と mBmp を描画し直す。levelEnabled=False は 0..65535→0..255 の直線表示。</summary>
     Public Sub RefreshBitmap(Optional ByVal levelEnabled As Boolean = True, Optional ByVal showMask As Boolean = False)
+        If IsEmpty OrElse mNoImageData Then Return
+        SyncLock mRenderLock
+            RaiseEvent BeginRefreshImage(Me, EventArgs.Empty)
+            mLastLevelEnabled = levelEnabled
+            RenderBmpBuf(levelEnabled, showMask, False, Me.Rectangle)
+            BuildBitmap()
+            RaiseEvent EndRefreshImage(Me, EventArgs.Empty)
+        End SyncLock
     End Sub
 
+    ''' <summary>rect の部分だけ描画し直す（BmpBuf が無ければ全体）。</summary>
     Public Sub RefreshBitmap(ByVal levelEnabled As Boolean, ByVal rect As Rectangle, ByVal showMask As Boolean, ByVal hilightWarning As Boolean)
+        If IsEmpty OrElse mNoImageData Then Return
+        SyncLock mRenderLock
+            RaiseEvent BeginRefreshImage(Me, EventArgs.Empty)
+            mLastLevelEnabled = levelEnabled
+            If BmpBuf Is Nothing OrElse BmpBuf.Length <> mWidth * mHeight * 4 Then rect = Me.Rectangle
+            RenderBmpBuf(levelEnabled, showMask, hilightWarning, rect)
+            BuildBitmap()
+            RaiseEvent EndRefreshImage(Me, EventArgs.Empty)
+        End SyncLock
     End Sub
 
+    ''' <summary>ImgBuf から BmpBuf だけを描画し直す（mBmp は次の GetBitmap で作り直す）。</summary>
     Public Sub RefreshBmpBuf()
+        If IsEmpty OrElse mNoImageData Then Return
+        SyncLock mRenderLock
+            RenderBmpBuf(mLastLevelEnabled, False, False, Me.Rectangle)
+            ClearBitmap()
+        End SyncLock
     End Sub
 
     Public Sub ClearBmpBuf()
@@ -860,8 +1069,61 @@ Public Class cTiff
     End Sub
 
     Public Sub ClearBitmap()
-        If mBmp IsNot Nothing Then mBmp.Dispose()
+        Dim b As Bitmap = mBmp
         mBmp = Nothing
+        If b IsNot Nothing Then b.Dispose()
+    End Sub
+
+    ' BmpBuf (B,G,R,X) の rect 部分を描画する
+    Private Sub RenderBmpBuf(ByVal levelEnabled As Boolean, ByVal showMask As Boolean, ByVal hilightWarning As Boolean, ByVal rect As Rectangle)
+        Dim buf As Byte() = BmpBuf
+        If buf Is Nothing OrElse buf.Length <> mWidth * mHeight * 4 Then
+            ReDim buf(mWidth * mHeight * 4 - 1)
+            rect = Me.Rectangle
+        End If
+        rect.Intersect(Me.Rectangle)
+        Dim x0 As Integer = rect.Left, x1 As Integer = rect.Right - 1
+        Dim w As Integer = mWidth
+        Parallel.For(rect.Top, rect.Bottom, Sub(y As Integer)
+                                                For x As Integer = x0 To x1
+                                                    Dim r, g, b As Integer
+                                                    RenderPixel(x, y, levelEnabled, showMask, hilightWarning, r, g, b)
+                                                    Dim o As Integer = (y * w + x) * 4
+                                                    buf(o) = CByte(b)
+                                                    buf(o + 1) = CByte(g)
+                                                    buf(o + 2) = CByte(r)
+                                                    buf(o + 3) = 255
+                                                Next
+                                            End Sub)
+        BmpBuf = buf
+        If Not levelEnabled Then
+            mBitmapCondition = eBitmapCondition.LevelOff
+        ElseIf showMask Then
+            mBitmapCondition = eBitmapCondition.LevelOnMask
+        ElseIf hilightWarning Then
+            mBitmapCondition = eBitmapCondition.LevelOnWarning
+        Else
+            mBitmapCondition = eBitmapCondition.LevelOn
+        End If
+    End Sub
+
+    ' BmpBuf を mBmp (32bpp) に写す
+    Private Sub BuildBitmap()
+        If BmpBuf Is Nothing Then Return
+        If mBmp IsNot Nothing AndAlso (mBmp.Width <> mWidth OrElse mBmp.Height <> mHeight) Then ClearBitmap()
+        If mBmp Is Nothing Then mBmp = New Bitmap(mWidth, mHeight, PixelFormat.Format32bppRgb)
+        Dim data As BitmapData = mBmp.LockBits(New Rectangle(0, 0, mWidth, mHeight), ImageLockMode.WriteOnly, PixelFormat.Format32bppRgb)
+        Try
+            If data.Stride = mWidth * 4 Then
+                Marshal.Copy(BmpBuf, 0, data.Scan0, mWidth * mHeight * 4)
+            Else
+                For y As Integer = 0 To mHeight - 1
+                    Marshal.Copy(BmpBuf, y * mWidth * 4, IntPtr.Add(data.Scan0, y * data.Stride), mWidth * 4)
+                Next
+            End If
+        Finally
+            mBmp.UnlockBits(data)
+        End Try
     End Sub
 
     ' 1 画素を 8 ビットに描画する
@@ -871,7 +1133,30 @@ Public Class cTiff
         Dim vr As Double = ImgBuf(i)
         Dim vg As Double = If(mSamplesPerPixel = 3, ImgBuf(i + 1), vr)
         Dim vb As Double = If(mSamplesPerPixel = 3, ImgBuf(i + 2), vr)
-        r = To8(vr / 256) : g = To8(vg / 256) : b = To8(vb / 256)
+        If Not levelEnabled Then
+            r = To8(vr / 256) : g = To8(vg / 256) : b = To8(vb / 256)
+        ElseIf mSamplesPerPixel = 3 Then
+            Dim nr, ng, nb As Double
+            TransferRGB(vr, vg, vb, nr, ng, nb)
+            r = To8(nr * 255 + 0.5) : g = To8(ng * 255 + 0.5) : b = To8(nb * 255 + 0.5)
+        Else
+            r = To8(Clamp01(TransferMono(vr)) * 255 + 0.5) : g = r : b = r
+        End If
+        If hilightWarning Then
+            ' 白レベル以上（飽和）の画素を赤で示す
+            If vr >= mLevelMax(0) OrElse (mSamplesPerPixel = 3 AndAlso (vg >= mLevelMax(1) OrElse vb >= mLevelMax(2))) Then
+                r = 255 : g = 0 : b = 0
+            End If
+        End If
+        If showMask Then
+            Dim p As Integer = y * mWidth + x
+            If ProtectMapBuffer IsNot Nothing AndAlso p < ProtectMapBuffer.Length AndAlso ProtectMapBuffer(p) > 0 Then
+                r += (255 - r) \ 2 : g += (255 - g) \ 2
+            End If
+            If MaskBuffer IsNot Nothing AndAlso p < MaskBuffer.Length AndAlso MaskBuffer(p) <> 0 Then
+                r = 255 : b = 255
+            End If
+        End If
     End Sub
 
     Private Shared Function To8(ByVal v As Double) As Integer
