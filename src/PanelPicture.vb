@@ -182,6 +182,46 @@ Public Class PanelPicture
     End Property
 
     ''' <summary>
+    ''' The zoom ratio as the default property, so that a panel is read as PanelPicture(-1, -1); it
+    ''' hands on to ZoomRatio.
+    ''' </summary>
+    Default Public Property Item(ByVal panelx As Integer, ByVal panely As Integer) As Double
+        Get
+            Return ZoomRatio(panelx, panely)
+        End Get
+        Set(ByVal Value As Double)
+            ZoomRatio(panelx, panely) = Value
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' The display level of the image (LevelMin/LevelMax of planes 0..3 and the base level), taken
+    ''' as a copy in a cUndo entry, so that another panel can be shown on the same stretch. Nothing
+    ''' without an image; setting Nothing or setting it without an image does nothing.
+    ''' </summary>
+    <Browsable(False), DesignerSerializationVisibility(DesignerSerializationVisibility.Hidden)>
+    Public Property Level As Object
+        Get
+            If mTiff Is Nothing Then Return Nothing
+            Return New cUndo(Rectangle.Empty, mTiff)
+        End Get
+        Set(ByVal Value As Object)
+            Dim c As cUndo = TryCast(Value, cUndo)
+            If c Is Nothing OrElse mTiff Is Nothing Then Exit Property
+            For i As Integer = 0 To 2
+                mTiff.InitialBaseLevelStart(i) = c.InitialBaseLevelStart(i)
+                mTiff.InitialBaseLevelRatio(i) = c.InitialBaseLevelRatio(i)
+            Next
+            For i As Integer = 0 To 3
+                mTiff.LevelMin(i) = c.LevelMin(i)
+                mTiff.LevelMax(i) = c.LevelMax(i)
+            Next
+            mTiff.RefreshBitmap(Me.LevelEnabled, Me.ShowMask)
+            Pb1.Invalidate()
+        End Set
+    End Property
+
+    ''' <summary>
     ''' Must stay ascending. ZoomUp takes the first entry above the current ratio and ZoomDown the
     ''' last entry below it. A fitted 0.4 steps to 0.5 or 0.33; at 8 or 0.05 the outward step does
     ''' nothing.
