@@ -401,7 +401,7 @@ Partial Public Class MainForm
         End Select
     End Sub
 
-    Private Sub CreateChartTiffToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub CreateChartTiffToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CreateTestTiffToolStripMenuItem.Click
         Dim Tif As New cTiff(2048, 2048, 16, 3, True)
         For Y As Integer = 0 To 2048 - 1
             For X As Integer = 0 To 2048 - 1

@@ -475,12 +475,6 @@ Partial Public Class MainForm
         If CurPanelPicture.IsnotEmpty Then LoadImage(CurPanelPicture.FileName, CurIndex, False)
     End Sub
 
-    Private Sub CreateTestTiffToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles CreateTestTiffToolStripMenuItem.Click
-        CreateChartTiffToolStripMenuItem_Click(sender, e)
-        CurPanelPicture.ZoomFit()
-        ChangeStatus()
-    End Sub
-
     Private Sub 断面値ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 断面値ToolStripMenuItem.Click
         frmDanmen.RefTiff = CurPanelPicture.Tiff
         frmDanmen.Show()
