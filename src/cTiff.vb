@@ -1,6 +1,8 @@
 Imports System.Drawing.Imaging
 Imports System.Runtime.InteropServices
 Imports System.Threading
+Imports System.Text
+Imports LT = BitMiracle.LibTiff.Classic
 
 ''' <summary>
 ''' 画像クラス。画素は ImgBuf にインターリーブ (y*Width+x)*SamplesPerPixel+c で、0..65535 の尺度で持つ。
@@ -111,7 +113,7 @@ Public Class cTiff
     End Sub
 
     Public Sub New(ByVal bmp As Bitmap, ByVal imageType As cImageType)
-        FromBitmap(bmp)
+        FromBitmap(bmp, False)
     End Sub
 
     Private Sub Allocate(ByVal width As Integer, ByVal height As Integer, ByVal spp As Integer)
@@ -125,7 +127,7 @@ Public Class cTiff
         ClearBmpBuf()
     End Sub
 
-    Private Sub FromBitmap(ByVal bmp As Bitmap)
+    Private Sub FromBitmap(ByVal bmp As Bitmap, ByVal forceRGB As Boolean)
         Dim w As Integer = bmp.Width, h As Integer = bmp.Height
         Dim b32 As New Bitmap(w, h, PixelFormat.Format32bppRgb)
         Using g As Graphics = Graphics.FromImage(b32)
@@ -133,7 +135,8 @@ Public Class cTiff
         End Using
         Dim sb As New cSuperBitmap(b32)
         sb.Open()
-        Dim gray As Boolean = True
+        Dim gray As Boolean = Not forceRGB
+        If gray Then
         For y As Integer = 0 To h - 1
             For x As Integer = 0 To w - 1
                 Dim c As Color = sb.GetPixel(x, y)
@@ -141,6 +144,7 @@ Public Class cTiff
             Next
             If Not gray Then Exit For
         Next
+        End If
         Allocate(w, h, If(gray, 1, 3))
         mBitsPerSample = 8
         For y As Integer = 0 To h - 1
@@ -1154,7 +1158,11 @@ Public Class cTiff
                 r += (255 - r) \ 2 : g += (255 - g) \ 2
             End If
             If MaskBuffer IsNot Nothing AndAlso p < MaskBuffer.Length AndAlso MaskBuffer(p) <> 0 Then
-                r = 255 : b = 255
+                If (MaskBuffer(p) And 7) = eMask.ProtectMask Then
+                    r += (255 - r) \ 2 : g += (255 - g) \ 2
+                Else
+                    r = 255 : b = 255
+                End If
             End If
         End If
     End Sub
@@ -1201,6 +1209,7 @@ Public Class cTiff
         dst.mGammaValue = mGammaValue
         dst.mSaturationValue = mSaturationValue
         dst.mEnhanceRatio = mEnhanceRatio
+        dst.mLastLevelEnabled = mLastLevelEnabled
         If withPixels Then
             dst.ImgBuf = If(ImgBuf Is Nothing, Nothing, CType(ImgBuf.Clone, Single()))
             dst.MaskBuffer = If(MaskBuffer Is Nothing, Nothing, CType(MaskBuffer.Clone, Byte()))
@@ -1212,99 +1221,889 @@ Public Class cTiff
         dst.mBitmapCondition = eBitmapCondition.None
     End Sub
 
+    ' 属性（ヘッダ・表示パラメータ・フラグ）を写した w×h×spp の新しい画像
+    Private Function NewLike(ByVal w As Integer, ByVal h As Integer, ByVal spp As Integer) As cTiff
+        Dim t As New cTiff()
+        CopyTo(t, False)
+        t.Allocate(w, h, spp)
+        Return t
+    End Function
+
+    ''' <summary>画素・マスク・ヘッダ・表示パラメータ・基礎レベルを含む複製</summary>
     Public Function Clone(Optional ByVal flag As Boolean = False) As cTiff
         Dim t As New cTiff()
         CopyTo(t, True)
         Return t
     End Function
 
+    ''' <summary>rect の部分画像（画像内に切り詰める）。ヘッダだけの画像は先に画素を読み込む。</summary>
     Public Function Crop(ByVal rect As Rectangle, Optional ByVal noRefresh As Boolean = False) As cTiff
-        Dim t As New cTiff()
-        CopyTo(t, False)
+        If mNoImageData Then Reload("", True)
+        rect.Intersect(Me.Rectangle)
+        Dim t As cTiff = NewLike(rect.Width, rect.Height, mSamplesPerPixel)
+        Dim spp As Integer = mSamplesPerPixel
+        For y As Integer = 0 To rect.Height - 1
+            Array.Copy(ImgBuf, ((rect.Y + y) * mWidth + rect.X) * spp, t.ImgBuf, y * rect.Width * spp, rect.Width * spp)
+            If MaskBuffer IsNot Nothing AndAlso MaskBuffer.Length = mWidth * mHeight Then Array.Copy(MaskBuffer, (rect.Y + y) * mWidth + rect.X, t.MaskBuffer, y * rect.Width, rect.Width)
+            If AlphaBuffer IsNot Nothing AndAlso AlphaBuffer.Length = mWidth * mHeight Then Array.Copy(AlphaBuffer, (rect.Y + y) * mWidth + rect.X, t.AlphaBuffer, y * rect.Width, rect.Width)
+        Next
+        If ProtectMapBuffer IsNot Nothing AndAlso ProtectMapBuffer.Length = mWidth * mHeight Then
+            ReDim t.ProtectMapBuffer(rect.Width * rect.Height - 1)
+            For y As Integer = 0 To rect.Height - 1
+                Array.Copy(ProtectMapBuffer, (rect.Y + y) * mWidth + rect.X, t.ProtectMapBuffer, y * rect.Width, rect.Width)
+            Next
+        End If
         Return t
     End Function
 
+    ' 1 次元の再標本化の重み。hq=False: 線形、hq=True: 縮小は面積平均、拡大は Catmull-Rom
+    Private Shared Function ResampleWeights(ByVal srcLen As Integer, ByVal dstLen As Integer, ByVal hq As Boolean) As List(Of KeyValuePair(Of Integer, Double))()
+        Dim res(dstLen - 1) As List(Of KeyValuePair(Of Integer, Double))
+        Dim scale As Double = srcLen / dstLen
+        For d As Integer = 0 To dstLen - 1
+            Dim lst As New List(Of KeyValuePair(Of Integer, Double))
+            If hq AndAlso scale > 1 Then
+                Dim s0 As Double = d * scale, s1 As Double = (d + 1) * scale
+                For s As Integer = CInt(Math.Floor(s0)) To Math.Min(srcLen - 1, CInt(Math.Ceiling(s1)) - 1)
+                    Dim wgt As Double = Math.Min(s1, s + 1) - Math.Max(s0, s)
+                    If wgt > 0 Then lst.Add(New KeyValuePair(Of Integer, Double)(s, wgt / scale))
+                Next
+            Else
+                Dim c As Double = (d + 0.5) * scale - 0.5
+                Dim i0 As Integer = CInt(Math.Floor(c))
+                Dim f As Double = c - i0
+                If hq Then
+                    Dim wts() As Double = {((-0.5 * f + 1) * f - 0.5) * f, (1.5 * f - 2.5) * f * f + 1, ((-1.5 * f + 2) * f + 0.5) * f, (0.5 * f - 0.5) * f * f}
+                    For k As Integer = 0 To 3
+                        lst.Add(New KeyValuePair(Of Integer, Double)(Math.Min(srcLen - 1, Math.Max(0, i0 - 1 + k)), wts(k)))
+                    Next
+                Else
+                    lst.Add(New KeyValuePair(Of Integer, Double)(Math.Min(srcLen - 1, Math.Max(0, i0)), 1 - f))
+                    lst.Add(New KeyValuePair(Of Integer, Double)(Math.Min(srcLen - 1, Math.Max(0, i0 + 1)), f))
+                End If
+            End If
+            res(d) = lst
+        Next
+        Return res
+    End Function
+
+    Private Function Resample(ByVal newSize As Size, ByVal hq As Boolean) As cTiff
+        If mNoImageData Then Reload("", True)
+        Dim nw As Integer = Math.Max(1, newSize.Width), nh As Integer = Math.Max(1, newSize.Height)
+        Dim t As cTiff = NewLike(nw, nh, mSamplesPerPixel)
+        If IsEmpty Then Return t
+        RaiseEvent BeginProgress(Me, "画像サイズ変更中")
+        Try
+            Dim spp As Integer = mSamplesPerPixel
+            Dim wx = ResampleWeights(mWidth, nw, hq)
+            Dim wy = ResampleWeights(mHeight, nh, hq)
+            ' 横方向
+            Dim tmp(nw * mHeight * spp - 1) As Single
+            Dim w As Integer = mWidth
+            ForRows(mHeight, Sub(y As Integer)
+                                 For x As Integer = 0 To nw - 1
+                                     For c As Integer = 0 To spp - 1
+                                         Dim s As Double = 0
+                                         For Each kv In wx(x)
+                                             s += ImgBuf((y * w + kv.Key) * spp + c) * kv.Value
+                                         Next
+                                         tmp((y * nw + x) * spp + c) = CSng(s)
+                                     Next
+                                 Next
+                             End Sub)
+            ' 縦方向
+            Dim dst As Single() = t.ImgBuf
+            ForRows(nh, Sub(y As Integer)
+                            For x As Integer = 0 To nw - 1
+                                For c As Integer = 0 To spp - 1
+                                    Dim s As Double = 0
+                                    For Each kv In wy(y)
+                                        s += tmp((kv.Key * nw + x) * spp + c) * kv.Value
+                                    Next
+                                    dst((y * nw + x) * spp + c) = CSng(s)
+                                Next
+                            Next
+                        End Sub, True)
+            ' マスクは最近傍
+            If MaskBuffer IsNot Nothing AndAlso MaskBuffer.Length = mWidth * mHeight Then
+                For y As Integer = 0 To nh - 1
+                    Dim sy As Integer = Math.Min(mHeight - 1, CInt(Math.Floor((y + 0.5) * mHeight / nh)))
+                    For x As Integer = 0 To nw - 1
+                        Dim sx As Integer = Math.Min(mWidth - 1, CInt(Math.Floor((x + 0.5) * mWidth / nw)))
+                        t.MaskBuffer(y * nw + x) = MaskBuffer(sy * mWidth + sx)
+                        If AlphaBuffer IsNot Nothing AndAlso AlphaBuffer.Length = MaskBuffer.Length Then t.AlphaBuffer(y * nw + x) = AlphaBuffer(sy * mWidth + sx)
+                    Next
+                Next
+            End If
+        Finally
+            RaiseEvent EndProgress(Me)
+        End Try
+        Return t
+    End Function
+
+    ''' <summary>newSize に拡大縮小した複製（線形補間）</summary>
     Public Function CloneAsStretch(ByVal newSize As Size, Optional ByVal flag As Boolean = False) As cTiff
-        Return Clone()
+        Return Resample(newSize, False)
     End Function
 
+    ''' <summary>newSize に拡大縮小した複製（縮小は面積平均、拡大は 3 次補間）</summary>
     Public Function CloneAsStretchHQ(ByVal newSize As Size, Optional ByVal flag As Boolean = False) As cTiff
-        Return Clone()
+        Return Resample(newSize, True)
     End Function
 
+    ''' <summary>n×n ビニングした複製（W\n × H\n）。average=True で平均、False で合計。</summary>
     Public Function BinningClone(ByVal binning As Integer, ByVal average As Boolean, ByVal flag As Boolean) As cTiff
-        Return Clone()
+        If mNoImageData Then Reload("", True)
+        Dim n As Integer = Math.Max(1, binning)
+        Dim nw As Integer = mWidth \ n, nh As Integer = mHeight \ n
+        Dim t As cTiff = NewLike(nw, nh, mSamplesPerPixel)
+        Dim spp As Integer = mSamplesPerPixel
+        Dim w As Integer = mWidth
+        Dim dst As Single() = t.ImgBuf
+        Parallel.For(0, nh, Sub(y As Integer)
+                                For x As Integer = 0 To nw - 1
+                                    For c As Integer = 0 To spp - 1
+                                        Dim s As Double = 0
+                                        For dy As Integer = 0 To n - 1
+                                            For dx As Integer = 0 To n - 1
+                                                s += ImgBuf(((y * n + dy) * w + x * n + dx) * spp + c)
+                                            Next
+                                        Next
+                                        dst((y * nw + x) * spp + c) = CSng(If(average, s / (n * n), s))
+                                    Next
+                                Next
+                            End Sub)
+        Return t
     End Function
 
+    ''' <summary>1 サンプルの複製。Red/Green/Blue はそのチャンネル、Luminance は輝度。モノクロはそのまま。</summary>
     Public Function CloneAsMono(ByVal channel As eRGB) As cTiff
-        Return Clone()
+        If mNoImageData Then Reload("", True)
+        If mSamplesPerPixel = 1 Then Return Clone()
+        Dim t As cTiff = NewLike(mWidth, mHeight, 1)
+        t.MaskBuffer = CType(MaskBuffer.Clone, Byte())
+        t.AlphaBuffer = CType(AlphaBuffer.Clone, Byte())
+        Dim ch As Integer = CInt(channel)
+        For i As Integer = 0 To mWidth * mHeight - 1
+            If ch >= 0 AndAlso ch <= 2 Then
+                t.ImgBuf(i) = ImgBuf(i * 3 + ch)
+            Else
+                t.ImgBuf(i) = CSng(0.299 * ImgBuf(i * 3) + 0.587 * ImgBuf(i * 3 + 1) + 0.114 * ImgBuf(i * 3 + 2))
+            End If
+        Next
+        Dim src As Integer = If(ch >= 0 AndAlso ch <= 2, ch, 1)
+        t.mLevelMin(0) = mLevelMin(src) : t.mLevelMax(0) = mLevelMax(src)
+        t.InitialBaseLevelStart(0) = InitialBaseLevelStart(src) : t.InitialBaseLevelRatio(0) = InitialBaseLevelRatio(src)
+        Return t
     End Function
 
+    ''' <summary>3 サンプルの複製（モノクロは 3 チャンネルに複写）</summary>
     Public Function CloneAsRGB() As cTiff
-        Return Clone()
+        Dim t As cTiff = Clone()
+        t.ChangeToRGBColor()
+        Return t
     End Function
 
+    ' (x,y) の CFA 色 (0=R,1=G,2=B)
+    Private Function CFAColor(ByVal x As Integer, ByVal y As Integer) As Integer
+        Dim p As Integer = (x And 1) + (y And 1) * 2   ' 0:左上 1:右上 2:左下 3:右下
+        Select Case mBayerPattern
+            Case eBayerPattern.RGGB : Return {0, 1, 1, 2}(p)
+            Case eBayerPattern.BGGR : Return {2, 1, 1, 0}(p)
+            Case eBayerPattern.GRBG : Return {1, 0, 2, 1}(p)
+            Case Else : Return {1, 2, 0, 1}(p)          ' GBRG
+        End Select
+    End Function
+
+    ''' <summary>1 サンプルの CFA（ベイヤー）画像を BayerPattern に従って同じ大きさの RGB に展開する（双線形）。</summary>
     Public Function CloneFromCFA(ByVal flag As Boolean) As cTiff
-        Return Clone()
+        If mNoImageData Then Reload("", True)
+        If mSamplesPerPixel = 3 Then Return Clone()
+        Dim t As cTiff = NewLike(mWidth, mHeight, 3)
+        t.MaskBuffer = CType(MaskBuffer.Clone, Byte())
+        t.AlphaBuffer = CType(AlphaBuffer.Clone, Byte())
+        For c As Integer = 1 To 2
+            t.mLevelMin(c) = mLevelMin(0) : t.mLevelMax(c) = mLevelMax(0)
+            t.InitialBaseLevelStart(c) = InitialBaseLevelStart(0) : t.InitialBaseLevelRatio(c) = InitialBaseLevelRatio(0)
+        Next
+        Dim w As Integer = mWidth, h As Integer = mHeight
+        Dim dst As Single() = t.ImgBuf
+        RaiseEvent BeginProgress(Me, "ベイヤー展開中")
+        Try
+            ForRows(h, Sub(y As Integer)
+                           Dim sum(2) As Double
+                           Dim cnt(2) As Integer
+                           For x As Integer = 0 To w - 1
+                               Dim own As Integer = CFAColor(x, y)
+                               For c As Integer = 0 To 2
+                                   sum(c) = 0 : cnt(c) = 0
+                               Next
+                               For dy As Integer = -1 To 1
+                                   Dim yy As Integer = y + dy
+                                   If yy < 0 OrElse yy >= h Then Continue For
+                                   For dx As Integer = -1 To 1
+                                       Dim xx As Integer = x + dx
+                                       If xx < 0 OrElse xx >= w Then Continue For
+                                       Dim c As Integer = CFAColor(xx, yy)
+                                       ' 緑は上下左右だけを使う（斜めの緑は同じ列・行の緑ではない）
+                                       If c = 1 AndAlso own <> 1 AndAlso dx <> 0 AndAlso dy <> 0 Then Continue For
+                                       sum(c) += ImgBuf(yy * w + xx) : cnt(c) += 1
+                                   Next
+                               Next
+                               For c As Integer = 0 To 2
+                                   Dim v As Double
+                                   If c = own Then
+                                       v = ImgBuf(y * w + x)
+                                   ElseIf cnt(c) > 0 Then
+                                       v = sum(c) / cnt(c)
+                                   Else
+                                       v = ImgBuf(y * w + x)
+                                   End If
+                                   dst((y * w + x) * 3 + c) = CSng(v)
+                               Next
+                           Next
+                       End Sub, True)
+        Finally
+            RaiseEvent EndProgress(Me)
+        End Try
+        Return t
     End Function
 
+    ''' <summary>CFA 画像を展開して輝度にした、同じ大きさの 1 サンプル画像</summary>
     Public Function CloneFromCFAtoMono(ByVal flag As Boolean) As cTiff
-        Return Clone()
+        If mSamplesPerPixel = 3 Then Return CloneAsMono(eRGB.Luminance)
+        Dim rgb As cTiff = CloneFromCFA(flag)
+        Dim t As cTiff = rgb.CloneAsMono(eRGB.Luminance)
+        t.mLevelMin(0) = mLevelMin(0) : t.mLevelMax(0) = mLevelMax(0)
+        t.InitialBaseLevelStart(0) = InitialBaseLevelStart(0) : t.InitialBaseLevelRatio(0) = InitialBaseLevelRatio(0)
+        Return t
     End Function
 
+    ''' <summary>RGB を BayerPattern の CFA（1 サンプル）に戻す。1 サンプルの画像はそのまま各位置の値とする。</summary>
     Public Function CloneToCFA(ByVal flag As Boolean) As cTiff
-        Return Clone()
+        If mSamplesPerPixel = 1 Then Return Clone()
+        Dim t As cTiff = NewLike(mWidth, mHeight, 1)
+        t.MaskBuffer = CType(MaskBuffer.Clone, Byte())
+        t.AlphaBuffer = CType(AlphaBuffer.Clone, Byte())
+        For y As Integer = 0 To mHeight - 1
+            For x As Integer = 0 To mWidth - 1
+                t.ImgBuf(y * mWidth + x) = ImgBuf((y * mWidth + x) * 3 + CFAColor(x, y))
+            Next
+        Next
+        Return t
     End Function
 
+    ''' <summary>モノクロを 3 サンプルに（レベル・基礎レベルも全チャンネルへ）</summary>
     Public Sub ChangeToRGBColor()
+        If mSamplesPerPixel = 3 Then Return
+        If mNoImageData Then
+            mSamplesPerPixel = 3
+        Else
+            Dim n As Integer = mWidth * mHeight
+            Dim buf(n * 3 - 1) As Single
+            For i As Integer = 0 To n - 1
+                buf(i * 3) = ImgBuf(i) : buf(i * 3 + 1) = ImgBuf(i) : buf(i * 3 + 2) = ImgBuf(i)
+            Next
+            ImgBuf = buf
+            mSamplesPerPixel = 3
+        End If
+        For c As Integer = 1 To 2
+            mLevelMin(c) = mLevelMin(0) : mLevelMax(c) = mLevelMax(0)
+            InitialBaseLevelStart(c) = InitialBaseLevelStart(0) : InitialBaseLevelRatio(c) = InitialBaseLevelRatio(0)
+        Next
+        ClearBmpBuf()
     End Sub
 
+    ''' <summary>RGB を輝度の 1 サンプルに</summary>
     Public Sub ChangeToGrayScale()
+        If mSamplesPerPixel = 1 Then Return
+        If Not mNoImageData Then
+            Dim n As Integer = mWidth * mHeight
+            Dim buf(n - 1) As Single
+            For i As Integer = 0 To n - 1
+                buf(i) = CSng(0.299 * ImgBuf(i * 3) + 0.587 * ImgBuf(i * 3 + 1) + 0.114 * ImgBuf(i * 3 + 2))
+            Next
+            ImgBuf = buf
+        End If
+        mSamplesPerPixel = 1
+        ClearBmpBuf()
     End Sub
 
+    ' 画素・マスク・アルファ・保護マップを並べ替える。map(nx, ny) が元の (x, y) を返す
+    Private Sub Remap(ByVal nw As Integer, ByVal nh As Integer, ByVal map As Func(Of Integer, Integer, Point), ByVal description As String)
+        If IsEmpty OrElse mNoImageData Then Return
+        RaiseEvent BeginProgress(Me, description)
+        Try
+            Dim spp As Integer = mSamplesPerPixel
+            Dim w As Integer = mWidth
+            Dim src As Single() = ImgBuf
+            Dim buf(nw * nh * spp - 1) As Single
+            Dim srcM As Byte() = MaskBuffer, srcA As Byte() = AlphaBuffer, srcP As Byte() = ProtectMapBuffer
+            Dim okM As Boolean = srcM IsNot Nothing AndAlso srcM.Length = nw * nh
+            Dim okA As Boolean = srcA IsNot Nothing AndAlso srcA.Length = nw * nh
+            Dim okP As Boolean = srcP IsNot Nothing AndAlso srcP.Length = nw * nh
+            Dim m(nw * nh - 1) As Byte, a(nw * nh - 1) As Byte
+            Dim p As Byte() = If(okP, New Byte(nw * nh - 1) {}, Nothing)
+            ForRows(nh, Sub(ny As Integer)
+                            For nx As Integer = 0 To nw - 1
+                                Dim s As Point = map(nx, ny)
+                                Dim si As Integer = s.Y * w + s.X
+                                Dim di As Integer = ny * nw + nx
+                                For c As Integer = 0 To spp - 1
+                                    buf(di * spp + c) = src(si * spp + c)
+                                Next
+                                If okM Then m(di) = srcM(si)
+                                If okA Then a(di) = srcA(si)
+                                If okP Then p(di) = srcP(si)
+                            Next
+                        End Sub, True)
+            ImgBuf = buf
+            MaskBuffer = m
+            AlphaBuffer = a
+            ProtectMapBuffer = p
+            mWidth = nw
+            mHeight = nh
+            mIsSaved = False
+            ClearBmpBuf()
+            ClearBitmap()
+        Finally
+            RaiseEvent EndProgress(Me)
+        End Try
+    End Sub
+
+    ''' <summary>時計回りに 90°回転</summary>
     Public Sub Rotate90()
+        Dim h As Integer = mHeight
+        Remap(mHeight, mWidth, Function(nx, ny) New Point(ny, h - 1 - nx), "回転中")
     End Sub
 
     Public Sub Rotate180()
+        Dim w As Integer = mWidth, h As Integer = mHeight
+        Remap(mWidth, mHeight, Function(nx, ny) New Point(w - 1 - nx, h - 1 - ny), "回転中")
     End Sub
 
+    ''' <summary>反時計回りに 90°回転</summary>
     Public Sub Rotate270()
+        Dim w As Integer = mWidth
+        Remap(mHeight, mWidth, Function(nx, ny) New Point(w - 1 - ny, nx), "回転中")
     End Sub
 
+    ''' <summary>左右反転</summary>
     Public Sub ReverseEW()
+        Dim w As Integer = mWidth
+        Remap(mWidth, mHeight, Function(nx, ny) New Point(w - 1 - nx, ny), "左右反転中")
     End Sub
 
+    ''' <summary>上下反転</summary>
     Public Sub ReverseNS()
+        Dim h As Integer = mHeight
+        Remap(mWidth, mHeight, Function(nx, ny) New Point(nx, h - 1 - ny), "上下反転中")
     End Sub
 
+    ''' <summary>r を各辺 margin 広げて画像内に切り詰める（limit は負なら無制限）</summary>
     Public Function ExpandRectangle(ByVal r As Rectangle, ByVal margin As Integer, ByVal limit As Integer) As Rectangle
         Dim x0 As Integer = Math.Max(0, r.Left - margin)
         Dim y0 As Integer = Math.Max(0, r.Top - margin)
         Dim x1 As Integer = Math.Min(mWidth, r.Right + margin)
         Dim y1 As Integer = Math.Min(mHeight, r.Bottom + margin)
+        If limit > 0 Then
+            x1 = Math.Min(x1, x0 + limit)
+            y1 = Math.Min(y1, y0 + limit)
+        End If
         Return New Rectangle(x0, y0, Math.Max(0, x1 - x0), Math.Max(0, y1 - y0))
     End Function
 #End Region
 
 #Region "ファイル・ヘッダ"
-    Private Sub LoadFile(ByVal fileName As String, ByVal raw As Boolean, ByVal headerOnly As Boolean)
-        mErrorDescription = "Not implemented"
+    ' LibTiff のエラー・警告をコンソールに出さずに最後のメッセージを覚える
+    Private Class SilentTiffErrorHandler
+        Inherits LT.TiffErrorHandler
+        Public LastMessage As String = ""
+        Public Overrides Sub ErrorHandler(ByVal tif As LT.Tiff, ByVal method As String, ByVal format As String, ByVal ParamArray args() As Object)
+            Try
+                LastMessage = String.Format(format, args)
+            Catch ex As Exception
+                LastMessage = format
+            End Try
+        End Sub
+        Public Overrides Sub WarningHandler(ByVal tif As LT.Tiff, ByVal method As String, ByVal format As String, ByVal ParamArray args() As Object)
+        End Sub
+    End Class
+    Private Shared ReadOnly TiffErrors As New SilentTiffErrorHandler
+    Private Shared TiffHandlerSet As Boolean = False
+
+    Private Shared Sub SetTiffHandler()
+        If TiffHandlerSet Then Return
+        LT.Tiff.SetErrorHandler(TiffErrors)
+        TiffHandlerSet = True
     End Sub
 
-    Public Function Save(Optional ByVal fileName As String = "") As Boolean
-        mErrorDescription = "Not implemented"
-        Return True
+    ' 空の状態にする（読込み失敗時）
+    Private Sub SetEmpty()
+        mWidth = 0
+        mHeight = 0
+        mSamplesPerPixel = 1
+        ImgBuf = New Single() {}
+        MaskBuffer = New Byte() {}
+        AlphaBuffer = New Byte() {}
+        mNoImageData = False
+        ClearBmpBuf()
+        ClearBitmap()
+    End Sub
+
+    Private Shared Function IsFitsExt(ByVal ext As String) As Boolean
+        Return ext = ".fit" OrElse ext = ".fits" OrElse ext = ".fts"
     End Function
 
-    Public Sub Reload(Optional ByVal fileName As String = "", Optional ByVal raw As Boolean = True)
-        If fileName <> "" Then mFileName = fileName
-        LoadFile(mFileName, raw, False)
+    ''' <summary>ファイルを読み込む。失敗しても例外は出さず、空のまま ErrorDescription を設定する。</summary>
+    Private Function LoadFile(ByVal fileName As String, ByVal raw As Boolean, ByVal headerOnly As Boolean) As Boolean
+        mErrorDescription = ""
+        RaiseEvent BeginLoadImage(Me, EventArgs.Empty)
+        Try
+            If String.IsNullOrEmpty(fileName) OrElse Not File.Exists(fileName) Then
+                Throw New FileNotFoundException("ファイルが見つかりません: " & fileName)
+            End If
+            Dim head(3) As Byte
+            Using fs As New FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.Read)
+                fs.Read(head, 0, 4)
+            End Using
+            Dim ext As String = Path.GetExtension(fileName).ToLowerInvariant
+            mHeader = New List(Of String())
+            mInitialBaseLevelNormalized = False
+            InitialBaseLevelStart = New Double() {0, 0, 0, 0}
+            InitialBaseLevelRatio = New Double() {1, 1, 1, 1}
+            BiasSubtracted = False : DarkSubtracted = False : FlatField = False : ShadingSubtracted = False
+            If Encoding.ASCII.GetString(head) = "SIMP" OrElse (IsFitsExt(ext) AndAlso head(0) = 83) Then
+                ReadFits(fileName, headerOnly)
+                If Not mNoImageData Then
+                    SetBaseLevelFromStatistics()
+                    If Not raw AndAlso Not FitsNeverAutoBaseLevel Then NormarizeInitialBaseLevel()
+                End If
+            ElseIf (head(0) = 73 AndAlso head(1) = 73) OrElse (head(0) = 77 AndAlso head(1) = 77) Then
+                ReadTiff(fileName)
+            Else
+                Using img As Image = Image.FromFile(fileName)
+                    Using b As New Bitmap(img)
+                        FromBitmap(b, True)
+                    End Using
+                End Using
+            End If
+            mIsSaved = True
+            ClearBmpBuf()
+            ClearBitmap()
+            Return True
+        Catch ex As Exception
+            mErrorDescription = ex.Message
+            SetEmpty()
+            Return False
+        Finally
+            RaiseEvent EndLoadImage(Me, EventArgs.Empty)
+        End Try
+    End Function
+
+    ' 読み込んだ画像の基礎レベル補正パラメータを求める（適用はしない）
+    Private Sub SetBaseLevelFromStatistics()
+        If IsEmpty Then Return
+        Dim st As New cTiffStat(Me)
+        st.GetNormarizeParameters()
+        For c As Integer = 0 To mSamplesPerPixel - 1
+            InitialBaseLevelStart(c) = st.NormarizeStart(c)
+            InitialBaseLevelRatio(c) = st.NormarizeRatio(c)
+        Next
     End Sub
 
+    Private Sub ReadTiff(ByVal fileName As String)
+        SetTiffHandler()
+        TiffErrors.LastMessage = ""
+        Using t As LT.Tiff = LT.Tiff.Open(fileName, "r")
+            If t Is Nothing Then Throw New InvalidDataException("TIFF を開けません " & TiffErrors.LastMessage)
+            Dim w As Integer = t.GetField(LT.TiffTag.IMAGEWIDTH)(0).ToInt
+            Dim h As Integer = t.GetField(LT.TiffTag.IMAGELENGTH)(0).ToInt
+            Dim spp As Integer = t.GetFieldDefaulted(LT.TiffTag.SAMPLESPERPIXEL)(0).ToInt
+            Dim bps As Integer = t.GetFieldDefaulted(LT.TiffTag.BITSPERSAMPLE)(0).ToInt
+            Dim fmt As Integer = t.GetFieldDefaulted(LT.TiffTag.SAMPLEFORMAT)(0).ToInt
+            Dim planar As Integer = t.GetFieldDefaulted(LT.TiffTag.PLANARCONFIG)(0).ToInt
+            Dim photoField As LT.FieldValue() = t.GetField(LT.TiffTag.PHOTOMETRIC)
+            Dim photo As Integer = If(photoField Is Nothing, If(spp >= 3, 2, 1), photoField(0).ToInt)
+            Dim outSpp As Integer = If(spp >= 3, 3, 1)
+            Dim simple As Boolean = Not t.IsTiled AndAlso (bps = 8 OrElse bps = 16 OrElse bps = 32) AndAlso
+                                    (photo = LT.Photometric.MINISBLACK OrElse photo = LT.Photometric.RGB OrElse photo = LT.Photometric.MINISWHITE)
+            If Not simple Then
+                ' パレット・タイル・YCbCr などは 8 ビット RGBA で読む
+                Dim raster(w * h - 1) As Integer
+                If Not t.ReadRGBAImageOriented(w, h, raster, LT.Orientation.TOPLEFT) Then Throw New InvalidDataException("TIFF を読めません " & TiffErrors.LastMessage)
+                Allocate(w, h, outSpp)
+                mBitsPerSample = 8
+                For i As Integer = 0 To w * h - 1
+                    Dim p As Integer = raster(i)
+                    If outSpp = 3 Then
+                        ImgBuf(i * 3) = (p And 255) * 257.0F
+                        ImgBuf(i * 3 + 1) = ((p >> 8) And 255) * 257.0F
+                        ImgBuf(i * 3 + 2) = ((p >> 16) And 255) * 257.0F
+                    Else
+                        ImgBuf(i) = (p And 255) * 257.0F
+                    End If
+                Next
+                Return
+            End If
+            Allocate(w, h, outSpp)
+            mBitsPerSample = bps
+            Dim buf(t.ScanlineSize - 1) As Byte
+            Dim bytesPer As Integer = bps \ 8
+            Dim invert As Boolean = (photo = LT.Photometric.MINISWHITE)
+            Dim planes As Integer = If(planar = LT.PlanarConfig.SEPARATE, outSpp, 1)
+            Dim progressStep As Integer = Math.Max(1, h \ 20)
+            For pl As Integer = 0 To planes - 1
+                For y As Integer = 0 To h - 1
+                    If planes > 1 Then
+                        If Not t.ReadScanline(buf, y, CShort(pl)) Then Throw New InvalidDataException("TIFF の読込みに失敗しました " & TiffErrors.LastMessage)
+                    Else
+                        If Not t.ReadScanline(buf, y) Then Throw New InvalidDataException("TIFF の読込みに失敗しました " & TiffErrors.LastMessage)
+                    End If
+                    For x As Integer = 0 To w - 1
+                        For c As Integer = 0 To If(planes > 1, 0, outSpp - 1)
+                            Dim ch As Integer = If(planes > 1, pl, c)
+                            Dim o As Integer = If(planes > 1, x, x * spp + c) * bytesPer
+                            Dim v As Single
+                            Select Case bps
+                                Case 8
+                                    v = buf(o) * 257.0F
+                                Case 16
+                                    If fmt = LT.SampleFormat.INT Then
+                                        v = BitConverter.ToInt16(buf, o)
+                                    Else
+                                        v = BitConverter.ToUInt16(buf, o)
+                                    End If
+                                Case Else
+                                    If fmt = LT.SampleFormat.IEEEFP Then
+                                        v = BitConverter.ToSingle(buf, o) * 65535.0F
+                                    ElseIf fmt = LT.SampleFormat.INT Then
+                                        v = CSng(BitConverter.ToInt32(buf, o) / 65536.0)
+                                    Else
+                                        v = CSng(BitConverter.ToUInt32(buf, o) / 65537.0)
+                                    End If
+                            End Select
+                            If invert Then v = 65535 - v
+                            ImgBuf((y * w + x) * outSpp + ch) = v
+                        Next
+                    Next
+                    If y Mod progressStep = 0 Then RaiseEvent LoadProgress(Me, (pl * h + y) * 100 \ (planes * h))
+                Next
+            Next
+            RaiseEvent LoadProgress(Me, 100)
+        End Using
+    End Sub
+
+    Private Sub WriteTiff(ByVal fileName As String)
+        SetTiffHandler()
+        TiffErrors.LastMessage = ""
+        Dim bits As Integer = If(mBitsPerSample = 8, 8, If(mBitsPerSample = 32, 32, 16))
+        Using t As LT.Tiff = LT.Tiff.Open(fileName, "w")
+            If t Is Nothing Then Throw New IOException("TIFF を作成できません " & TiffErrors.LastMessage)
+            Dim spp As Integer = mSamplesPerPixel
+            t.SetField(LT.TiffTag.IMAGEWIDTH, mWidth)
+            t.SetField(LT.TiffTag.IMAGELENGTH, mHeight)
+            t.SetField(LT.TiffTag.SAMPLESPERPIXEL, spp)
+            t.SetField(LT.TiffTag.BITSPERSAMPLE, bits)
+            t.SetField(LT.TiffTag.SAMPLEFORMAT, If(bits = 32, LT.SampleFormat.IEEEFP, LT.SampleFormat.UINT))
+            t.SetField(LT.TiffTag.ORIENTATION, LT.Orientation.TOPLEFT)
+            t.SetField(LT.TiffTag.PLANARCONFIG, LT.PlanarConfig.CONTIG)
+            t.SetField(LT.TiffTag.PHOTOMETRIC, If(spp = 3, LT.Photometric.RGB, LT.Photometric.MINISBLACK))
+            t.SetField(LT.TiffTag.COMPRESSION, LT.Compression.NONE)
+            t.SetField(LT.TiffTag.ROWSPERSTRIP, Math.Max(1, Math.Min(mHeight, 65536 \ Math.Max(1, mWidth * spp * bits \ 8))))
+            Dim bytesPer As Integer = bits \ 8
+            Dim buf(mWidth * spp * bytesPer - 1) As Byte
+            For y As Integer = 0 To mHeight - 1
+                For i As Integer = 0 To mWidth * spp - 1
+                    Dim v As Single = ImgBuf(y * mWidth * spp + i)
+                    Select Case bits
+                        Case 8
+                            buf(i) = CByte(Math.Max(0, Math.Min(255, Math.Round(v / 257))))
+                        Case 16
+                            Dim u As UShort = CUShort(Math.Max(0, Math.Min(65535, Math.Round(v))))
+                            buf(i * 2) = CByte(u And 255)
+                            buf(i * 2 + 1) = CByte(u >> 8)
+                        Case Else
+                            Dim bb As Byte() = BitConverter.GetBytes(v / 65535.0F)
+                            Array.Copy(bb, 0, buf, i * 4, 4)
+                    End Select
+                Next
+                If Not t.WriteScanline(buf, y) Then Throw New IOException("TIFF の書込みに失敗しました " & TiffErrors.LastMessage)
+            Next
+        End Using
+    End Sub
+
+    ' FITS のカード 1 枚を解釈する。{キーワード, 値, コメント, 種別("S"=文字列, "C"=注記, ""=その他)}
+    Private Shared Function ParseCard(ByVal card As String) As String()
+        Dim key As String = card.Substring(0, 8).Trim.ToUpperInvariant
+        If card.Length < 10 OrElse card.Substring(8, 2) <> "= " Then
+            Return New String() {key, "", card.Substring(8).TrimEnd, "C"}
+        End If
+        Dim rest As String = card.Substring(10)
+        Dim t As String = rest.TrimStart
+        If t.StartsWith("'") Then
+            Dim sb As New Text.StringBuilder
+            Dim p As Integer = 1
+            Do While p < t.Length
+                If t(p) = "'"c Then
+                    If p + 1 < t.Length AndAlso t(p + 1) = "'"c Then
+                        sb.Append("'"c) : p += 2 : Continue Do
+                    End If
+                    Exit Do
+                End If
+                sb.Append(t(p)) : p += 1
+            Loop
+            Dim cm As String = ""
+            Dim slash As Integer = t.IndexOf("/"c, Math.Min(p + 1, t.Length))
+            If slash >= 0 Then cm = t.Substring(slash + 1).Trim
+            Return New String() {key, sb.ToString.TrimEnd, cm, "S"}
+        Else
+            Dim slash As Integer = t.IndexOf("/"c)
+            If slash >= 0 Then Return New String() {key, t.Substring(0, slash).Trim, t.Substring(slash + 1).Trim, ""}
+            Return New String() {key, t.Trim, "", ""}
+        End If
+    End Function
+
+    Private Shared Function CardInt(ByVal cards As List(Of String()), ByVal key As String, ByVal def As Integer) As Integer
+        For Each c As String() In cards
+            If c(0) = key Then
+                Dim d As Double
+                If Double.TryParse(c(1), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d) Then Return CInt(d)
+            End If
+        Next
+        Return def
+    End Function
+
+    Private Shared Function CardDouble(ByVal cards As List(Of String()), ByVal key As String, ByVal def As Double) As Double
+        For Each c As String() In cards
+            If c(0) = key Then
+                Dim d As Double
+                If Double.TryParse(c(1).Replace("D", "E"), Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d) Then Return d
+            End If
+        Next
+        Return def
+    End Function
+
+    Private Sub ReadFits(ByVal fileName As String, ByVal headerOnly As Boolean)
+        Using fs As New FileStream(fileName, FileMode.Open, FileAccess.Read, FileShare.Read)
+            Dim cards As New List(Of String())
+            Dim block(2879) As Byte
+            Dim ended As Boolean = False
+            Dim first As Boolean = True
+            Do Until ended
+                If fs.Read(block, 0, 2880) <> 2880 Then Throw New InvalidDataException("FITS ヘッダが不完全です")
+                For k As Integer = 0 To 35
+                    Dim card As String = Encoding.ASCII.GetString(block, k * 80, 80)
+                    If first Then
+                        If Not card.StartsWith("SIMPLE  =") Then Throw New InvalidDataException("FITS ファイルではありません")
+                        first = False
+                    End If
+                    If card.Substring(0, 8).TrimEnd = "END" Then ended = True : Exit For
+                    cards.Add(ParseCard(card))
+                Next
+            Loop
+            Dim bitpix As Integer = CardInt(cards, "BITPIX", 0)
+            Dim naxis As Integer = CardInt(cards, "NAXIS", 0)
+            Dim w As Integer = CardInt(cards, "NAXIS1", 0)
+            Dim h As Integer = CardInt(cards, "NAXIS2", 0)
+            Dim n3 As Integer = If(naxis >= 3, CardInt(cards, "NAXIS3", 1), 1)
+            If naxis < 2 OrElse w <= 0 OrElse h <= 0 Then Throw New InvalidDataException("FITS に画像がありません (NAXIS=" & naxis & ")")
+            If bitpix <> 8 AndAlso bitpix <> 16 AndAlso bitpix <> 32 AndAlso bitpix <> -32 AndAlso bitpix <> -64 Then Throw New InvalidDataException("未対応の BITPIX " & bitpix)
+            Dim spp As Integer = If(n3 = 3, 3, 1)
+            mHeader = cards
+            If headerOnly Then
+                mWidth = w : mHeight = h : mSamplesPerPixel = spp
+                mBitsPerSample = If(bitpix = 8, 8, If(bitpix = 16, 16, 32))
+                ImgBuf = New Single() {}
+                MaskBuffer = New Byte() {}
+                AlphaBuffer = New Byte() {}
+                mNoImageData = True
+                Return
+            End If
+            Dim bzero As Double = CardDouble(cards, "BZERO", 0)
+            Dim bscale As Double = CardDouble(cards, "BSCALE", 1)
+            Dim bytesPer As Integer = Math.Abs(bitpix) \ 8
+            Dim planeBytes As Long = CLng(w) * h * bytesPer
+            Allocate(w, h, spp)
+            mBitsPerSample = If(bitpix = 8, 8, If(bitpix = 16, 16, 32))
+            Dim bottomUp As Boolean = HeaderValue("ROWORDER").ToUpperInvariant = "BOTTOM-UP"
+            Dim row(w * bytesPer - 1) As Byte
+            Dim maxv As Double = Double.MinValue
+            For pl As Integer = 0 To spp - 1
+                For fy As Integer = 0 To h - 1
+                    Dim got As Integer = 0
+                    Do While got < row.Length
+                        Dim n As Integer = fs.Read(row, got, row.Length - got)
+                        If n <= 0 Then Throw New InvalidDataException("FITS のデータが不足しています")
+                        got += n
+                    Loop
+                    Dim y As Integer = If(bottomUp, h - 1 - fy, fy)
+                    For x As Integer = 0 To w - 1
+                        Dim o As Integer = x * bytesPer
+                        Dim rawv As Double
+                        Select Case bitpix
+                            Case 8
+                                rawv = row(o)
+                            Case 16
+                                rawv = CShort((CInt(row(o)) << 8 Or row(o + 1)) - If(row(o) >= 128, 65536, 0))
+                            Case 32
+                                rawv = (CInt(row(o)) << 24) Or (CInt(row(o + 1)) << 16) Or (CInt(row(o + 2)) << 8) Or row(o + 3)
+                            Case -32
+                                rawv = BitConverter.ToSingle(New Byte() {row(o + 3), row(o + 2), row(o + 1), row(o)}, 0)
+                            Case Else
+                                rawv = BitConverter.ToDouble(New Byte() {row(o + 7), row(o + 6), row(o + 5), row(o + 4), row(o + 3), row(o + 2), row(o + 1), row(o)}, 0)
+                        End Select
+                        If Double.IsNaN(rawv) OrElse Double.IsInfinity(rawv) Then rawv = 0
+                        Dim v As Double = bzero + bscale * rawv
+                        If v > maxv Then maxv = v
+                        ImgBuf((y * w + x) * spp + pl) = CSng(v)
+                    Next
+                    If fy Mod Math.Max(1, h \ 20) = 0 Then RaiseEvent LoadProgress(Me, (pl * h + fy) * 100 \ (spp * h))
+                Next
+            Next
+            ' 8 ビットは 16 ビット尺度へ、0..1 の浮動小数点は 0..65535 へ、32 ビット全域の整数は 16 ビットへ
+            Dim scale As Double = 1
+            If bitpix = 8 Then
+                scale = 257
+            ElseIf bitpix < 0 AndAlso maxv <= 1.0 AndAlso maxv > 0 Then
+                scale = 65535
+            ElseIf bitpix = 32 AndAlso maxv > 65535.0 * 4 Then
+                scale = 1 / 65536.0
+            End If
+            If scale <> 1 Then
+                For i As Integer = 0 To ImgBuf.Length - 1
+                    ImgBuf(i) = CSng(ImgBuf(i) * scale)
+                Next
+            End If
+            BayerCheck()
+            RaiseEvent LoadProgress(Me, 100)
+        End Using
+    End Sub
+
+    Private Shared ReadOnly StructuralKeys As String() = {"SIMPLE", "BITPIX", "NAXIS", "NAXIS1", "NAXIS2", "NAXIS3", "EXTEND", "BZERO", "BSCALE", "END"}
+
+    Private Shared Function FormatCard(ByVal key As String, ByVal value As String, ByVal comment As String, ByVal kind As String) As String
+        Dim s As String
+        If kind = "C" Then
+            s = key.PadRight(8) & comment
+        Else
+            Dim isString As Boolean = (kind = "S")
+            If kind <> "S" AndAlso kind <> "N" Then
+                Dim d As Double
+                isString = Not (value = "T" OrElse value = "F" OrElse Double.TryParse(value, Globalization.NumberStyles.Float, Globalization.CultureInfo.InvariantCulture, d))
+            End If
+            Dim v As String
+            If isString Then
+                v = ("'" & value.Replace("'", "''").PadRight(8) & "'").PadRight(20)
+            Else
+                v = value.PadLeft(20)
+            End If
+            s = key.PadRight(8) & "= " & v
+            If comment <> "" Then s &= " / " & comment
+        End If
+        If s.Length > 80 Then s = s.Substring(0, 80)
+        Return s.PadRight(80)
+    End Function
+
+    Private Sub WriteFits(ByVal fileName As String)
+        Dim isFloat As Boolean = (mBitsPerSample = 32)
+        Dim cards As New List(Of String)
+        cards.Add(FormatCard("SIMPLE", "T", "", "N"))
+        cards.Add(FormatCard("BITPIX", If(isFloat, "-32", "16"), "", "N"))
+        cards.Add(FormatCard("NAXIS", If(mSamplesPerPixel = 3, "3", "2"), "", "N"))
+        cards.Add(FormatCard("NAXIS1", mWidth.ToString, "", "N"))
+        cards.Add(FormatCard("NAXIS2", mHeight.ToString, "", "N"))
+        If mSamplesPerPixel = 3 Then cards.Add(FormatCard("NAXIS3", "3", "", "N"))
+        If Not isFloat Then
+            cards.Add(FormatCard("BZERO", "32768", "", "N"))
+            cards.Add(FormatCard("BSCALE", "1", "", "N"))
+        End If
+        For Each c As String() In mHeader
+            If Array.IndexOf(StructuralKeys, c(0)) >= 0 Then Continue For
+            cards.Add(FormatCard(c(0), c(1), c(2), c(3)))
+        Next
+        cards.Add("END".PadRight(80))
+        Dim bottomUp As Boolean = HeaderValue("ROWORDER").ToUpperInvariant = "BOTTOM-UP"
+        Using fs As New FileStream(fileName, FileMode.Create, FileAccess.Write)
+            Dim hdr As Byte() = Encoding.ASCII.GetBytes(String.Join("", cards))
+            fs.Write(hdr, 0, hdr.Length)
+            Dim pad As Integer = (2880 - hdr.Length Mod 2880) Mod 2880
+            Dim spaces(pad - 1) As Byte
+            For i As Integer = 0 To pad - 1
+                spaces(i) = 32
+            Next
+            fs.Write(spaces, 0, pad)
+            Dim bytesPer As Integer = If(isFloat, 4, 2)
+            Dim row(mWidth * bytesPer - 1) As Byte
+            Dim total As Long = 0
+            For pl As Integer = 0 To mSamplesPerPixel - 1
+                For fy As Integer = 0 To mHeight - 1
+                    Dim y As Integer = If(bottomUp, mHeight - 1 - fy, fy)
+                    For x As Integer = 0 To mWidth - 1
+                        Dim v As Single = ImgBuf((y * mWidth + x) * mSamplesPerPixel + pl)
+                        If isFloat Then
+                            Dim bb As Byte() = BitConverter.GetBytes(v)
+                            row(x * 4) = bb(3) : row(x * 4 + 1) = bb(2) : row(x * 4 + 2) = bb(1) : row(x * 4 + 3) = bb(0)
+                        Else
+                            Dim s As Integer = CInt(Math.Max(0, Math.Min(65535, Math.Round(v)))) - 32768
+                            row(x * 2) = CByte((s >> 8) And 255)
+                            row(x * 2 + 1) = CByte(s And 255)
+                        End If
+                    Next
+                    fs.Write(row, 0, row.Length)
+                    total += row.Length
+                Next
+            Next
+            Dim dpad As Integer = CInt((2880 - total Mod 2880) Mod 2880)
+            If dpad > 0 Then fs.Write(New Byte(dpad - 1) {}, 0, dpad)
+        End Using
+    End Sub
+
+    ''' <summary>拡張子で形式を選んで保存する。失敗したら True を返し ErrorDescription に理由を入れる。</summary>
+    Public Function Save(Optional ByVal fileName As String = "") As Boolean
+        If fileName = "" Then fileName = mFileName
+        mErrorDescription = ""
+        RaiseEvent BeginSaveImage(Me, EventArgs.Empty)
+        Try
+            If IsEmpty OrElse mNoImageData OrElse ImgBuf Is Nothing Then Throw New InvalidOperationException("保存する画像がありません")
+            If String.IsNullOrEmpty(fileName) Then Throw New ArgumentException("ファイル名がありません")
+            Dim ext As String = Path.GetExtension(fileName).ToLowerInvariant
+            Select Case ext
+                Case ".fit", ".fits", ".fts"
+                    WriteFits(fileName)
+                Case ".jpg", ".jpeg", ".png", ".bmp"
+                    Dim b As Bitmap = GetBitmap(False, False)
+                    If b Is Nothing Then Throw New InvalidOperationException("表示画像を作れません")
+                    Using c As New Bitmap(b)
+                        Dim f As ImageFormat = If(ext = ".png", ImageFormat.Png, If(ext = ".bmp", ImageFormat.Bmp, ImageFormat.Jpeg))
+                        c.Save(fileName, f)
+                    End Using
+                Case Else
+                    WriteTiff(fileName)
+            End Select
+            mFileName = fileName
+            mIsSaved = True
+            Return False
+        Catch ex As Exception
+            mErrorDescription = ex.Message
+            Return True
+        Finally
+            RaiseEvent EndSaveImage(Me, EventArgs.Empty)
+        End Try
+    End Function
+
+    ''' <summary>画素を読み込み直す（"" は FileName）。ヘッダだけ読んだ画像もこれで画素が入る。</summary>
+    Public Sub Reload(Optional ByVal fileName As String = "", Optional ByVal raw As Boolean = True)
+        If fileName <> "" Then mFileName = fileName
+        Dim bayer As eBayerPattern = mBayerPattern
+        LoadFile(mFileName, raw, False)
+        If HeaderValue("BAYERPAT") = "" Then mBayerPattern = bayer
+    End Sub
+
+    ''' <summary>FITS のヘッダだけを読み、形状とヘッダを設定する。</summary>
     Public Function ReadFitsHeaderOnly(ByVal fileName As String) As Boolean
         mFileName = fileName
-        LoadFile(fileName, True, True)
-        Return Not IsEmpty
+        Return LoadFile(fileName, True, True)
     End Function
 
     ''' <summary>FITS キーワードの値（引用符なし）。無ければ ""</summary>
@@ -1317,8 +2116,9 @@ Public Class cTiff
     Private Function FindCard(ByVal keyword As String) As String()
         If keyword Is Nothing Then Return Nothing
         Dim k As String = keyword.Trim.ToUpperInvariant
+        If k = "" Then Return Nothing
         For Each card As String() In mHeader
-            If card(0) = k Then Return card
+            If card(0) = k AndAlso card(3) <> "C" Then Return card
         Next
         Return Nothing
     End Function
@@ -1326,13 +2126,14 @@ Public Class cTiff
     Private Function HeaderValue(ByVal keyword As String) As String
         Dim card As String() = FindCard(keyword)
         If card Is Nothing Then Return ""
-        Return card(1)
+        Return card(1).Trim
     End Function
 
     Private Sub SetHeaderValue(ByVal keyword As String, ByVal value As String)
+        If value Is Nothing Then value = ""
         Dim card As String() = FindCard(keyword)
         If card Is Nothing Then
-            mHeader.Add(New String() {keyword.Trim.ToUpperInvariant, value, ""})
+            mHeader.Add(New String() {keyword.Trim.ToUpperInvariant, value, "", ""})
         Else
             card(1) = value
         End If
@@ -1349,7 +2150,9 @@ Public Class cTiff
             Return HeaderValue("IMAGETYP")
         End Get
         Set(value As String)
+            Dim card As String() = FindCard("IMAGETYP")
             SetHeaderValue("IMAGETYP", value)
+            If card Is Nothing Then FindCard("IMAGETYP")(3) = "S"
         End Set
     End Property
 
@@ -1360,7 +2163,11 @@ Public Class cTiff
             Return s
         End Get
         Set(value As String)
-            SetHeaderValue("EXPTIME", value)
+            If FindCard("EXPTIME") Is Nothing AndAlso FindCard("EXPOSURE") IsNot Nothing Then
+                SetHeaderValue("EXPOSURE", value)
+            Else
+                SetHeaderValue("EXPTIME", value)
+            End If
         End Set
     End Property
 
@@ -1399,6 +2206,7 @@ Public Class cTiff
         End Set
     End Property
 
+    ''' <summary>ヘッダの BAYERPAT があれば BayerPattern に取り込む</summary>
     Public Sub BayerCheck()
         Dim s As String = HeaderValue("BAYERPAT").ToUpperInvariant
         Select Case s
@@ -1409,10 +2217,46 @@ Public Class cTiff
         End Select
     End Sub
 
+    ''' <summary>
+    ''' チャンネル（フィルター）の種類。FLAT_CH、無ければ FILTER から。oneLetter=True で R/G/B/S/H/O/L の 1 文字
+    ''' （FLAT_CH の 1 文字はそのまま、"A" も Hα として通す）。不明なら ""、カラー画像は "RGB"。
+    ''' </summary>
     Public Function RGBType(Optional ByVal oneLetter As Boolean = False) As String
-        Return ""
+        Dim s As String = HeaderValue("FLAT_CH")
+        If s = "" Then s = HeaderValue("FILTER")
+        Dim u As String = s.ToUpperInvariant.Replace("-", "").Replace(" ", "").Replace("_", "")
+        Dim letter As String = ""
+        If u.Length = 1 AndAlso "RGBSHAOL".Contains(u) Then
+            letter = u
+        ElseIf u.Contains("SII") OrElse u.Contains("S2") Then
+            letter = "S"
+        ElseIf u.Contains("OIII") OrElse u.Contains("O3") Then
+            letter = "O"
+        ElseIf u.Contains("HA") OrElse u.Contains("HALPHA") OrElse u.Contains("H-ALPHA") Then
+            letter = "H"
+        ElseIf u = "RED" OrElse u = "R" Then
+            letter = "R"
+        ElseIf u = "GREEN" OrElse u = "G" Then
+            letter = "G"
+        ElseIf u = "BLUE" OrElse u = "B" Then
+            letter = "B"
+        ElseIf u = "LUM" OrElse u = "LUMINANCE" OrElse u = "L" OrElse u = "CLEAR" Then
+            letter = "L"
+        End If
+        If oneLetter Then Return letter
+        Select Case letter
+            Case "R" : Return "Red"
+            Case "G" : Return "Green"
+            Case "B" : Return "Blue"
+            Case "S" : Return "SII"
+            Case "H", "A" : Return "Ha"
+            Case "O" : Return "OIII"
+            Case "L" : Return "Luminance"
+        End Select
+        Return If(mSamplesPerPixel = 3, "RGB", "")
     End Function
 
+    ''' <summary>FileName の拡張子を .tif にする（FITS の元ファイルを上書きしないため）</summary>
     Public Sub SetFileNameTiff()
         If mFileName = "" Then Return
         mFileName = Path.ChangeExtension(mFileName, ".tif")
