@@ -183,7 +183,7 @@ Partial Public Class MainForm
                 WaitStarNetPP = False
                 With PanelPictures(StarNetPPLoadPicturePanelIndex)
                     .FileName = WatchStarNetPPFileName
-                    LoadImage(.FileName, StarNetPPLoadPicturePanelIndex, False)
+                    LoadImage(WatchStarNetPPFileName, StarNetPPLoadPicturePanelIndex, False)
                 End With
             End If
         End If
@@ -281,13 +281,14 @@ Partial Public Class MainForm
     Private Sub mnuRotate90_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRotate90.Click, tsmRotate90.Click
         If CurPanelPicture.IsEmpty Then Exit Sub
 
-        ' Every non-empty panel whose size equals the current panel's at the time of its check is
+        ' Every non-empty panel whose size equals the current panel's before the rotation is
         ' transformed, and other panels are left as they are.
+        Dim sz As Size = CurPanelPicture.Tiff.Size
         For i As Integer = 0 To 2
             With PanelPictures(i)
                 If .IsnotEmpty Then
-                    If .Tiff.Width = CurPanelPicture.Tiff.Width And _
-                       .Tiff.Height = CurPanelPicture.Tiff.Height Then
+                    If .Tiff.Width = sz.Width And _
+                       .Tiff.Height = sz.Height Then
 
                         .Tiff.Rotate90()
 
@@ -300,12 +301,13 @@ Partial Public Class MainForm
 
     Private Sub mnuRotate270_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRotate270.Click, tsmRotate270.Click
         If CurPanelPicture.IsEmpty Then Exit Sub
+        Dim sz As Size = CurPanelPicture.Tiff.Size
 
         For i As Integer = 0 To 2
             With PanelPictures(i)
                 If .IsnotEmpty Then
-                    If .Tiff.Width = CurPanelPicture.Tiff.Width And _
-                       .Tiff.Height = CurPanelPicture.Tiff.Height Then
+                    If .Tiff.Width = sz.Width And _
+                       .Tiff.Height = sz.Height Then
 
                         .Tiff.Rotate270()
 

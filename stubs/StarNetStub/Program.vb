@@ -1,6 +1,6 @@
 ' Stand-in for StarNet++, the star-removal program that FlatAide starts (MainForm, StarNet++で星像消去):
 ' "rgb_starnet++.exe input.tif output.tif [stride]". It reads the 8- or 16-bit TIFF it is given and
-' writes the starless image to the output path: a 7x7 median per channel, which removes the small
+' writes the starless image to the output path: a 9x9 median per channel, which removes the small
 ' bright points that stars are.
 Imports BitMiracle.LibTiff.Classic
 
@@ -31,8 +31,8 @@ Module Program
                     For x As Integer = 0 To w - 1
                         For c As Integer = 0 To spp - 1
                             win.Clear()
-                            For y2 As Integer = Math.Max(0, y - 3) To Math.Min(h - 1, y + 3)
-                                For x2 As Integer = Math.Max(0, x - 3) To Math.Min(w - 1, x + 3)
+                            For y2 As Integer = Math.Max(0, y - 4) To Math.Min(h - 1, y + 4)
+                                For x2 As Integer = Math.Max(0, x - 4) To Math.Min(w - 1, x + 4)
                                     Dim i As Integer = (x2 * spp + c) * bpsBytes
                                     win.Add(If(bpsBytes = 2, BitConverter.ToUInt16(rows(y2), i), CInt(rows(y2)(i))))
                                 Next
