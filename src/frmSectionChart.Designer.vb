@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
-Partial Class frmDanmen
+Partial Class frmSectionChart
     Inherits System.Windows.Forms.Form
 
     'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
@@ -31,6 +31,8 @@ Partial Class frmDanmen
         Me.btnSokutei = New System.Windows.Forms.Button()
         Me.txtResult = New System.Windows.Forms.TextBox()
         Me.cgkApplyBaseLevel = New System.Windows.Forms.CheckBox()
+        Me.picChart = New System.Windows.Forms.PictureBox()
+        CType(Me.picChart, System.ComponentModel.ISupportInitialize).BeginInit()
         Me.SuspendLayout()
         '
         'Label1
@@ -94,13 +96,12 @@ Partial Class frmDanmen
         'txtResult
         '
         Me.txtResult.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Left) _
-            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+            Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.txtResult.Location = New System.Drawing.Point(156, 28)
         Me.txtResult.Multiline = True
         Me.txtResult.Name = "txtResult"
         Me.txtResult.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
-        Me.txtResult.Size = New System.Drawing.Size(537, 450)
+        Me.txtResult.Size = New System.Drawing.Size(110, 450)
         Me.txtResult.TabIndex = 7
         '
         'cgkApplyBaseLevel
@@ -115,11 +116,24 @@ Partial Class frmDanmen
         Me.cgkApplyBaseLevel.Text = "ベースレベル調整"
         Me.cgkApplyBaseLevel.UseVisualStyleBackColor = True
         '
-        'frmDanmen
+        'picChart
+        '
+        Me.picChart.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
+            Or System.Windows.Forms.AnchorStyles.Left) _
+            Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
+        Me.picChart.BackColor = System.Drawing.Color.Black
+        Me.picChart.Location = New System.Drawing.Point(272, 28)
+        Me.picChart.Name = "picChart"
+        Me.picChart.Size = New System.Drawing.Size(421, 450)
+        Me.picChart.TabIndex = 9
+        Me.picChart.TabStop = False
+        '
+        'frmSectionChart
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(7.0!, 18.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(705, 490)
+        Me.Controls.Add(Me.picChart)
         Me.Controls.Add(Me.cgkApplyBaseLevel)
         Me.Controls.Add(Me.txtResult)
         Me.Controls.Add(Me.btnSokutei)
@@ -131,8 +145,9 @@ Partial Class frmDanmen
         Me.Controls.Add(Me.Label1)
         Me.Font = New System.Drawing.Font("メイリオ", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
-        Me.Name = "frmDanmen"
-        Me.Text = "frmDanmen"
+        Me.Name = "frmSectionChart"
+        Me.Text = "断面"
+        CType(Me.picChart, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
@@ -147,4 +162,5 @@ Partial Class frmDanmen
     Friend WithEvents btnSokutei As Button
     Friend WithEvents txtResult As TextBox
     Friend WithEvents cgkApplyBaseLevel As CheckBox
+    Friend WithEvents picChart As PictureBox
 End Class
