@@ -105,6 +105,28 @@ Public Class ToneDialogsTests
     End Sub
 
     <Fact>
+    Public Sub StarSoft_SliderValuesRunByTheJob_SpreadAHaloAroundTheStar()
+        Dim work = MakeMono(41, 41, Function(x, y) 1000)
+        For dy = -1 To 1
+            For dx = -1 To 1
+                work.ImgBuf((20 + dy) * 41 + 20 + dx) = 50000
+                work.SetMask(20 + dx, 20 + dy, eMask.Threshold)
+            Next
+        Next
+        Dim sat As Single = work.MaxMaskedPixelValue
+        Dim rad = CSng(Math.Sqrt(9 / Math.PI))
+        Dim result As cTiff = Nothing
+        Using frm As New frmStarSoft
+            frm.Init(work, sat, rad)
+            frm.sliStarSoftSize.Value = 200
+            ' MainForm.6.vb CmdStarSoft: the work image in, the result out.
+            Call New cEdge().StarSoft(work, result, frm.sliStarSoftSize.Value, frm.sliStarBrightLevel.Value, frm.sliBrightStarBrightness.Value, frm.sliSaturation.Value, rad, sat, 1)
+        End Using
+        Assert.True(result.ImgBuf(20 * 41 + 23) > 1000)
+        Assert.Equal(1000.0F, result.ImgBuf(0))
+    End Sub
+
+    <Fact>
     Public Sub AddCaption_ChangesPixelsOnlyInsideItsBox()
         Dim src As New cTiff(200, 100, 16, 3)
         For i = 0 To src.ImgBuf.Length - 1
