@@ -37,8 +37,9 @@ Public Class LicenseAndToolsTests
             Next
         Next
         tiff.ImgBuf(3 * 7 + 3) = 30000
-        Dim expected = tiff.ImgBuf.Clone
-        ' The neighbours of (3,3) sorted are 1000,1000,1000,1010,1010,1010,1020,1020: the middle pair averages 1010.
+        Dim expected = DirectCast(tiff.ImgBuf.Clone, Single())
+        ' The neighbours of (3,3) sorted are 1000,1000,1010,1010,1010,1020,1020,1020;
+        ' the middle pair averages 1010.
         expected(3 * 7 + 3) = 1010
         Assert.False(tiff.Save(Path.Combine(inFolder, "light.fit")))
 
