@@ -101,4 +101,16 @@ Public Class LicenseAndToolsTests
         End Using
         Assert.Equal({"M42_002.txt", "a1.txt", "a2.txt"}, Directory.GetFiles(folder).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f, StringComparer.Ordinal).ToArray)
     End Sub
+
+    ' The scales the hidden HSV items use: H in degrees, S a fraction, V the largest channel.
+    <Fact>
+    Public Sub HsvConversionKeepsTheCallersScales()
+        Dim h, s, v, r, g, b As Double
+        clsHSV.ToHSV(65280, 32640, 0, h, s, v)
+        Assert.Equal(30.0, h, 6)
+        Assert.Equal(1.0, s, 6)
+        Assert.Equal(65280.0, v, 6)
+        clsHSV.ToRGB(h, s, v, r, g, b)
+        Assert.Equal({65280.0, 32640.0, 0.0}, {r, g, b})
+    End Sub
 End Class
