@@ -41,6 +41,8 @@ Partial Class frmAuthorize
         '
         Me.txtSereal.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtSereal.Location = New System.Drawing.Point(15, 38)
+        Me.txtSereal.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.txtSereal.ForeColor = System.Drawing.Color.White
         Me.txtSereal.Name = "txtSereal"
         Me.txtSereal.Size = New System.Drawing.Size(330, 24)
         Me.txtSereal.TabIndex = 1

@@ -61,6 +61,8 @@ Partial Class frmRemoveHotAndCoolPixel
         Me.txtFolder.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtFolder.Location = New System.Drawing.Point(110, 12)
         Me.txtFolder.Size = New System.Drawing.Size(360, 24)
+        Me.txtFolder.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.txtFolder.ForeColor = System.Drawing.Color.White
         Me.txtFolder.Name = "txtFolder"
         Me.txtFolder.TabIndex = 1
         '
@@ -89,6 +91,8 @@ Partial Class frmRemoveHotAndCoolPixel
         Me.txtOutputFolder.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtOutputFolder.Location = New System.Drawing.Point(110, 44)
         Me.txtOutputFolder.Size = New System.Drawing.Size(360, 24)
+        Me.txtOutputFolder.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.txtOutputFolder.ForeColor = System.Drawing.Color.White
         Me.txtOutputFolder.Name = "txtOutputFolder"
         Me.txtOutputFolder.TabIndex = 4
         '
@@ -125,9 +129,10 @@ Partial Class frmRemoveHotAndCoolPixel
         Me.nudHotThreshold.Location = New System.Drawing.Point(220, 78)
         Me.nudHotThreshold.Maximum = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.nudHotThreshold.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
-        Me.nudHotThreshold.Size = New System.Drawing.Size(80, 24)
-        Me.nudHotThreshold.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.nudHotThreshold.Size = New System.Drawing.Size(90, 24)
         Me.nudHotThreshold.Value = New Decimal(New Integer() {2000, 0, 0, 0})
+        Me.nudHotThreshold.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudHotThreshold.ForeColor = System.Drawing.Color.White
         Me.nudHotThreshold.Name = "nudHotThreshold"
         Me.nudHotThreshold.TabIndex = 8
         '
@@ -153,9 +158,10 @@ Partial Class frmRemoveHotAndCoolPixel
         Me.nudCoolThreshold.Location = New System.Drawing.Point(220, 110)
         Me.nudCoolThreshold.Maximum = New Decimal(New Integer() {65535, 0, 0, 0})
         Me.nudCoolThreshold.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
-        Me.nudCoolThreshold.Size = New System.Drawing.Size(80, 24)
-        Me.nudCoolThreshold.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
+        Me.nudCoolThreshold.Size = New System.Drawing.Size(90, 24)
         Me.nudCoolThreshold.Value = New Decimal(New Integer() {2000, 0, 0, 0})
+        Me.nudCoolThreshold.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudCoolThreshold.ForeColor = System.Drawing.Color.White
         Me.nudCoolThreshold.Name = "nudCoolThreshold"
         Me.nudCoolThreshold.TabIndex = 11
         '
@@ -173,8 +179,9 @@ Partial Class frmRemoveHotAndCoolPixel
         Me.nudIteration.Maximum = New Decimal(New Integer() {5, 0, 0, 0})
         Me.nudIteration.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nudIteration.Size = New System.Drawing.Size(60, 24)
-        Me.nudIteration.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nudIteration.Value = New Decimal(New Integer() {3, 0, 0, 0})
+        Me.nudIteration.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudIteration.ForeColor = System.Drawing.Color.White
         Me.nudIteration.Name = "nudIteration"
         Me.nudIteration.TabIndex = 13
         '

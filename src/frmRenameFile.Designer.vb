@@ -57,6 +57,8 @@ Partial Class frmRenameFile
         Me.txtFolder.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.txtFolder.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtFolder.Location = New System.Drawing.Point(90, 12)
+        Me.txtFolder.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.txtFolder.ForeColor = System.Drawing.Color.White
         Me.txtFolder.Name = "txtFolder"
         Me.txtFolder.Size = New System.Drawing.Size(380, 24)
         Me.txtFolder.TabIndex = 1
@@ -85,6 +87,8 @@ Partial Class frmRenameFile
         '
         Me.txtPattern.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtPattern.Location = New System.Drawing.Point(90, 44)
+        Me.txtPattern.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.txtPattern.ForeColor = System.Drawing.Color.White
         Me.txtPattern.Name = "txtPattern"
         Me.txtPattern.Size = New System.Drawing.Size(100, 24)
         Me.txtPattern.TabIndex = 4
@@ -103,6 +107,8 @@ Partial Class frmRenameFile
         '
         Me.txtBaseName.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.txtBaseName.Location = New System.Drawing.Point(266, 44)
+        Me.txtBaseName.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.txtBaseName.ForeColor = System.Drawing.Color.White
         Me.txtBaseName.Name = "txtBaseName"
         Me.txtBaseName.Size = New System.Drawing.Size(140, 24)
         Me.txtBaseName.TabIndex = 6
@@ -121,6 +127,8 @@ Partial Class frmRenameFile
         '
         Me.nudStart.Location = New System.Drawing.Point(90, 76)
         Me.nudStart.Maximum = New Decimal(New Integer() {99999999, 0, 0, 0})
+        Me.nudStart.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudStart.ForeColor = System.Drawing.Color.White
         Me.nudStart.Name = "nudStart"
         Me.nudStart.Size = New System.Drawing.Size(100, 24)
         Me.nudStart.TabIndex = 8
@@ -140,6 +148,8 @@ Partial Class frmRenameFile
         Me.nudDigits.Location = New System.Drawing.Point(266, 76)
         Me.nudDigits.Maximum = New Decimal(New Integer() {8, 0, 0, 0})
         Me.nudDigits.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
+        Me.nudDigits.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudDigits.ForeColor = System.Drawing.Color.White
         Me.nudDigits.Name = "nudDigits"
         Me.nudDigits.Size = New System.Drawing.Size(60, 24)
         Me.nudDigits.TabIndex = 10

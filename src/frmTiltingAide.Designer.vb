@@ -79,8 +79,9 @@ Partial Class frmTiltingAide
         Me.nudPixelCount.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
         Me.nudPixelCount.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nudPixelCount.Size = New System.Drawing.Size(100, 24)
-        Me.nudPixelCount.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nudPixelCount.Value = New Decimal(New Integer() {1600, 0, 0, 0})
+        Me.nudPixelCount.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudPixelCount.ForeColor = System.Drawing.Color.White
         Me.nudPixelCount.Name = "nudPixelCount"
         Me.nudPixelCount.TabIndex = 3
         '
@@ -106,8 +107,9 @@ Partial Class frmTiltingAide
         Me.nudMountRadius.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
         Me.nudMountRadius.Minimum = New Decimal(New Integer() {1, 0, 0, 0})
         Me.nudMountRadius.Size = New System.Drawing.Size(100, 24)
-        Me.nudMountRadius.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nudMountRadius.Value = New Decimal(New Integer() {50, 0, 0, 0})
+        Me.nudMountRadius.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudMountRadius.ForeColor = System.Drawing.Color.White
         Me.nudMountRadius.Name = "nudMountRadius"
         Me.nudMountRadius.TabIndex = 6
         '
@@ -133,8 +135,9 @@ Partial Class frmTiltingAide
         Me.nudLeftTop.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
         Me.nudLeftTop.Minimum = New Decimal(New Integer() {100000, 0, 0, -2147483648})
         Me.nudLeftTop.Size = New System.Drawing.Size(90, 24)
-        Me.nudLeftTop.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nudLeftTop.Value = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.nudLeftTop.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudLeftTop.ForeColor = System.Drawing.Color.White
         Me.nudLeftTop.Name = "nudLeftTop"
         Me.nudLeftTop.TabIndex = 9
         '
@@ -152,8 +155,9 @@ Partial Class frmTiltingAide
         Me.nudRightTop.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
         Me.nudRightTop.Minimum = New Decimal(New Integer() {100000, 0, 0, -2147483648})
         Me.nudRightTop.Size = New System.Drawing.Size(90, 24)
-        Me.nudRightTop.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nudRightTop.Value = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.nudRightTop.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudRightTop.ForeColor = System.Drawing.Color.White
         Me.nudRightTop.Name = "nudRightTop"
         Me.nudRightTop.TabIndex = 11
         '
@@ -171,8 +175,9 @@ Partial Class frmTiltingAide
         Me.nudLeftBottom.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
         Me.nudLeftBottom.Minimum = New Decimal(New Integer() {100000, 0, 0, -2147483648})
         Me.nudLeftBottom.Size = New System.Drawing.Size(90, 24)
-        Me.nudLeftBottom.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nudLeftBottom.Value = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.nudLeftBottom.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudLeftBottom.ForeColor = System.Drawing.Color.White
         Me.nudLeftBottom.Name = "nudLeftBottom"
         Me.nudLeftBottom.TabIndex = 13
         '
@@ -190,8 +195,9 @@ Partial Class frmTiltingAide
         Me.nudRightBottom.Maximum = New Decimal(New Integer() {100000, 0, 0, 0})
         Me.nudRightBottom.Minimum = New Decimal(New Integer() {100000, 0, 0, -2147483648})
         Me.nudRightBottom.Size = New System.Drawing.Size(90, 24)
-        Me.nudRightBottom.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         Me.nudRightBottom.Value = New Decimal(New Integer() {0, 0, 0, 0})
+        Me.nudRightBottom.BackColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer))
+        Me.nudRightBottom.ForeColor = System.Drawing.Color.White
         Me.nudRightBottom.Name = "nudRightBottom"
         Me.nudRightBottom.TabIndex = 15
         '
