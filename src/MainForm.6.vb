@@ -457,7 +457,7 @@ Partial Public Class MainForm
     ''' </summary>
     Public Function DualFileLoadImage(ByVal Filename1 As String, ByVal filename2 As String) As Integer
 
-        Dim Frm As New frmNarrowbandComposeSetting
+        Dim Frm As New frm2FileModeSelect
         Frm.Init(Filename1, filename2)
 
         If Frm.Tiff1 Is Nothing Then

@@ -747,7 +747,7 @@ Partial Public Class MainForm
         ' mapping.
         If CurPanelPicture.Tiff.SamplesPerPixel <> 3 Then Exit Sub
         Cursor = Cursors.WaitCursor
-        Dim d As frmHOOtoSHO = New frmHOOtoSHO
+        Dim d As frmTestAOOMapping = New frmTestAOOMapping
         d.Init(CurPanelPicture.Tiff)
         If d.ShowDialog() = Windows.Forms.DialogResult.OK Then
             Cursor = Cursors.WaitCursor

@@ -25,17 +25,40 @@ Public Class cColorMapping
 
 
   Sub New()
-    ' When ColorMap.tif is missing, mapTiff and resultTiff stay Nothing. Lookups then return
-    ' black, and the Add methods need the table to have loaded.
-    Dim mapFile As String = Path.GetDirectoryName(Application.ExecutablePath) + "\ColorMap.tif"
+    ' When ColorMap.tif is missing, mapTiff stays Nothing: the fixed map types then return black,
+    ' and only the Custom table (starting as the identity) can be used.
+    Dim mapFile As String = Path.Combine(Path.GetDirectoryName(Application.ExecutablePath), "ColorMap.tif")
     If File.Exists(mapFile) Then
       mapTiff = New cTiff(mapFile, False, False)
-      InitCustom()
+      If mapTiff.IsEmpty Then mapTiff = Nothing
     End If
+    InitCustom()
   End Sub
+
+  ''' <summary>True when ColorMap.tif was loaded, so the fixed map types can be used.</summary>
+  ReadOnly Property HasMapTable As Boolean
+    Get
+      Return mapTiff IsNot Nothing
+    End Get
+  End Property
 
 
   Sub InitCustom()
+    If mapTiff Is Nothing Then
+      ' Identity lattice: point (x,y,z) holds the colour (x, y, z) * 2048.
+      resultTiff = New cTiff(RES * RES, RES, 16, 3)
+      For y As Integer = 0 To RES - 1
+        For x As Integer = 0 To RES - 1
+          For z As Integer = 0 To RES - 1
+            Dim i As Integer = (y * RES * RES + x * RES + z) * 3
+            resultTiff.ImgBuf(i) = x * 2048
+            resultTiff.ImgBuf(i + 1) = y * 2048
+            resultTiff.ImgBuf(i + 2) = z * 2048
+          Next
+        Next
+      Next
+      Return
+    End If
     With mapTiff
       ' The editable Custom table starts as a copy of rows 0 to RES-1, the rows GetMappedColor
       ' reads for eMapType.Normal.

@@ -583,6 +583,7 @@ Partial Class frm2FileModeSelect
         '
         Me.cboFIlter1.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboFIlter1.FormattingEnabled = True
+        Me.cboFIlter1.Items.AddRange(New Object() {"", "Ha", "OIII", "SII"})
         Me.cboFIlter1.Location = New System.Drawing.Point(448, 66)
         Me.cboFIlter1.Name = "cboFIlter1"
         Me.cboFIlter1.Size = New System.Drawing.Size(153, 26)
@@ -592,6 +593,7 @@ Partial Class frm2FileModeSelect
         '
         Me.cboFIlter2.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.cboFIlter2.FormattingEnabled = True
+        Me.cboFIlter2.Items.AddRange(New Object() {"", "Ha", "OIII", "SII"})
         Me.cboFIlter2.Location = New System.Drawing.Point(448, 211)
         Me.cboFIlter2.Name = "cboFIlter2"
         Me.cboFIlter2.Size = New System.Drawing.Size(153, 26)

@@ -11,12 +11,15 @@ Public Class frm2FileModeSelect
     Public Function Init(ByVal fn1 As String, ByVal fn2 As String) As Integer
         If IO.File.Exists(fn1) Then
             Tiff1 = New cTiff(fn1, True, True)
+            ' An unreadable file is handed back as Nothing, which the caller tests.
+            If Tiff1.IsEmpty Then Tiff1 = Nothing : Init = -1 : Exit Function
         Else
             Init = -1
             Exit Function
         End If
         If IO.File.Exists(fn2) Then
             Tiff2 = New cTiff(fn2, True, True)
+            If Tiff2.IsEmpty Then Tiff2 = Nothing : Init = -1 : Exit Function
         Else
             Init = -1
             Exit Function
@@ -216,6 +219,65 @@ Public Class frm2FileModeSelect
         End If
         Return r
     End Function
+
+    ''' <summary>The blend factor of (file 0..1, source channel 0..2, output channel 0..2).</summary>
+    Public ReadOnly Property Blend(file As Integer, srcCh As Integer, dstCh As Integer) As Double
+        Get
+            Return GetBlendParameter()(file, srcCh, dstCh)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The name of the composite: both base names in the first file's folder, followed by the
+    ''' tone (one filter letter per output channel, from the file that gives it most) when both
+    ''' filters are chosen.
+    ''' </summary>
+    Public ReadOnly Property FinalFileName As String
+        Get
+            Dim name As String = Path.GetFileNameWithoutExtension(Tiff1.FileName) & "_" & Path.GetFileNameWithoutExtension(Tiff2.FileName)
+            Dim filters() As String = {cboFIlter1.Text, cboFIlter2.Text}
+            If filters(0) <> "" And filters(1) <> "" Then
+                Dim b(,,) As Double = GetBlendParameter()
+                Dim tone As String = ""
+                For dst As Integer = 0 To 2
+                    Dim sum(1) As Double
+                    For f As Integer = 0 To 1
+                        For src As Integer = 0 To 2
+                            sum(f) += b(f, src, dst)
+                        Next
+                    Next
+                    If sum(0) = 0 And sum(1) = 0 Then
+                        tone &= "x"
+                    Else
+                        tone &= filters(IIf(sum(1) > sum(0), 1, 0)).Substring(0, 1)
+                    End If
+                Next
+                name &= "_" & tone
+            End If
+            Return Path.Combine(Path.GetDirectoryName(Tiff1.FileName), name & ".tif")
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Choosing the filter of a mono file sets its row: Hα and SII go to R, OIII to G and B.
+    ''' </summary>
+    Private Sub cboFIlter_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cboFIlter1.SelectedIndexChanged, cboFIlter2.SelectedIndexChanged
+        Dim t As cTiff = IIf(sender Is cboFIlter1, Tiff1, Tiff2)
+        If t Is Nothing OrElse t.SamplesPerPixel <> 1 Then Exit Sub
+        Dim row() As NumericUpDown = IIf(sender Is cboFIlter1, New NumericUpDown() {nudRR1, nudRG1, nudRB1}, New NumericUpDown() {nudRR2, nudRG2, nudRB2})
+        Dim v() As Integer
+        Select Case CType(sender, ComboBox).Text
+            Case "Ha", "SII"
+                v = {100, 0, 0}
+            Case "OIII"
+                v = {0, 100, 100}
+            Case Else
+                Exit Sub
+        End Select
+        For i As Integer = 0 To 2
+            row(i).Value = v(i)
+        Next
+    End Sub
 
     Private Sub frm2FileModeSelect_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 

@@ -388,6 +388,37 @@ Public Class frmTestAOOMapping
 
     End Sub
 
+    ''' <summary>
+    ''' Opens the form as the AOO->pseudo-Hubble dialog for an image in memory: the preview comes
+    ''' from a reduced copy of tiff, and OK/Cancel are shown.
+    ''' </summary>
+    Public Sub Init(tiff As cTiff)
+        SourceTiff = tiff
+        Dim n As Integer = Math.Max(1, CInt(Math.Ceiling(Math.Max(tiff.Width, tiff.Height) / PictureBox1.Width)))
+        If n > 1 Then
+            ThumbneilHOOTiff = tiff.BinningClone(n, True, False)
+        Else
+            ThumbneilHOOTiff = tiff.Clone(False)
+        End If
+        PictureBox1.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Zoom
+        PictureBox1.Image = ThumbneilHOOTiff.GetBitmap
+        Me.Text = "AOO->疑似ハッブルカラー変換"
+        btnOK.Visible = True
+        btnCancel.Visible = True
+        Me.CancelButton = btnCancel
+    End Sub
+
+    ''' <summary>
+    ''' Maps the full image src into dst (same size) with the current curve and HO balance, and
+    ''' leaves dst's bitmap rebuilt. Without Load the curve is the default one.
+    ''' </summary>
+    Public Sub ApplyHubbleColorMapping(dstTiff As cTiff, srcTiff As cTiff)
+        If spHH Is Nothing Then
+            spHH = New SplineControlDataClass("HORatioToHue", Color.White, False, -2.0, 2.0, 0.0, 360.0, eIndicatorType.HORatio, eIndicatorType.Hue, GetModifiedControlPoints(0))
+        End If
+        HOOtoSHO(srcTiff, dstTiff)
+    End Sub
+
     Private Sub Slider2_Load(sender As Object, e As EventArgs) Handles Slider2.Load
 
     End Sub
