@@ -133,14 +133,14 @@ Partial Class DlgMultiChannelLoad
         Me.txtFile1.AllowDrop = True
         Me.txtFile1.Location = New System.Drawing.Point(30, 38)
         Me.txtFile1.Name = "txtFile1"
-        Me.txtFile1.Size = New System.Drawing.Size(380, 24)
+        Me.txtFile1.Size = New System.Drawing.Size(372, 24)
         Me.txtFile1.TabIndex = 5
         '
         'btnFile1
         '
-        Me.btnFile1.Location = New System.Drawing.Point(414, 37)
+        Me.btnFile1.Location = New System.Drawing.Point(408, 37)
         Me.btnFile1.Name = "btnFile1"
-        Me.btnFile1.Size = New System.Drawing.Size(32, 26)
+        Me.btnFile1.Size = New System.Drawing.Size(42, 26)
         Me.btnFile1.TabIndex = 6
         Me.btnFile1.Text = "..."
         Me.btnFile1.UseVisualStyleBackColor = True
@@ -185,14 +185,14 @@ Partial Class DlgMultiChannelLoad
         Me.txtFile2.AllowDrop = True
         Me.txtFile2.Location = New System.Drawing.Point(30, 70)
         Me.txtFile2.Name = "txtFile2"
-        Me.txtFile2.Size = New System.Drawing.Size(380, 24)
+        Me.txtFile2.Size = New System.Drawing.Size(372, 24)
         Me.txtFile2.TabIndex = 11
         '
         'btnFile2
         '
-        Me.btnFile2.Location = New System.Drawing.Point(414, 69)
+        Me.btnFile2.Location = New System.Drawing.Point(408, 69)
         Me.btnFile2.Name = "btnFile2"
-        Me.btnFile2.Size = New System.Drawing.Size(32, 26)
+        Me.btnFile2.Size = New System.Drawing.Size(42, 26)
         Me.btnFile2.TabIndex = 12
         Me.btnFile2.Text = "..."
         Me.btnFile2.UseVisualStyleBackColor = True
@@ -237,14 +237,14 @@ Partial Class DlgMultiChannelLoad
         Me.txtFile3.AllowDrop = True
         Me.txtFile3.Location = New System.Drawing.Point(30, 102)
         Me.txtFile3.Name = "txtFile3"
-        Me.txtFile3.Size = New System.Drawing.Size(380, 24)
+        Me.txtFile3.Size = New System.Drawing.Size(372, 24)
         Me.txtFile3.TabIndex = 17
         '
         'btnFile3
         '
-        Me.btnFile3.Location = New System.Drawing.Point(414, 101)
+        Me.btnFile3.Location = New System.Drawing.Point(408, 101)
         Me.btnFile3.Name = "btnFile3"
-        Me.btnFile3.Size = New System.Drawing.Size(32, 26)
+        Me.btnFile3.Size = New System.Drawing.Size(42, 26)
         Me.btnFile3.TabIndex = 18
         Me.btnFile3.Text = "..."
         Me.btnFile3.UseVisualStyleBackColor = True
@@ -289,14 +289,14 @@ Partial Class DlgMultiChannelLoad
         Me.txtFile4.AllowDrop = True
         Me.txtFile4.Location = New System.Drawing.Point(30, 134)
         Me.txtFile4.Name = "txtFile4"
-        Me.txtFile4.Size = New System.Drawing.Size(380, 24)
+        Me.txtFile4.Size = New System.Drawing.Size(372, 24)
         Me.txtFile4.TabIndex = 23
         '
         'btnFile4
         '
-        Me.btnFile4.Location = New System.Drawing.Point(414, 133)
+        Me.btnFile4.Location = New System.Drawing.Point(408, 133)
         Me.btnFile4.Name = "btnFile4"
-        Me.btnFile4.Size = New System.Drawing.Size(32, 26)
+        Me.btnFile4.Size = New System.Drawing.Size(42, 26)
         Me.btnFile4.TabIndex = 24
         Me.btnFile4.Text = "..."
         Me.btnFile4.UseVisualStyleBackColor = True
@@ -341,14 +341,14 @@ Partial Class DlgMultiChannelLoad
         Me.txtFile5.AllowDrop = True
         Me.txtFile5.Location = New System.Drawing.Point(30, 166)
         Me.txtFile5.Name = "txtFile5"
-        Me.txtFile5.Size = New System.Drawing.Size(380, 24)
+        Me.txtFile5.Size = New System.Drawing.Size(372, 24)
         Me.txtFile5.TabIndex = 29
         '
         'btnFile5
         '
-        Me.btnFile5.Location = New System.Drawing.Point(414, 165)
+        Me.btnFile5.Location = New System.Drawing.Point(408, 165)
         Me.btnFile5.Name = "btnFile5"
-        Me.btnFile5.Size = New System.Drawing.Size(32, 26)
+        Me.btnFile5.Size = New System.Drawing.Size(42, 26)
         Me.btnFile5.TabIndex = 30
         Me.btnFile5.Text = "..."
         Me.btnFile5.UseVisualStyleBackColor = True
@@ -393,14 +393,14 @@ Partial Class DlgMultiChannelLoad
         Me.txtFile6.AllowDrop = True
         Me.txtFile6.Location = New System.Drawing.Point(30, 198)
         Me.txtFile6.Name = "txtFile6"
-        Me.txtFile6.Size = New System.Drawing.Size(380, 24)
+        Me.txtFile6.Size = New System.Drawing.Size(372, 24)
         Me.txtFile6.TabIndex = 35
         '
         'btnFile6
         '
-        Me.btnFile6.Location = New System.Drawing.Point(414, 197)
+        Me.btnFile6.Location = New System.Drawing.Point(408, 197)
         Me.btnFile6.Name = "btnFile6"
-        Me.btnFile6.Size = New System.Drawing.Size(32, 26)
+        Me.btnFile6.Size = New System.Drawing.Size(42, 26)
         Me.btnFile6.TabIndex = 36
         Me.btnFile6.Text = "..."
         Me.btnFile6.UseVisualStyleBackColor = True

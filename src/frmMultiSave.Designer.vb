@@ -62,14 +62,14 @@ Partial Class frmMultiSave
         '
         Me.txtFolder.Location = New System.Drawing.Point(100, 12)
         Me.txtFolder.Name = "txtFolder"
-        Me.txtFolder.Size = New System.Drawing.Size(380, 24)
+        Me.txtFolder.Size = New System.Drawing.Size(372, 24)
         Me.txtFolder.TabIndex = 1
         '
         'btnFolder
         '
-        Me.btnFolder.Location = New System.Drawing.Point(486, 11)
+        Me.btnFolder.Location = New System.Drawing.Point(478, 11)
         Me.btnFolder.Name = "btnFolder"
-        Me.btnFolder.Size = New System.Drawing.Size(32, 26)
+        Me.btnFolder.Size = New System.Drawing.Size(40, 26)
         Me.btnFolder.TabIndex = 2
         Me.btnFolder.Text = "..."
         Me.btnFolder.UseVisualStyleBackColor = True

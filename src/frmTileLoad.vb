@@ -156,6 +156,7 @@ Public Class frmTileLoad
 
     Private Sub btnOK_Click(sender As Object, e As EventArgs) Handles btnOK.Click
         ' The caller reads every cell; at least one must name an existing file.
+        dgvFiles.EndEdit()
         For y As Integer = 0 To mosY - 1
             For x As Integer = 0 To mosX - 1
                 If Item(x, y) <> "" AndAlso File.Exists(Item(x, y)) Then Exit Sub
