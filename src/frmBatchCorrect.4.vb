@@ -237,7 +237,7 @@ Partial Public Class frmBatchCorrect
         RefreshCalibrationFiles()
     End Sub
 
-    Private Sub tsmDelete_Click(sender As Object, e As EventArgs) Handles tsmDeleteLight.Click, tsmDeleteDark.Click, tsmDeleteFlat.Click, tsmDeleteShading.Click
+    Private Sub tsmDelete_Click(sender As Object, e As EventArgs) Handles tsmDeleteLight.Click, tsmDeleteBias.Click, tsmDeleteDark.Click, tsmDeleteFlat.Click, tsmDeleteShading.Click
         Dim lv As ListView = lvLight
         Dim tsmi As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         If tsmi.Name.Contains("Bias") Then lv = lvBias
@@ -255,7 +255,7 @@ Partial Public Class frmBatchCorrect
     End Sub
 
 #Region "選択画像の平均画像を作成"
-    Private Sub tsmAvg_Click(sender As Object, e As EventArgs) Handles tsmAvgLight.Click, tsmAvgDark.Click, tsmAvgFlat.Click, tsmAvgShading.Click
+    Private Sub tsmAvg_Click(sender As Object, e As EventArgs) Handles tsmAvgLight.Click, tsmAvgBias.Click, tsmAvgDark.Click, tsmAvgFlat.Click, tsmAvgShading.Click
         Dim lv As ListView = lvLight
         Dim tsmi As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         If tsmi.Name.Contains("Bias") Then lv = lvBias
@@ -345,7 +345,7 @@ Partial Public Class frmBatchCorrect
     ''' Routes the flat menu through the common handler with gradient correction on. The sender's
     ''' name must contain "Flat" for anything to happen.
     ''' </summary>
-    Private Sub tsmMakeMasterFlatGradient_Click(sender As Object, e As EventArgs)
+    Private Sub tsmMakeMasterFlatGradient_Click(sender As Object, e As EventArgs) Handles tsmMakeMasterFlatGradient.Click
         tsmMakeMaster_Click(sender, e, True)
     End Sub
 

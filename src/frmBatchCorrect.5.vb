@@ -483,7 +483,7 @@ Partial Public Class frmBatchCorrect
     ''' Polls the watch folder. A file counts as new when the output folder holds no file of the
     ''' same name, so outputs must keep their source file names.
     ''' </summary>
-    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
         If chkWatchFolder.Checked = False Then Exit Sub
         If txtWatchFolder.Text = "" Then Exit Sub
         If System.IO.Directory.Exists(txtWatchFolder.Text) = False Then Exit Sub
@@ -520,7 +520,7 @@ Partial Public Class frmBatchCorrect
         End Try
     End Sub
 
-    Private Sub btnFlatPowerSetting_Click(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub btnFlatPowerSetting_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnFlatPowerSetting.Click
         Dim f As New frmFlatPowerSetting
         f.TextBox1.Text = txtFlatPowerStr.Text
         ' The edited string is taken only when the dialog returns OK.
