@@ -37,7 +37,7 @@ Partial Public Class frmBatchCorrect
     ''' file that cannot be read is still listed (btnExecute reports it). Nothing adds nothing, and
     ''' a path already in the list is not added again.
     ''' </summary>
-    Private Sub ListView_AddFiles(ByVal files() As String, ByVal target As Object)
+    Friend Sub ListView_AddFiles(ByVal files() As String, ByVal target As Object)
         If files Is Nothing Or target Is Nothing Then Exit Sub
         Dim lv As ListView = CType(target, ListView)
         For Each f As String In files

@@ -1,0 +1,193 @@
+Imports FlatAide
+
+' The batch window builds its paths with "\": run these tests under MONO_IOMAP=all, as the program.
+Public Class CalibrationTests
+    Implements IDisposable
+
+    Private Const W As Integer = 16
+    Private Const H As Integer = 12
+    Private ReadOnly dir As String = Path.Combine(Path.GetTempPath(), "calib_" & Guid.NewGuid().ToString("N"))
+
+    Public Sub New()
+        Directory.CreateDirectory(dir)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            Directory.Delete(dir, True)
+        Catch
+        End Try
+    End Sub
+
+    Private Shared Function Vignette(x As Integer, y As Integer) As Double
+        Dim dx = (x - (W - 1) / 2.0) / W, dy = (y - (H - 1) / 2.0) / H
+        Return 1.0 - 1.2 * (dx * dx + dy * dy)
+    End Function
+
+    Private Shared Function NewImage(f As Func(Of Integer, Integer, Double)) As cTiff
+        Dim t As New cTiff(W, H, 16, 1)
+        For y = 0 To H - 1
+            For x = 0 To W - 1
+                t.ImgBuf(y * W + x) = CSng(f(x, y))
+            Next
+        Next
+        Return t
+    End Function
+
+    Private Function MakeFrame(name As String, exposure As String, type As String, f As Func(Of Integer, Integer, Double)) As String
+        Dim t = NewImage(f)
+        t.ExposureSeconds = exposure
+        t.ImageType = type
+        t.SensorTemp = "-10"
+        Dim fn = Path.Combine(dir, name)
+        t.FileName = fn
+        Assert.False(t.Save(fn), t.ErrorDescription)
+        Return fn
+    End Function
+
+    Private Shared Function Pixels(fn As String) As Single()
+        Dim t As New cTiff(fn, True, False)
+        Assert.Equal(W * H, t.ImgBuf.Length)
+        Return t.ImgBuf
+    End Function
+
+    Private Shared Function OpenBatchWindow() As frmBatchCorrect
+        Dim f As New frmBatchCorrect
+        f.Show()
+        Application.DoEvents()
+        ' Load restores the lists of the last session: start from empty ones.
+        For Each lv In {f.lvBias, f.lvDark, f.lvFlat, f.lvShading, f.lvLight}
+            lv.Items.Clear()
+        Next
+        For Each c In {f.chkShading, f.chkAutoGradient, f.chkAutoDebayer, f.chkCalc, f.chkReduceHorizontalStripe,
+                       f.chkCoolPixel, f.chkHotPixel, f.chkTriming, f.chkWatchFolder}
+            c.Checked = False
+        Next
+        f.txtOutputFolder.Text = ""
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub BatchRun_SubtractsBiasAndDark_DividesByFlat_SkipsMissingLight()
+        Dim bias = MakeFrame("bias.fit", "0", "Bias Frame", Function(x, y) 100 + (x Mod 3) * 2)
+        Dim dark = MakeFrame("dark.fit", "30", "Dark Frame", Function(x, y) 100 + (x Mod 3) * 2 + 50 + ((x + y) Mod 5) * 10)
+        Dim flat = MakeFrame("flat.fit", "30", "Flat Field", Function(x, y) 100 + (x Mod 3) * 2 + 50 + ((x + y) Mod 5) * 10 + 20000 * Vignette(x, y))
+        Dim light1 = MakeFrame("light1.fit", "60", "Light Frame", Function(x, y) 100 + (x Mod 3) * 2 + 2 * (50 + ((x + y) Mod 5) * 10) + 4000 * Vignette(x, y))
+        Dim light2 = MakeFrame("light2.fit", "60", "Light Frame", Function(x, y) 100 + (x Mod 3) * 2 + 2 * (50 + ((x + y) Mod 5) * 10) + (3000 + 40 * x) * Vignette(x, y))
+        Dim missing = Path.Combine(dir, "nothere.fit")
+        Dim outDir = Path.Combine(dir, "out")
+        Directory.CreateDirectory(outDir)
+
+        Using f = OpenBatchWindow()
+            f.chkBias.Checked = True
+            f.chkDark.Checked = True
+            f.chkFlat.Checked = True
+            f.radFormatFits.Checked = True
+            f.chkOverWrite.Checked = True
+            f.txtOutputFolder.Text = outDir
+            f.txtFlatPowerStr.Text = ",100"
+            f.ListView_AddFiles({bias}, f.lvBias)
+            f.ListView_AddFiles({dark}, f.lvDark)
+            f.ListView_AddFiles({flat}, f.lvFlat)
+            f.ListView_AddFiles({light1, missing, light2}, f.lvLight)
+            Assert.Equal(3, f.lvLight.Items.Count)
+            f.btnExecute.PerformClick()
+
+            Assert.Contains(missing & "がありません。", f.rtxLog.Text)
+            Assert.Contains("2個の画像ファイルを補正しました。", f.rtxLog.Text)
+            Assert.Equal(Color.Coral, f.lvLight.Items(1).ForeColor)
+        End Using
+        Assert.False(File.Exists(Path.Combine(outDir, "nothere.fit")))
+
+        ' cCalibration's rule: the dark loses the bias and is scaled by exposure (60 s / 30 s); the
+        ' flat loses bias and dark (same exposure as the dark) and is normalised by its mean.
+        Dim b = Pixels(bias), d = Pixels(dark), fl = Pixels(flat)
+        Dim fc(W * H - 1) As Double
+        For i = 0 To W * H - 1
+            fc(i) = fl(i) - b(i) - (d(i) - b(i))
+        Next
+        Dim fmean = fc.Average()
+        For Each light In {light1, light2}
+            Dim l = Pixels(light)
+            Dim result = Pixels(Path.Combine(outDir, Path.GetFileName(light)))
+            For i = 0 To W * H - 1
+                Dim expected = (l(i) - b(i) - 2 * (d(i) - b(i))) * fmean / fc(i)
+                Assert.InRange(result(i), expected - 1.5, expected + 1.5)
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub MasterDark_IsTheAverageOfTheSelectedDarks()
+        Dim darks = {MakeFrame("d1.fit", "30", "Dark Frame", Function(x, y) 200 + x),
+                     MakeFrame("d2.fit", "30", "Dark Frame", Function(x, y) 230 + 2 * y),
+                     MakeFrame("d3.fit", "30", "Dark Frame", Function(x, y) 290 + x * y)}
+
+        Using f = OpenBatchWindow()
+            f.chkBias.Checked = False
+            f.chkDark.Checked = True
+            f.chkOverWrite.Checked = True
+            f.ListView_AddFiles(darks, f.lvDark)
+            For Each lvi As ListViewItem In f.lvDark.Items
+                lvi.Selected = True
+            Next
+            ' The camera/telescope dialog is answered as soon as it opens.
+            Dim answer As New Timer With {.Interval = 50}
+            AddHandler answer.Tick, Sub()
+                                        For Each frm As Form In Application.OpenForms
+                                            Dim dlg = TryCast(frm, dlgCameraAndTelescope)
+                                            If dlg IsNot Nothing Then
+                                                answer.Stop()
+                                                dlg.txtCamera.Text = "Cam1"
+                                                dlg.DialogResult = DialogResult.OK
+                                                Exit For
+                                            End If
+                                        Next
+                                    End Sub
+            answer.Start()
+            f.tsmMakeMasterDark.PerformClick()
+            answer.Stop()
+
+            Assert.Equal(1, f.lvDark.Items.Count)
+            Dim master = f.lvDark.Items(0).SubItems(1).Text
+            Assert.Contains("Master_Dark_Cam1_T-10C_E30s", master)
+            Dim m = Pixels(master)
+            Dim d1 = Pixels(darks(0)), d2 = Pixels(darks(1)), d3 = Pixels(darks(2))
+            For i = 0 To W * H - 1
+                Assert.InRange(m(i), (d1(i) + d2(i) + d3(i)) / 3 - 1, (d1(i) + d2(i) + d3(i)) / 3 + 1)
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlatClass_DivisionByVignettingFlat_GivesEvenImage_AndWaitsForAllImages()
+        Dim src = NewImage(Function(x, y) 1000 * Vignette(x, y))
+        Dim flat = NewImage(Function(x, y) 20000 * Vignette(x, y))
+        Dim dst = src.Clone(False)
+
+        ' Nothing happens while an image is missing (frmFlat sets sliders before its thumbnails).
+        Dim waiting As New FlatClass(src, Nothing, dst)
+        waiting.ExecuteCorrection()
+        Assert.Equal(src.ImgBuf, dst.ImgBuf)
+
+        Dim fc As New FlatClass(src, flat, dst) With {
+            .FlatMode = eFlatCorrectionMode.Division, .Bias = 0, .KeepLuminance = True}
+        fc.ExecuteCorrection()
+        Assert.Same(dst, fc.DstTiff)
+        Dim mean = src.ImgBuf.Average()
+        For Each v In dst.ImgBuf
+            Assert.InRange(v, mean - 1, mean + 1)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub FlatClass_SubtractionRemovesGradient()
+        Dim src = NewImage(Function(x, y) 2000 + 30 * x + 20 * y)
+        Dim flat = NewImage(Function(x, y) 5000 + 30 * x + 20 * y)
+        Dim dst = src.Clone(False)
+        Dim fc As New FlatClass(src, flat, dst) With {
+            .FlatMode = eFlatCorrectionMode.Substruction, .Bias = 0, .KeepLuminance = False}
+        fc.ExecuteCorrection()
+        Assert.InRange(dst.ImgBuf.Max() - dst.ImgBuf.Min(), 0, 0.5)
+    End Sub
+End Class
