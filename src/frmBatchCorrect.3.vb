@@ -264,6 +264,12 @@ Partial Public Class frmBatchCorrect
                                         target_tiff.ImgBuf(ori) *= value
                                     Next
                                 End If
+                            Case 3
+                                If value <> 0 And value <> 1 Then
+                                    For ori As Integer = 0 To target_tiff.ImgBuf.Length - 1
+                                        target_tiff.ImgBuf(ori) /= value
+                                    Next
+                                End If
                         End Select
                     Catch ex As Exception
                     End Try

@@ -291,6 +291,7 @@ Partial Public Class frmBatchCorrect
             radFormatTiff.Checked = (.OutputFormat = 2)
             chkOverWrite.Checked = .ArrowOverwrite
             txtFlatPowerStr.Text = .FlatPowerStr
+            chkReduceHorizontalStripe.Checked = .ReduceHorizontalStripeNoise
         End With
     End Sub
 
@@ -348,6 +349,7 @@ Partial Public Class frmBatchCorrect
                             IIf(radFormatFits.Checked, 1, 2))
             .ArrowOverwrite = chkOverWrite.Checked
             .FlatPowerStr = txtFlatPowerStr.Text
+            .ReduceHorizontalStripeNoise = chkReduceHorizontalStripe.Checked
         End With
         Return p
     End Function
