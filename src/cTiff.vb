@@ -579,7 +579,7 @@ Public Class cTiff
             Return mDDPEnabled
         End Get
         Set(value As Boolean)
-            If mDDPEnabled <> value Then mDDPEnabled = value : ClearBmpBuf()
+            If mDDPEnabled <> value Then mDDPEnabled = value : OnLevelChanged()
         End Set
     End Property
     Public Property DDPMethod As eDDPMEthod
@@ -587,7 +587,7 @@ Public Class cTiff
             Return mDDPMethod
         End Get
         Set(value As eDDPMEthod)
-            If mDDPMethod <> value Then mDDPMethod = value : ClearBmpBuf()
+            If mDDPMethod <> value Then mDDPMethod = value : OnLevelChanged()
         End Set
     End Property
     Public Property DDPThreshold As Single
@@ -595,7 +595,7 @@ Public Class cTiff
             Return mDDPThreshold
         End Get
         Set(value As Single)
-            If mDDPThreshold <> value Then mDDPThreshold = value : ClearBmpBuf()
+            If mDDPThreshold <> value Then mDDPThreshold = value : OnLevelChanged()
         End Set
     End Property
     Public Property DDPLRatio As Single
@@ -603,7 +603,7 @@ Public Class cTiff
             Return mDDPLRatio
         End Get
         Set(value As Single)
-            If mDDPLRatio <> value Then mDDPLRatio = value : ClearBmpBuf()
+            If mDDPLRatio <> value Then mDDPLRatio = value : OnLevelChanged()
         End Set
     End Property
     Public Property DDPBlendRatio As Single
@@ -611,7 +611,7 @@ Public Class cTiff
             Return mDDPBlendRatio
         End Get
         Set(value As Single)
-            If mDDPBlendRatio <> value Then mDDPBlendRatio = value : ClearBmpBuf()
+            If mDDPBlendRatio <> value Then mDDPBlendRatio = value : OnLevelChanged()
         End Set
     End Property
     Public Property GammaCorrectEnabled As Boolean
@@ -619,7 +619,7 @@ Public Class cTiff
             Return mGammaCorrectEnabled
         End Get
         Set(value As Boolean)
-            If mGammaCorrectEnabled <> value Then mGammaCorrectEnabled = value : ClearBmpBuf()
+            If mGammaCorrectEnabled <> value Then mGammaCorrectEnabled = value : OnLevelChanged()
         End Set
     End Property
     Public Property GammaValue As Double
@@ -627,7 +627,7 @@ Public Class cTiff
             Return mGammaValue
         End Get
         Set(value As Double)
-            If mGammaValue <> value Then mGammaValue = value : ClearBmpBuf()
+            If mGammaValue <> value Then mGammaValue = value : OnLevelChanged()
         End Set
     End Property
     Public Property SaturationValue As Double
@@ -635,7 +635,7 @@ Public Class cTiff
             Return mSaturationValue
         End Get
         Set(value As Double)
-            If mSaturationValue <> value Then mSaturationValue = value : ClearBmpBuf()
+            If mSaturationValue <> value Then mSaturationValue = value : OnLevelChanged()
         End Set
     End Property
     Public Property EnhanceRatio As Single
@@ -643,7 +643,7 @@ Public Class cTiff
             Return mEnhanceRatio
         End Get
         Set(value As Single)
-            If mEnhanceRatio <> value Then mEnhanceRatio = value : ClearBmpBuf()
+            If mEnhanceRatio <> value Then mEnhanceRatio = value : OnLevelChanged()
         End Set
     End Property
     Public Property BitmapCondition As eBitmapCondition
@@ -1085,6 +1085,21 @@ Public Class cTiff
             ReDim buf(mWidth * mHeight * 4 - 1)
             rect = Me.Rectangle
         End If
+        RenderInto(buf, levelEnabled, showMask, hilightWarning, rect)
+        BmpBuf = buf
+        If Not levelEnabled Then
+            mBitmapCondition = eBitmapCondition.LevelOff
+        ElseIf showMask Then
+            mBitmapCondition = eBitmapCondition.LevelOnMask
+        ElseIf hilightWarning Then
+            mBitmapCondition = eBitmapCondition.LevelOnWarning
+        Else
+            mBitmapCondition = eBitmapCondition.LevelOn
+        End If
+    End Sub
+
+    ' buf (B,G,R,X, W*H*4) の rect 部分を描画する
+    Private Sub RenderInto(ByVal buf As Byte(), ByVal levelEnabled As Boolean, ByVal showMask As Boolean, ByVal hilightWarning As Boolean, ByVal rect As Rectangle)
         rect.Intersect(Me.Rectangle)
         Dim x0 As Integer = rect.Left, x1 As Integer = rect.Right - 1
         Dim w As Integer = mWidth
@@ -1099,36 +1114,32 @@ Public Class cTiff
                                                     buf(o + 3) = 255
                                                 Next
                                             End Sub)
-        BmpBuf = buf
-        If Not levelEnabled Then
-            mBitmapCondition = eBitmapCondition.LevelOff
-        ElseIf showMask Then
-            mBitmapCondition = eBitmapCondition.LevelOnMask
-        ElseIf hilightWarning Then
-            mBitmapCondition = eBitmapCondition.LevelOnWarning
-        Else
-            mBitmapCondition = eBitmapCondition.LevelOn
-        End If
     End Sub
 
     ' BmpBuf を mBmp (32bpp) に写す
     Private Sub BuildBitmap()
         If BmpBuf Is Nothing Then Return
         If mBmp IsNot Nothing AndAlso (mBmp.Width <> mWidth OrElse mBmp.Height <> mHeight) Then ClearBitmap()
-        If mBmp Is Nothing Then mBmp = New Bitmap(mWidth, mHeight, PixelFormat.Format32bppRgb)
-        Dim data As BitmapData = mBmp.LockBits(New Rectangle(0, 0, mWidth, mHeight), ImageLockMode.WriteOnly, PixelFormat.Format32bppRgb)
+        mBmp = MakeBitmap(BmpBuf, mBmp)
+    End Sub
+
+    ' buf を 32bpp のビットマップに写す（bmp が Nothing なら作る）
+    Private Function MakeBitmap(ByVal buf As Byte(), ByVal bmp As Bitmap) As Bitmap
+        If bmp Is Nothing Then bmp = New Bitmap(mWidth, mHeight, PixelFormat.Format32bppRgb)
+        Dim data As BitmapData = bmp.LockBits(New Rectangle(0, 0, mWidth, mHeight), ImageLockMode.WriteOnly, PixelFormat.Format32bppRgb)
         Try
             If data.Stride = mWidth * 4 Then
-                Marshal.Copy(BmpBuf, 0, data.Scan0, mWidth * mHeight * 4)
+                Marshal.Copy(buf, 0, data.Scan0, mWidth * mHeight * 4)
             Else
                 For y As Integer = 0 To mHeight - 1
-                    Marshal.Copy(BmpBuf, y * mWidth * 4, IntPtr.Add(data.Scan0, y * data.Stride), mWidth * 4)
+                    Marshal.Copy(buf, y * mWidth * 4, IntPtr.Add(data.Scan0, y * data.Stride), mWidth * 4)
                 Next
             End If
         Finally
-            mBmp.UnlockBits(data)
+            bmp.UnlockBits(data)
         End Try
-    End Sub
+        Return bmp
+    End Function
 
     ' 1 画素を 8 ビットに描画する
     Private Sub RenderPixel(ByVal x As Integer, ByVal y As Integer, ByVal levelEnabled As Boolean, ByVal showMask As Boolean, ByVal hilightWarning As Boolean,
@@ -2072,9 +2083,10 @@ Public Class cTiff
                 Case ".fit", ".fits", ".fts"
                     WriteFits(fileName)
                 Case ".jpg", ".jpeg", ".png", ".bmp"
-                    Dim b As Bitmap = GetBitmap(False, False)
-                    If b Is Nothing Then Throw New InvalidOperationException("表示画像を作れません")
-                    Using c As New Bitmap(b)
+                    ' 表示と同じ変換で描画する（マスク表示なし、表示用キャッシュには触れない）
+                    Dim buf(mWidth * mHeight * 4 - 1) As Byte
+                    RenderInto(buf, mLastLevelEnabled, False, False, Me.Rectangle)
+                    Using c As Bitmap = MakeBitmap(buf, Nothing)
                         Dim f As ImageFormat = If(ext = ".png", ImageFormat.Png, If(ext = ".bmp", ImageFormat.Bmp, ImageFormat.Jpeg))
                         c.Save(fileName, f)
                     End Using
