@@ -1416,14 +1416,11 @@ Public Class cTiff
     End Function
 
     ' (x,y) の CFA 色 (0=R,1=G,2=B)
+    ' 2×2 の位置 (0:左上 1:右上 2:左下 3:右下) ごとの色。eBayerPattern の値 0..3 の順
+    Private Shared ReadOnly CFATable As Integer()() = {New Integer() {0, 1, 1, 2}, New Integer() {2, 1, 1, 0}, New Integer() {1, 0, 2, 1}, New Integer() {1, 2, 0, 1}}
+
     Private Function CFAColor(ByVal x As Integer, ByVal y As Integer) As Integer
-        Dim p As Integer = (x And 1) + (y And 1) * 2   ' 0:左上 1:右上 2:左下 3:右下
-        Select Case mBayerPattern
-            Case eBayerPattern.RGGB : Return {0, 1, 1, 2}(p)
-            Case eBayerPattern.BGGR : Return {2, 1, 1, 0}(p)
-            Case eBayerPattern.GRBG : Return {1, 0, 2, 1}(p)
-            Case Else : Return {1, 2, 0, 1}(p)          ' GBRG
-        End Select
+        Return CFATable(CInt(mBayerPattern) And 3)((x And 1) + (y And 1) * 2)
     End Function
 
     ''' <summary>1 サンプルの CFA（ベイヤー）画像を BayerPattern に従って同じ大きさの RGB に展開する（双線形）。</summary>
