@@ -137,13 +137,13 @@ Public Class cTiff
         sb.Open()
         Dim gray As Boolean = Not forceRGB
         If gray Then
-        For y As Integer = 0 To h - 1
-            For x As Integer = 0 To w - 1
-                Dim c As Color = sb.GetPixel(x, y)
-                If c.R <> c.G OrElse c.G <> c.B Then gray = False : Exit For
+            For y As Integer = 0 To h - 1
+                For x As Integer = 0 To w - 1
+                    Dim c As Color = sb.GetPixel(x, y)
+                    If c.R <> c.G OrElse c.G <> c.B Then gray = False : Exit For
+                Next
+                If Not gray Then Exit For
             Next
-            If Not gray Then Exit For
-        Next
         End If
         Allocate(w, h, If(gray, 1, 3))
         mBitsPerSample = 8
