@@ -145,6 +145,8 @@ Public Class CalibrationTests
                                         Next
                                     End Sub
             answer.Start()
+            ' The list's menu enables its items for the selection as it opens.
+            f.ContextMenuStripDark.Show(f.lvDark, New Point(5, 5))
             f.tsmMakeMasterDark.PerformClick()
             answer.Stop()
 
