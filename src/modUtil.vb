@@ -567,7 +567,8 @@ Module modUtil
     ''' Returns 1 if any folder was created, 0 if all already existed, and -1 on failure.
     ''' </summary>
     Public Function CreateDirectoryIfNoExists(ByVal path As String) As Integer
-        Dim parts() As String = path.Split("\".ToCharArray())
+        ' "/" as well, for folders given on Linux (where MONO_IOMAP maps the "\" joined below).
+        Dim parts() As String = path.Split("\/".ToCharArray())
         Dim created As Boolean = False
         If parts.Length = 0 Then
             CreateDirectoryIfNoExists = 0

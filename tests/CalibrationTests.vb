@@ -75,8 +75,7 @@ Public Class CalibrationTests
         Dim light1 = MakeFrame("light1.fit", "60", "Light Frame", Function(x, y) 100 + (x Mod 3) * 2 + 2 * (50 + ((x + y) Mod 5) * 10) + 4000 * Vignette(x, y))
         Dim light2 = MakeFrame("light2.fit", "60", "Light Frame", Function(x, y) 100 + (x Mod 3) * 2 + 2 * (50 + ((x + y) Mod 5) * 10) + (3000 + 40 * x) * Vignette(x, y))
         Dim missing = Path.Combine(dir, "nothere.fit")
-        Dim outDir = Path.Combine(dir, "out")
-        Directory.CreateDirectory(outDir)
+        Dim outDir = Path.Combine(dir, "out", "calibrated")
 
         Using f = OpenBatchWindow()
             f.chkBias.Checked = True
@@ -93,6 +92,7 @@ Public Class CalibrationTests
             Assert.Equal(3, f.lvLight.Items.Count)
             f.btnExecute.PerformClick()
 
+            Assert.Contains("フォルダ'" & outDir & "を作成しました。", f.rtxLog.Text)
             Assert.Contains(missing & "がありません。", f.rtxLog.Text)
             Assert.Contains("2個の画像ファイルを補正しました。", f.rtxLog.Text)
             Assert.Equal(Color.Coral, f.lvLight.Items(1).ForeColor)
