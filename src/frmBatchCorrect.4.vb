@@ -245,7 +245,8 @@ Partial Public Class frmBatchCorrect
         If tsmi.Name.Contains("Flat") Then lv = lvFlat
         If tsmi.Name.Contains("Shading") Then lv = lvShading
 
-        For Each lvi As ListViewItem In lv.Items
+        ' A copy of the items: Mono's collection enumerator skips the item after each removal.
+        For Each lvi As ListViewItem In lv.Items.Cast(Of ListViewItem).ToArray
             If lvi.Selected = True Then
                 lv.Items.Remove(lvi)
             End If

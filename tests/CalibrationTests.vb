@@ -162,6 +162,19 @@ Public Class CalibrationTests
     End Sub
 
     <Fact>
+    Public Sub BiasListDelete_RemovesEverySelectedItem()
+        Using f = OpenBatchWindow()
+            f.chkBias.Checked = True
+            f.ListView_AddFiles({"a1.fit", "a2.fit", "a3.fit"}, f.lvBias)
+            f.lvBias.Items(0).Selected = True
+            f.lvBias.Items(1).Selected = True
+            f.ContextMenuStripBias.Show(f.lvBias, New Point(5, 5))
+            f.tsmDeleteBias.PerformClick()
+            Assert.Equal({"a3.fit"}, f.lvBias.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FlatClass_DivisionByVignettingFlat_GivesEvenImage_AndWaitsForAllImages()
         Dim src = NewImage(Function(x, y) 1000 * Vignette(x, y))
         Dim flat = NewImage(Function(x, y) 20000 * Vignette(x, y))
