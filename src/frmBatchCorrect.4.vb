@@ -72,6 +72,7 @@ Partial Public Class frmBatchCorrect
         My.Settings.CalibrationShadingFiles = GetSerializeFileList(lvShading)
         My.Settings.BatchCalibrationOverwrite = chkOverWrite.Checked
         My.Settings.BayerPattern = cboBayerPattern.SelectedIndex
+        My.Settings.BatchCalibrationCalc = chkCalc.Checked
         My.Settings.BatchCalibrationCalcNumber = txtCalcNumber.Text
         My.Settings.BatchCalibrationCalcKind = cboCalc.SelectedIndex
         My.Settings.BatchCalibrationCoolPixel = chkCoolPixel.Checked
@@ -119,6 +120,7 @@ Partial Public Class frmBatchCorrect
         nudHotPixelIteration.Value = My.Settings.BatchCalibrationHotPixelIteration
         nudHotThreshold.Value = Val(My.Settings.BatchCalibrationHotPixelThreshold)
         chkReduceHorizontalStripe.Checked = My.Settings.BatchCalibrationReduceHorizontalStripe
+        chkCalc.Checked = My.Settings.BatchCalibrationCalc
         txtCalcNumber.Text = My.Settings.BatchCalibrationCalcNumber
         cboCalc.SelectedIndex = My.Settings.BatchCalibrationCalcKind
         LastTargetFilename = My.Settings.ShadingLastTargetFilename
