@@ -72,6 +72,7 @@ Partial Public Class frmBatchCorrect
         My.Settings.CalibrationShadingFiles = GetSerializeFileList(lvShading)
         My.Settings.BatchCalibrationOverwrite = chkOverWrite.Checked
         My.Settings.BayerPattern = cboBayerPattern.SelectedIndex
+        My.Settings.BatchCalibrationCalc = chkCalc.Checked
         My.Settings.BatchCalibrationCalcNumber = txtCalcNumber.Text
         My.Settings.BatchCalibrationCalcKind = cboCalc.SelectedIndex
         My.Settings.BatchCalibrationCoolPixel = chkCoolPixel.Checked
@@ -119,6 +120,7 @@ Partial Public Class frmBatchCorrect
         nudHotPixelIteration.Value = My.Settings.BatchCalibrationHotPixelIteration
         nudHotThreshold.Value = Val(My.Settings.BatchCalibrationHotPixelThreshold)
         chkReduceHorizontalStripe.Checked = My.Settings.BatchCalibrationReduceHorizontalStripe
+        chkCalc.Checked = My.Settings.BatchCalibrationCalc
         txtCalcNumber.Text = My.Settings.BatchCalibrationCalcNumber
         cboCalc.SelectedIndex = My.Settings.BatchCalibrationCalcKind
         LastTargetFilename = My.Settings.ShadingLastTargetFilename
@@ -237,7 +239,7 @@ Partial Public Class frmBatchCorrect
         RefreshCalibrationFiles()
     End Sub
 
-    Private Sub tsmDelete_Click(sender As Object, e As EventArgs) Handles tsmDeleteLight.Click, tsmDeleteDark.Click, tsmDeleteFlat.Click, tsmDeleteShading.Click
+    Private Sub tsmDelete_Click(sender As Object, e As EventArgs) Handles tsmDeleteLight.Click, tsmDeleteBias.Click, tsmDeleteDark.Click, tsmDeleteFlat.Click, tsmDeleteShading.Click
         Dim lv As ListView = lvLight
         Dim tsmi As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         If tsmi.Name.Contains("Bias") Then lv = lvBias
@@ -245,7 +247,8 @@ Partial Public Class frmBatchCorrect
         If tsmi.Name.Contains("Flat") Then lv = lvFlat
         If tsmi.Name.Contains("Shading") Then lv = lvShading
 
-        For Each lvi As ListViewItem In lv.Items
+        ' A copy of the items: Mono's collection enumerator skips the item after each removal.
+        For Each lvi As ListViewItem In lv.Items.Cast(Of ListViewItem).ToArray
             If lvi.Selected = True Then
                 lv.Items.Remove(lvi)
             End If
@@ -255,7 +258,7 @@ Partial Public Class frmBatchCorrect
     End Sub
 
 #Region "選択画像の平均画像を作成"
-    Private Sub tsmAvg_Click(sender As Object, e As EventArgs) Handles tsmAvgLight.Click, tsmAvgDark.Click, tsmAvgFlat.Click, tsmAvgShading.Click
+    Private Sub tsmAvg_Click(sender As Object, e As EventArgs) Handles tsmAvgLight.Click, tsmAvgBias.Click, tsmAvgDark.Click, tsmAvgFlat.Click, tsmAvgShading.Click
         Dim lv As ListView = lvLight
         Dim tsmi As ToolStripMenuItem = CType(sender, ToolStripMenuItem)
         If tsmi.Name.Contains("Bias") Then lv = lvBias
@@ -345,7 +348,7 @@ Partial Public Class frmBatchCorrect
     ''' Routes the flat menu through the common handler with gradient correction on. The sender's
     ''' name must contain "Flat" for anything to happen.
     ''' </summary>
-    Private Sub tsmMakeMasterFlatGradient_Click(sender As Object, e As EventArgs)
+    Private Sub tsmMakeMasterFlatGradient_Click(sender As Object, e As EventArgs) Handles tsmMakeMasterFlatGradient.Click
         tsmMakeMaster_Click(sender, e, True)
     End Sub
 
