@@ -141,8 +141,9 @@ Partial Public Class MainForm
     Private Sub SetGeneratedFilename(srcIndex As Integer, dstIndex As Integer, job As eJob)
         Dim src As String = PanelPictures(srcIndex).FileName
         If src = "" Then src = "untitled"
-        PanelPictures(dstIndex).FileName = Path.Combine(Path.GetDirectoryName(src), Path.GetFileNameWithoutExtension(src) & "_" & job.ToString & ".tif")
+        ' Unsaved first: the FileName setter's event shows the title.
         PanelPictures(dstIndex).IsSaved = False
+        PanelPictures(dstIndex).FileName = Path.Combine(Path.GetDirectoryName(src), Path.GetFileNameWithoutExtension(src) & "_" & job.ToString & ".tif")
     End Sub
 
 #End Region
