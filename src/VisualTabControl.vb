@@ -31,9 +31,9 @@ Public Class VisualTabControl
         ' Make .NET draw the TabControl.
         Dim ver As OperatingSystem = Environment.OSVersion
 
-        ' Major*100+Minor turns the version into one number: 6.1 gives 601 and keeps system
+        ' On Windows, Major*100+Minor turns the version into one number: 6.1 gives 601 and keeps system
         ' drawing, while 6.2 gives 602. OnPaint of a TabControl only runs when UserPaint is set.
-        If ((ver.Version.Major * 100) + ver.Version.Minor) >= 602 Then
+        If ver.Platform = PlatformID.Win32NT AndAlso ((ver.Version.Major * 100) + ver.Version.Minor) >= 602 Then
             Me.SetStyle(ControlStyles.UserPaint, True)
         End If
 

@@ -57,10 +57,11 @@ Public Class MainFormTests
 
     Private Shared Function StubFolder(name As String) As String
         Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+        Dim config As String = d.Parent.Name   ' tests/bin/<Debug|Release>/net48: the stubs are built alike
         Do Until Directory.Exists(Path.Combine(d.FullName, "stubs"))
             d = d.Parent
         Loop
-        Return Path.Combine(d.FullName, "stubs", name, "bin", "Debug", "net48")
+        Return Path.Combine(d.FullName, "stubs", name, "bin", config, "net48")
     End Function
 
     <Fact>
