@@ -8,19 +8,22 @@ Public Class frmSectionChart
             Return
         End If
         txtResult.Clear()
+        ' The lines are gathered first and shown at once: Disp runs this on every mouse move.
+        Dim sb As New System.Text.StringBuilder
         Dim ypos = Me.YPos
         ' Both ends are inclusive, so X 500 and length 100 give columns 450 to 550, which is 101
         ' values; columns outside the image are left out.
         For x = Math.Max(0, StartX) To Math.Min(RefTiff.Width - 1, EndX)
             If cgkApplyBaseLevel.Checked = True Then
-                txtResult.AppendText($"{RefTiff.Img(x, ypos)}" & vbCrLf)
+                sb.Append($"{RefTiff.Img(x, ypos)}" & vbCrLf)
             Else
                 ' Index of the pixel's first sample; for example width 1000, row 10, column 5 and
                 ' three samples per pixel give 30015.
                 Dim adr = (RefTiff.Width * ypos + x) * RefTiff.SamplesPerPixel
-                txtResult.AppendText($"{RefTiff.ImgBuf(adr)}" & vbCrLf)
+                sb.Append($"{RefTiff.ImgBuf(adr)}" & vbCrLf)
             End If
         Next
+        txtResult.Text = sb.ToString
 
 
     End Sub
