@@ -165,11 +165,12 @@ Public Class ToneDialogsTests
         Dim t = MakeMono(3, 2, Function(x, y) 100 * (y * 3 + x))
         Using frm As New frmSectionChart
             frm.Disp(0, 0, Nothing)
+            Assert.Null(frm.RowValues)
             frm.Disp(1, 5, t)
-            Assert.Equal("", frm.txtResult.Text)
-            frm.cgkApplyBaseLevel.Checked = False
+            Assert.Null(frm.RowValues)
             frm.Disp(1, 1, t)
-            Assert.Equal({"300", "400", "500"}, frm.txtResult.Text.Split({vbCrLf}, StringSplitOptions.RemoveEmptyEntries))
+            Assert.Equal(0, frm.StartX)
+            Assert.Equal({300.0F, 400.0F, 500.0F}, Enumerable.Range(0, 3).Select(Function(i) frm.RowValues(0, i)))
         End Using
     End Sub
 

@@ -1,0 +1,68 @@
+Public Class frmDanmen
+    Public RefTiff As cTiff = Nothing
+
+    Private Sub btnSokutei_Click(sender As Object, e As EventArgs) Handles btnSokutei.Click
+        If RefTiff Is Nothing Then
+            MsgBox("参照画像が未設定")
+            Return
+        End If
+        txtResult.Clear()
+        Dim ypos = Me.YPos
+        ' Both ends are inclusive, so X 500 and length 100 give columns 450 to 550, which is 101
+        ' values.
+        For x = StartX To EndX
+            If cgkApplyBaseLevel.Checked = True Then
+                txtResult.AppendText($"{RefTiff.Img(x, ypos)}" & vbCrLf)
+            Else
+                ' Index of the pixel's first sample; for example width 1000, row 10, column 5 and
+                ' three samples per pixel give 30015.
+                Dim adr = (RefTiff.Width * ypos + x) * RefTiff.SamplesPerPixel
+                txtResult.AppendText($"{RefTiff.ImgBuf(adr)}" & vbCrLf)
+            End If
+        Next
+
+
+    End Sub
+    Public ReadOnly Property Len As Integer
+        Get
+            If IsNumeric(txtLen.Text) Then
+                Return Integer.Parse(txtLen.Text)
+            Else
+                Return 0
+            End If
+        End Get
+    End Property
+
+    Public ReadOnly Property StartX As Integer
+        Get
+            If IsNumeric(txtXPos.Text) Then
+                ' Integer division halves the length, so a length of 101 covers the same span as
+                ' 100.
+                Dim Sx As Integer = Integer.Parse(txtXPos.Text) - Me.Len \ 2
+                Return Sx
+            Else
+                Return 0
+            End If
+        End Get
+    End Property
+    Public ReadOnly Property EndX As Integer
+        Get
+            If IsNumeric(txtXPos.Text) Then
+                Dim Ex As Integer = Integer.Parse(txtXPos.Text) + Me.Len \ 2
+                Return Ex
+            Else
+                Return 0
+            End If
+        End Get
+    End Property
+    Public ReadOnly Property YPos As Integer
+        Get
+            If IsNumeric(txtYPos.Text) Then
+                Return Integer.Parse(txtYPos.Text)
+            Else
+                Return 0
+            End If
+        End Get
+    End Property
+
+End Class
