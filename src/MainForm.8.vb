@@ -477,8 +477,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub 断面値ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles 断面値ToolStripMenuItem.Click
-        ' frmDanmen is the section chart under another name.
-        tsmSectionChart.Checked = True
+        frmDanmen.RefTiff = CurPanelPicture.Tiff
+        frmDanmen.Show()
     End Sub
 
     Private Sub キャンセルToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles キャンセルToolStripMenuItem.Click
