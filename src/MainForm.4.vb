@@ -55,9 +55,10 @@ Partial Public Class MainForm
                 For x = 0 To Tiff3.Width - 1
                     ' The difference is scaled against the largest average, then inverted. For
                     ' MaxAvSample 32768 and a difference of 16384, z becomes 32768 after CInt
-                    ' rounding, then 65535 - 32768 = 32767.
+                    ' rounding, then 65535 - 32768 = 32767. Stars brighter than that average end at 0.
                     z = CInt(Tiff3.GetPixelGray(x, y) * 65535.0 / MaxAvSample)
                     z = 65535 - z
+                    If z < 0 Then z = 0
                     Tiff3.SetPixel(x, y, z, 0, 0)
                 Next
             Next

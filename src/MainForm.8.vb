@@ -591,7 +591,7 @@ Partial Public Class MainForm
         For y As Integer = r To t.Height - 1 - r Step r
             For x As Integer = r To t.Width - 1 - r Step r
                 Dim p As Point = halo.AnalizePeakPos(x, y, r)
-                If t.Img(p.X, p.Y, eRGB.Green) >= My.Settings.StarThreshold * 256 Then peaks.Add(p)
+                If t.Img(p.X, p.Y, eRGB.Green) >= (255 - My.Settings.StarThreshold) * 256 Then peaks.Add(p)
             Next
         Next
         For Each p As Point In peaks
