@@ -705,6 +705,8 @@ Partial Public Class MainForm
     Private Sub CmdStat_StarMaskEnabledChanged(sender As Object, Checked As Boolean) Handles CmdStat.StarMaskEnabledChanged
         mnuStarMask.Enabled = Checked
         tsmStarMask.Enabled = Checked
+        mnuStarMaskRev.Enabled = Checked
+        tsmStarMaskRev.Enabled = Checked
     End Sub
     Private Sub CmdStat_StarOnlyEnabledChanged(sender As Object, Checked As Boolean) Handles CmdStat.StarOnlyEnabledChanged
         mnuStarOnly.Enabled = Checked

@@ -38,7 +38,10 @@ Public Class ProcessJobsTests
     <Fact>
     Public Sub StarMask_StarsFarBrighterThanTheStarlessImage_StayIn16BitRange()
         Mf.LoadImage(MakeImage("stars.tif", {1000}, {60000}), 0)
+        ' Both forms need the two images: they are enabled together.
+        Assert.False(Mf.mnuStarMaskRev.Enabled Or Mf.tsmStarMaskRev.Enabled)
         Mf.LoadImage(MakeImage("starless.tif", {1000}), 1)
+        Assert.True(Mf.mnuStarMask.Enabled And Mf.mnuStarMaskRev.Enabled And Mf.tsmStarMaskRev.Enabled)
         Mf.mnuStarMask.PerformClick()
         Assert.Equal(0, Mf.Tiff3.ImgBuf.Min())
         Assert.Equal(0, Mf.Tiff3.ImgBuf(10 * 40 + 10))
