@@ -521,7 +521,7 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Erases the detected stars of the work image. The mask is put back afterwards, because the
-    ''' soft-filter and guide-error jobs read the star areas from it.
+    ''' soft-filter and guide-error jobs read the star areas from it, but no longer drawn.
     ''' </summary>
     Private Sub cmdRemoveStar(sender As Object, e As EventArgs) Handles mnuRemoveStar.Click, tsmRemoveStar.Click, mbtRemoveStar.Click
         If PanelPicture2.IsEmpty Then Exit Sub
@@ -532,6 +532,7 @@ Partial Public Class MainForm
         Edge.RepairMode = RepairMode
         If Edge.RemoveStar(New Rectangle(0, 0, Tiff2.Width, Tiff2.Height)) Then mSeizoShokyoZumi = True
         Tiff2.MaskBuffer = mask
+        PanelPicture2.ShowMask = False
         Tiff2.ClearBmpBuf()
         SetGeneratedFilename(1, 1, eJob.StarRemove)
         PanelPicture2.Redraw()

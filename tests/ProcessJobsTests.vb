@@ -68,4 +68,15 @@ Public Class ProcessJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub RemoveStar_ErasesTheStarAndShowsTheResultWithoutTheMaskOverlay()
+        Mf.LoadImage(MakeImage("one.tif", {1000}, {60000}), 0)
+        Mf.mnuStarDetect.PerformClick()
+        Assert.True(Mf.PanelPicture2.ShowMask)
+        Mf.mnuRemoveStar.PerformClick()
+        Assert.InRange(Mf.Tiff2.ImgBuf(10 * 40 + 10), 900, 1100)
+        Assert.NotEqual(0, Mf.Tiff2.GetMask(10, 10))
+        Assert.False(Mf.PanelPicture2.ShowMask)
+    End Sub
+
 End Class
