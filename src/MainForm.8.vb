@@ -215,6 +215,8 @@ Partial Public Class MainForm
         tsmAOO2SAO.Enabled = spp = 3
         tsmRGBChannelMixer.Enabled = spp = 3
         tsmRGBChannelMixer2.Enabled = spp = 3
+        mnuBaseLevelStretch.Enabled = cur
+        tsmBaseLevelStretch.Enabled = cur
         mnuBaseLevelStretch.Checked = cur AndAlso CurPanelPicture.Tiff.BaseLevelStretched
         tsmBaseLevelStretch.Checked = mnuBaseLevelStretch.Checked
         ShowFormText()

@@ -1,0 +1,44 @@
+''' <summary>
+''' The Process menu's colour and image jobs, through MainForm as the program joins them (Xvfb).
+''' </summary>
+Public Class ColourJobsTests
+    Implements IDisposable
+
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "cjt_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Mf As New MainForm
+
+    Public Sub New()
+        Directory.CreateDirectory(Dir)
+        Mf.Show()
+        Application.DoEvents()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Mf.Dispose()
+        Directory.Delete(Dir, True)
+    End Sub
+
+    ''' <summary>
+    ''' 基礎レベル補正 on an empty tab threw (and ended the program); with an image it toggles.
+    ''' </summary>
+    <Fact>
+    Public Sub BaseLevelToggle_DisabledOnAnEmptyTab_TogglesALoadedFits()
+        Assert.False(Mf.mnuBaseLevelStretch.Enabled)
+        Dim t As New cTiff(8, 8, 16, 1)
+        For i As Integer = 0 To t.ImgBuf.Length - 1
+            t.ImgBuf(i) = 1000 + i * 10
+        Next
+        Dim file As String = Path.Combine(Dir, "a.fts")
+        Assert.False(t.Save(file), t.ErrorDescription)
+        Mf.LoadImage(file, 0)
+        Assert.True(Mf.mnuBaseLevelStretch.Enabled)
+        Dim stretched As Boolean = Mf.Tiff1.BaseLevelStretched
+        Dim v As Single = Mf.Tiff1.ImgBuf(0)
+        Mf.mnuBaseLevelStretch.PerformClick()
+        Assert.NotEqual(stretched, Mf.Tiff1.BaseLevelStretched)
+        Assert.Equal(Mf.Tiff1.BaseLevelStretched, Mf.mnuBaseLevelStretch.Checked)
+        Mf.mnuBaseLevelStretch.PerformClick()
+        Assert.Equal(v, Mf.Tiff1.ImgBuf(0), 1)
+    End Sub
+
+End Class
