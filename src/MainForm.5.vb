@@ -806,6 +806,8 @@ Partial Public Class MainForm
         ' and toolbar items.
         CmdStat.ChangeToMonoEnabled = False
         CmdStat.ChangeToRGBEnabled = True
+        ' The file label and every item that depends on the sample count follow the new image.
+        PanelPicture_FileNameChanged(CurPanelPicture, EventArgs.Empty)
     End Sub
 
     Private Sub ChangeToRGB(sender As Object, e As EventArgs) Handles tsmChangeToRGB.Click, mnuChangeToRGB.Click
@@ -815,6 +817,7 @@ Partial Public Class MainForm
         Cursor = Cursors.Default
         CmdStat.ChangeToMonoEnabled = True
         CmdStat.ChangeToRGBEnabled = False
+        PanelPicture_FileNameChanged(CurPanelPicture, EventArgs.Empty)
     End Sub
 
 #End Region

@@ -41,4 +41,29 @@ Public Class ColourJobsTests
         Assert.Equal(v, Mf.Tiff1.ImgBuf(0), 1)
     End Sub
 
+
+    ''' <summary>
+    ''' Mono and RGB conversion: the luminance mix, and the items that depend on the sample count follow.
+    ''' </summary>
+    <Fact>
+    Public Sub ChangeToMonoAndBack_ItemsFollowTheSampleCount()
+        Dim t As New cTiff(2, 2, 16, 3)
+        For i As Integer = 0 To t.ImgBuf.Length - 1 Step 3
+            t.ImgBuf(i) = 10000 : t.ImgBuf(i + 1) = 20000 : t.ImgBuf(i + 2) = 30000
+        Next
+        Dim file As String = Path.Combine(Dir, "c.tif")
+        Assert.False(t.Save(file), t.ErrorDescription)
+        Mf.LoadImage(file, 0)
+        Mf.mnuChangeToMono.PerformClick()
+        Assert.Equal(1, Mf.Tiff1.SamplesPerPixel)
+        Assert.Equal(0.299 * 10000 + 0.587 * 20000 + 0.114 * 30000, Mf.Tiff1.ImgBuf(0), 1)
+        Assert.False(Mf.mnuCreateSatImage.Enabled)
+        Assert.False(Mf.tsmRGBChannelMixer2.Enabled)
+        Assert.True(Mf.mnuDebayer.Enabled)
+        Mf.mnuChangeToRGB.PerformClick()
+        Assert.Equal(3, Mf.Tiff1.SamplesPerPixel)
+        Assert.True(Mf.mnuCreateSatImage.Enabled)
+        Assert.False(Mf.mnuDebayer.Enabled)
+    End Sub
+
 End Class
