@@ -806,7 +806,9 @@ Partial Public Class MainForm
         ' and toolbar items.
         CmdStat.ChangeToMonoEnabled = False
         CmdStat.ChangeToRGBEnabled = True
-        ' The file label and every item that depends on the sample count follow the new image.
+        ' Unsaved, and the file label and every item that depends on the sample count follow the
+        ' new image.
+        CurPanelPicture.IsSaved = False
         PanelPicture_FileNameChanged(CurPanelPicture, EventArgs.Empty)
     End Sub
 
@@ -817,6 +819,7 @@ Partial Public Class MainForm
         Cursor = Cursors.Default
         CmdStat.ChangeToMonoEnabled = True
         CmdStat.ChangeToRGBEnabled = False
+        CurPanelPicture.IsSaved = False
         PanelPicture_FileNameChanged(CurPanelPicture, EventArgs.Empty)
     End Sub
 

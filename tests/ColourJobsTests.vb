@@ -43,7 +43,8 @@ Public Class ColourJobsTests
 
 
     ''' <summary>
-    ''' Mono and RGB conversion: the luminance mix, and the items that depend on the sample count follow.
+    ''' Mono and RGB conversion: the luminance mix; the image is unsaved and the items that depend on
+    ''' the sample count follow.
     ''' </summary>
     <Fact>
     Public Sub ChangeToMonoAndBack_ItemsFollowTheSampleCount()
@@ -57,6 +58,8 @@ Public Class ColourJobsTests
         Mf.mnuChangeToMono.PerformClick()
         Assert.Equal(1, Mf.Tiff1.SamplesPerPixel)
         Assert.Equal(0.299 * 10000 + 0.587 * 20000 + 0.114 * 30000, Mf.Tiff1.ImgBuf(0), 1)
+        Assert.False(Mf.PanelPicture1.IsSaved)
+        Assert.EndsWith(" *", Mf.Text)
         Assert.False(Mf.mnuCreateSatImage.Enabled)
         Assert.False(Mf.tsmRGBChannelMixer2.Enabled)
         Assert.True(Mf.mnuDebayer.Enabled)
