@@ -280,7 +280,13 @@ Public Class frm2FileModeSelect
     End Sub
 
     Private Sub frm2FileModeSelect_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-
+        ' Off Windows (Mono) a right-aligned NumericUpDown shows only its first digit, so the
+        ' percentages are left-aligned there.
+        If Environment.OSVersion.Platform <> PlatformID.Win32NT Then
+            For Each nud As NumericUpDown In Controls.OfType(Of NumericUpDown)()
+                nud.TextAlign = HorizontalAlignment.Left
+            Next
+        End If
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
