@@ -174,7 +174,7 @@ Public Class frmFocusAnalyzer
         Dim Step_Focus_Pos As Integer = Integer.Parse(txtFocusStep.Text)
         FocusSampleImages.Clear()
         For cnt As Integer = 0 To li.Count - 1
-            Dim tiff As New cFocusSampleImage(li(cnt), BayerNumber)
+            Dim tiff As New cFocusSampleImage(li(cnt), If(chkBayer.Checked, BayerNumber, -1))
             tiff.ScanMinMax()
             tiff.FocusPosition = FocusPosition
             FocusPosition += Step_Focus_Pos
@@ -358,10 +358,13 @@ Public Class frmFocusAnalyzer
     End Sub
 
     Public Sub AddLog(text As String, Obj As Object)
+        AddLog(String.Format(text, Obj))
     End Sub
     Public Sub AddLog(text As String, Obj As Object, Obj2 As Object)
+        AddLog(String.Format(text, Obj, Obj2))
     End Sub
     Public Sub AddLog(text As String, Obj As Object, Obj2 As Object, Obj3 As Object)
+        AddLog(String.Format(text, Obj, Obj2, Obj3))
     End Sub
 
     Private Sub picResult_Paint(sender As Object, e As PaintEventArgs) Handles picResult.Paint
@@ -380,6 +383,9 @@ Public Class frmFocusAnalyzer
         maxIm.InspectWindows()
         focusInfinity.InspectWindows()
         TextBox1.Text = focusInfinity.HandleStr
+        ' The focuser buttons (hidden in the designer) show only when the focuser program was found.
+        btnUp.Visible = focusInfinity.IsStandby
+        btnDown.Visible = focusInfinity.IsStandby
     End Sub
 
     Private Sub frmFocusAnalyzer_Closing(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing

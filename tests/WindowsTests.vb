@@ -1,0 +1,97 @@
+Imports System.Reflection
+
+''' <summary>
+''' The windows MainForm opens, each through its own code on images made here (forms: run under Xvfb).
+''' The focuser test needs the user32 stand-in stubs/user32.c (libuser32.so, built with the program).
+''' </summary>
+Public Class WindowsTests
+    Implements IDisposable
+
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "wintest_" & Guid.NewGuid().ToString("N"))
+
+    Shared Sub New()
+        ' xunit loads FlatAide.dll from a shadow copy; Mono looks for the dllmap target beside it.
+        Dim asm As Assembly = GetType(cWindowInfo).Assembly
+        Dim built As String = Path.Combine(Path.GetDirectoryName(New Uri(asm.CodeBase).LocalPath), "libuser32.so")
+        Dim loaded As String = Path.Combine(Path.GetDirectoryName(asm.Location), "libuser32.so")
+        If Not File.Exists(loaded) Then File.Copy(built, loaded)
+    End Sub
+
+    Public Sub New()
+        Directory.CreateDirectory(Dir)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Directory.Delete(Dir, True)
+    End Sub
+
+    ''' <summary>A 16-bit mono image of background bg plus f(x, y).</summary>
+    Private Function MakeTiff(w As Integer, h As Integer, bg As Single, f As Func(Of Integer, Integer, Single)) As cTiff
+        Dim t As New cTiff(w, h, 16, 1)
+        For y As Integer = 0 To h - 1
+            For x As Integer = 0 To w - 1
+                t.ImgBuf(y * w + x) = bg + f(x, y)
+            Next
+        Next
+        Return t
+    End Function
+
+    Private Function SaveTiff(t As cTiff, name As String) As String
+        Dim file As String = Path.Combine(Dir, name)
+        Assert.False(t.Save(file), t.ErrorDescription)
+        Return file
+    End Function
+
+    Private Shared Function Field(Of T)(o As Object, name As String) As T
+        Return CType(o.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(o), T)
+    End Function
+
+    <Fact>
+    Public Sub FocusAnalyzer_FitFindsBestPositionOfBlurredStars()
+        ' Star sigma grows as the square of the distance from position 320, so the fit's minimum is 320.
+        For i As Integer = 0 To 4
+            Dim pos As Double = 100 + 100 * i
+            Dim s As Double = 1.5 + 0.5 * ((pos - 320) / 100) ^ 2
+            SaveTiff(MakeTiff(64, 64, 1000, Function(x, y) CSng(30000 * Math.Exp(-((x - 32) ^ 2 + (y - 32) ^ 2) / (2 * s * s)))), "focus" & i & ".tif")
+        Next
+        Using frm As New frmFocusAnalyzer
+            frm.Show()
+            frm.chkBayer.Checked = False
+            frm.txtFolder.Text = Dir
+            frm.txtFileName.Text = "focus*.tif"
+            frm.txtFocusStart.Text = "100"
+            frm.txtFocusStep.Text = "100"
+            frm.Button1.PerformClick()
+            Using bmp As New Bitmap(frm.picResult.Width, frm.picResult.Height)
+                Using g As Graphics = Graphics.FromImage(bmp)
+                    frm.DispGraph(g)
+                End Using
+                ' The estimated position is the full-height LimeGreen line.
+                Dim r As Rectangle = Field(Of Rectangle)(frm, "グラフ矩形領域")
+                Dim best As Integer = -1, bestCount As Integer = 0
+                For x As Integer = r.Left To r.Right
+                    Dim cnt As Integer = 0
+                    For y As Integer = r.Top To r.Bottom
+                        If bmp.GetPixel(x, y).ToArgb() = Color.LimeGreen.ToArgb() Then cnt += 1
+                    Next
+                    If cnt > bestCount Then best = x : bestCount = cnt
+                Next
+                Dim estimated As Double = 100 + (best - r.X) / r.Width * 400
+                Assert.InRange(estimated, 300, 340)
+            End Using
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FocusAnalyzer_UpButtonMovesFocuserOneStep()
+        Using frm As New frmFocusAnalyzer
+            frm.Show()
+            Dim fi As cFocusInfinity = Field(Of cFocusInfinity)(frm, "focusInfinity")
+            Assert.True(fi.IsStandby)
+            Dim before As Double = fi.CurrentPosition
+            frm.btnUp.PerformClick()
+            Assert.Equal(before + fi.FocusStep, fi.CurrentPosition, 3)
+            Assert.EndsWith(String.Format("{0:F3}", before + fi.FocusStep) & vbCrLf, frm.TextBox1.Text)
+        End Using
+    End Sub
+End Class
