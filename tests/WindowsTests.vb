@@ -94,4 +94,74 @@ Public Class WindowsTests
             Assert.EndsWith(String.Format("{0:F3}", before + fi.FocusStep) & vbCrLf, frm.TextBox1.Text)
         End Using
     End Sub
+    ''' <summary>Closes every message box that opens while action runs.</summary>
+    Private Shared Sub AnswerMessageBoxes(action As Action)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                   If f.GetType().Name.Contains("MessageBox") Then
+                                       f.Close()
+                                   End If
+                               Next
+                           End Sub
+        t.Start()
+        Try
+            action()
+        Finally
+            t.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BatchProcess_SubtractsReferenceFileFromEachFile()
+        Dim target As String = SaveTiff(MakeTiff(16, 8, 1000, Function(x, y) 40 * x + 7 * y), "light.tif")
+        Dim reference As String = SaveTiff(MakeTiff(16, 8, 200, Function(x, y) 3 * x * y), "dark.tif")
+        Dim outDir As String = Path.Combine(Dir, "out")
+        Using frm As New frmBatchProcess
+            frm.Show()
+            frm.radFile.Checked = True
+            frm.cboFileEnzanKind.SelectedIndex = 1
+            frm.txtCalcImageFile.Text = reference
+            frm.txtSaveFolder.Text = outDir
+            frm.ListBox1.Items.Add(target)
+            AnswerMessageBoxes(Sub() frm.btnExecute.PerformClick())
+        End Using
+        Dim result As New cTiff(Path.Combine(outDir, "light.tif"), True, False)
+        For y As Integer = 0 To 7
+            For x As Integer = 0 To 15
+                Assert.Equal(800 + 40 * x + 7 * y - 3 * x * y, result.ImgBuf(y * 16 + x), 0)
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LuminanceMeasurement_GivesMeanOfEachRegion()
+        ' Left half 100, right half 300 (a 2 x 1 grid).
+        Using frm As New frmLuminanceMeasurement
+            frm.Show()
+            frm.nudXdivision.Value = 2
+            frm.nudYDivision.Value = 1
+            frm.nudDecimalPlace.Value = 1
+            frm.Tiff = MakeTiff(32, 16, 100, Function(x, y) If(x >= 16, 200, 0))
+            Dim lines = frm.txtResult.Text.Split({vbCrLf}, StringSplitOptions.None)
+            Assert.Equal("100.0" & vbTab & "300.0", lines(1))
+            Assert.Equal("平均輝度" & vbTab & "200.0", lines(2))
+            frm.chkNormarize.Checked = True
+            lines = frm.txtResult.Text.Split({vbCrLf}, StringSplitOptions.None)
+            Assert.Equal("50.0" & vbTab & "150.0", lines(1))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Gradient_RemovesLinearGradient()
+        Dim tiff As cTiff = MakeTiff(200, 150, 2000, Function(x, y) 10 * x + 4 * y)
+        Using frm As New frmGradient
+            frm.Tiff = tiff
+            frm.Show()
+            frm.chkSplineCorrect.Checked = False
+            frm.ApplysourceTif()
+        End Using
+        Dim mn As Single = tiff.ImgBuf.Min(), mx As Single = tiff.ImgBuf.Max()
+        Assert.InRange(mx - mn, 0, 30)
+    End Sub
 End Class
