@@ -75,8 +75,7 @@ Public Class CalibrationTests
         Dim light1 = MakeFrame("light1.fit", "60", "Light Frame", Function(x, y) 100 + (x Mod 3) * 2 + 2 * (50 + ((x + y) Mod 5) * 10) + 4000 * Vignette(x, y))
         Dim light2 = MakeFrame("light2.fit", "60", "Light Frame", Function(x, y) 100 + (x Mod 3) * 2 + 2 * (50 + ((x + y) Mod 5) * 10) + (3000 + 40 * x) * Vignette(x, y))
         Dim missing = Path.Combine(dir, "nothere.fit")
-        Dim outDir = Path.Combine(dir, "out")
-        Directory.CreateDirectory(outDir)
+        Dim outDir = Path.Combine(dir, "out", "calibrated")
 
         Using f = OpenBatchWindow()
             f.chkBias.Checked = True
@@ -93,6 +92,7 @@ Public Class CalibrationTests
             Assert.Equal(3, f.lvLight.Items.Count)
             f.btnExecute.PerformClick()
 
+            Assert.Contains("フォルダ'" & outDir & "を作成しました。", f.rtxLog.Text)
             Assert.Contains(missing & "がありません。", f.rtxLog.Text)
             Assert.Contains("2個の画像ファイルを補正しました。", f.rtxLog.Text)
             Assert.Equal(Color.Coral, f.lvLight.Items(1).ForeColor)
@@ -145,6 +145,8 @@ Public Class CalibrationTests
                                         Next
                                     End Sub
             answer.Start()
+            ' The list's menu enables its items for the selection as it opens.
+            f.ContextMenuStripDark.Show(f.lvDark, New Point(5, 5))
             f.tsmMakeMasterDark.PerformClick()
             answer.Stop()
 
@@ -156,6 +158,19 @@ Public Class CalibrationTests
             For i = 0 To W * H - 1
                 Assert.InRange(m(i), (d1(i) + d2(i) + d3(i)) / 3 - 1, (d1(i) + d2(i) + d3(i)) / 3 + 1)
             Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BiasListDelete_RemovesEverySelectedItem()
+        Using f = OpenBatchWindow()
+            f.chkBias.Checked = True
+            f.ListView_AddFiles({"a1.fit", "a2.fit", "a3.fit"}, f.lvBias)
+            f.lvBias.Items(0).Selected = True
+            f.lvBias.Items(1).Selected = True
+            f.ContextMenuStripBias.Show(f.lvBias, New Point(5, 5))
+            f.tsmDeleteBias.PerformClick()
+            Assert.Equal({"a3.fit"}, f.lvBias.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(1).Text))
         End Using
     End Sub
 
