@@ -82,7 +82,7 @@ Partial Public Class MainForm
         If Hue > newtral + 180 Then Hue -= 360
 
         Dim OutHue As Double
-        OutHue = CDbl(hueStretchSpline.Item(Hue))
+        OutHue = CDbl(hueStretchSpline.Value(Hue))
 
         '色相Outが-を表示する場合があるので直す。
         If OutHue < 0 Then
@@ -222,7 +222,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub SectionChartForm_VisibleChanged(sender As Object, e As EventArgs)
+    Private Sub SectionChartForm_VisibleChanged(sender As Object, e As EventArgs) Handles SectionChartForm.VisibleChanged
         ' Keeps the menu check in step when the chart is shown or hidden by other means.
         tsmSectionChart.Checked = SectionChartForm.Visible
     End Sub
@@ -231,7 +231,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub CurrentTiff_BeginRefreshImage(sender As Object, e As EventArgs)
+    Private Sub CurrentTiff_BeginRefreshImage(sender As Object, e As EventArgs) Handles CurrentTiff.BeginRefreshImage
         Cursor = Cursors.WaitCursor
         lblLoadOrSave.Text = "ビットマップ更新中..."
         ' Refresh and DoEvents make the status text paint before the long work blocks the UI
@@ -240,18 +240,18 @@ Partial Public Class MainForm
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
-    Private Sub CurrentTiff_EndRefreshImage(sender As Object, e As EventArgs)
+    Private Sub CurrentTiff_EndRefreshImage(sender As Object, e As EventArgs) Handles CurrentTiff.EndRefreshImage
         Cursor = Cursors.Default
         lblLoadOrSave.Text = ""
         StatusStrip1.Refresh()
         System.Windows.Forms.Application.DoEvents()
     End Sub
 
-    Private Sub CurrentTiff_BeginApplyImage(sender As Object, e As EventArgs)
+    Private Sub CurrentTiff_BeginApplyImage(sender As Object, e As EventArgs) Handles CurrentTiff.BeginApplyImage
         Cursor = Cursors.WaitCursor
     End Sub
 
-    Private Sub CurrentTiff_EndApplyImage(sender As Object, e As EventArgs)
+    Private Sub CurrentTiff_EndApplyImage(sender As Object, e As EventArgs) Handles CurrentTiff.EndApplyImage
         Cursor = Cursors.Default
     End Sub
 
@@ -455,7 +455,7 @@ Partial Public Class MainForm
     End Sub
 
 
-    Private Sub cmdToneCurve()
+    Private Sub cmdToneCurve() Handles mnuToneCurve.Click, tsmToneCurve.Click, mbtToneCurve.Click
         ToneCurveForm = New frmToneCurve
         ToneCurveForm.cboTarget.SelectedIndex = CurIndex
         With ToneCurveForm
@@ -518,10 +518,6 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub cmdToneCurve(sender As Object, e As EventArgs) Handles mnuToneCurve.Click, tsmToneCurve.Click, mbtToneCurve.Click
-
-    End Sub
-
     Private Sub mbtBlurPen_Load(sender As Object, e As EventArgs) Handles mbtBlurPen.Load
 
     End Sub
@@ -550,7 +546,7 @@ Partial Public Class MainForm
 
     End Sub
 
-    Private Sub ファイル名連番一括変更ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ファイル名連番一括変更ToolStripMenuItem.Click
+    Private Sub ファイル名連番一括変更ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ファイル名連番一括変更ToolStripMenuItem.Click, ToolStripMenuItem16.Click
         frmRenameFile.Show()
     End Sub
 
@@ -663,38 +659,6 @@ Partial Public Class MainForm
         frmBatchCorrect.Show()
     End Sub
 
-    Private Sub cmdBliurAll(sender As Object, e As EventArgs) Handles mnuBlurAll.Click, tsmBlurAll.Click, mbtBlurAll.Click
-
-    End Sub
-
-    Private Sub cmdStarSharp(sender As Object, e As EventArgs) Handles mnuStarSharp.Click, tsmStarSharp.Click, mbtStarSharp.Click
-
-    End Sub
-
-    Private Sub cmdLevelStretch(sender As Object, e As EventArgs) Handles mnuLevelStretch.Click, tsmLevelStretch.Click, mbtLevelStretch.Click
-
-    End Sub
-
-    Private Sub cmdRemoveStar(sender As Object, e As EventArgs) Handles mnuRemoveStar.Click, tsmRemoveStar.Click, mbtRemoveStar.Click
-
-    End Sub
-
-    Private Sub cmdStarDetect(sender As Object, e As EventArgs) Handles mnuStarDetect.Click, tsmStarDetect.Click, mbtStarDetect.Click
-
-    End Sub
-
-    Private Sub cmdGenerateShading(sender As Object, e As EventArgs) Handles mnuGenerateShading.Click, tsmGenerateShading.Click, mbtGenerateShading.Click
-
-    End Sub
-
-    Private Sub cmdSaveAs(sender As Object, e As EventArgs) Handles mnuSaveAs.Click, mbtSave.Click, tsmSave.Click
-
-    End Sub
-
-    Private Sub cmdLoad(sender As Object, e As EventArgs) Handles mnuLoad.Click, mbtLoad.Click, tsmLoad.Click
-
-    End Sub
-
     Private Sub mbtShadingCorrect_Load(sender As Object, e As EventArgs) Handles mbtShadingCorrect.Load
 
     End Sub
@@ -704,10 +668,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub mbtCorrectGuideErr_Load(sender As Object, e As EventArgs) Handles mbtCorrectGuideErr.Load
-
-    End Sub
-
-    Private Sub cmdShadingCorrect(sender As Object, e As EventArgs) Handles mnuShadingCorrect.Click, tsmShadingCorrect.Click, mbtShadingCorrect.Click
 
     End Sub
 
