@@ -164,4 +164,61 @@ Public Class WindowsTests
         Dim mn As Single = tiff.ImgBuf.Min(), mx As Single = tiff.ImgBuf.Max()
         Assert.InRange(mx - mn, 0, 30)
     End Sub
+    ''' <summary>Runs action while a timer hands each newly opened form of type T to answer.</summary>
+    Private Shared Sub AnswerDialog(Of T As Form)(answer As Action(Of T), action As Action)
+        Dim tm As New Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                    If TypeOf f Is T AndAlso f.Visible Then tm.Stop() : answer(CType(f, T)) : Exit For
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            action()
+        Finally
+            tm.Stop()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ImageStack_LightenKeepsBrighterPixel()
+        ' Frame 0 is brighter on even pixels, frame 1 on odd ones.
+        Dim files As New List(Of String)
+        For n As Integer = 0 To 1
+            Dim k As Integer = n
+            files.Add(SaveTiff(MakeTiff(8, 4, 1000, Function(x, y) If((y * 8 + x + k) Mod 2 = 0, 4000 + y * 8 + x, 0)), "f" & n & ".tif"))
+        Next
+        Using frm As New frmImageStack
+            frm.Show()
+            frm.radBrighter.Checked = True
+            frm.radOutput3.Checked = True
+            frm.LiveViewInterval = 0
+            frm.ListBox1.Items.AddRange(files.ToArray())
+            AnswerMessageBoxes(Sub() frm.btnExecute.PerformClick())
+        End Using
+        Dim result As cTiff = FlatAide.My.MyProject.Forms.MainForm.PanelPicture3.Tiff
+        For i As Integer = 0 To 31
+            Assert.Equal(5000 + i, result.ImgBuf(i), 0)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub SelectBayerPattern_ChoiceDebayersRGGBFrameIntoChosenTab()
+        ' R 1000 on even rows/columns, B 3000 on odd ones, G 2000 between.
+        Dim cfa As String = SaveTiff(MakeTiff(8, 6, 1000, Function(x, y) If(x Mod 2 = y Mod 2, If(x Mod 2 = 0, 0, 2000), 1000)), "cfa.tif")
+        Using mf As New MainForm
+            mf.Show()
+            Assert.Equal(0, mf.LoadImage(cfa, 0))
+            AnswerDialog(Of frmSelectBayerPattern)(Sub(d)
+                                                        d.cboBayerPattern.SelectedIndex = eBayerPattern.RGGB
+                                                        d.RadioButtonTab1.Checked = True
+                                                        d.Button1.PerformClick()
+                                                    End Sub, Sub() mf.mnuDebayer.PerformClick())
+            Dim rgb As cTiff = mf.Tiff2
+            Assert.Equal(3, rgb.SamplesPerPixel)
+            For i As Integer = 0 To 8 * 6 - 1
+                Assert.Equal({1000.0F, 2000.0F, 3000.0F}, {rgb.ImgBuf(i * 3), rgb.ImgBuf(i * 3 + 1), rgb.ImgBuf(i * 3 + 2)})
+            Next
+        End Using
+    End Sub
 End Class
