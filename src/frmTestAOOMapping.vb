@@ -320,6 +320,11 @@ Public Class frmTestAOOMapping
         SplineControl1.SplineControlData = spHH
 
         LoadComplete = True
+        ' The window is larger than a 1280x1024 screen (more so once scaled to a larger font): it
+        ' is kept within the screen and scrolls, so OK and Cancel stay reachable.
+        Dim area As Rectangle = Screen.FromControl(Me).WorkingArea
+        Me.AutoScroll = True
+        Me.Bounds = Rectangle.Intersect(Me.Bounds, area)
 
 
         ' Setting txtSource.Text in the designer may already have loaded a thumbnail, so it is
@@ -406,6 +411,7 @@ Public Class frmTestAOOMapping
         btnOK.Visible = True
         btnCancel.Visible = True
         Me.CancelButton = btnCancel
+        Me.AcceptButton = btnOK
     End Sub
 
     ''' <summary>
