@@ -226,7 +226,7 @@ Partial Public Class MainForm
         Dim HSVTable As New cTiff("G:\Users\user1\Pictures\Photo\2015-10-21 富士宮五合目 s240\work\hsvtable1.tif", False, False)
         Dim fR, fG, fB, fH, fS, fV As Double
 
-        If PanelPicture1.IsEmpty Then Exit Sub
+        If PanelPicture1.IsEmpty OrElse HSVTable.IsEmpty Then Exit Sub
 
         ' There is one entry per 0.1 degree of hue, and a hue H maps to index floor(H*10). For
         ' example, 123.45 maps to 1234, and the index stays in range only for hues below 360.

@@ -1,0 +1,106 @@
+''' <summary>
+''' MainForm's load jobs and hidden test menu, through MainForm as the program joins them (Xvfb).
+''' Each modal dialog a job opens is closed by the test's timer.
+''' </summary>
+Public Class MainFormJobsTests
+    Implements IDisposable
+
+    Private ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "mfjobs_" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly Mf As New MainForm
+    Private ReadOnly Shown As New List(Of String)
+    Private WithEvents Closer As New System.Windows.Forms.Timer With {.Interval = 100}
+
+    Public Sub New()
+        Directory.CreateDirectory(Dir)
+        Mf.Show()
+        Application.DoEvents()
+        Closer.Start()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Closer.Dispose()
+        Mf.Dispose()
+        Directory.Delete(Dir, True)
+    End Sub
+
+    ''' <summary>Presses the OK button of every modal dialog open (a MsgBox, frmTileLoad).</summary>
+    Private Sub Closer_Tick(sender As Object, e As EventArgs) Handles Closer.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
+            If f Is Mf OrElse Not f.Modal Then Continue For
+            Shown.Add(f.GetType.Name)
+            Dim ok As Button = FindOK(f)
+            If ok IsNot Nothing Then ok.PerformClick() Else f.Close()
+        Next
+    End Sub
+
+    Private Shared Function FindOK(c As Control) As Button
+        For Each x As Control In c.Controls
+            If TypeOf x Is Button AndAlso DirectCast(x, Button).DialogResult = DialogResult.OK Then Return x
+            Dim b As Button = FindOK(x)
+            If b IsNot Nothing Then Return b
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>A w×h 16-bit mono file whose pixel 0 is v and the rest 1000.</summary>
+    Private Function MakeMono(name As String, w As Integer, h As Integer, v As Single) As String
+        Dim t As New cTiff(w, h, 16, 1)
+        For i As Integer = 0 To t.ImgBuf.Length - 1
+            t.ImgBuf(i) = 1000
+        Next
+        t.ImgBuf(0) = v
+        Dim file As String = Path.Combine(Dir, name)
+        Assert.False(t.Save(file), t.ErrorDescription)
+        Return file
+    End Function
+
+    <Fact>
+    Public Sub MultiChannelLoad_AboveTheFreeLimitIsRefused_BelowGoesOn()
+        Dim big As String = MakeMono("big.fts", 2950, 2900, 5000)
+        Assert.Equal(-1, Mf.MultiChannelLoadImage(big, big, big))
+        Assert.Contains("MessageBoxForm", Shown)
+        Assert.True(Mf.CurPanelPicture.IsEmpty)
+
+        Shown.Clear()
+        Dim f As String() = {MakeMono("r.fts", 2900, 2900, 10000), MakeMono("g.fts", 2900, 2900, 20000), MakeMono("b.fts", 2900, 2900, 30000)}
+        Assert.Equal(0, Mf.MultiChannelLoadImage(f(0), f(1), f(2)))
+        Assert.Empty(Shown)
+        Assert.Equal({10000.0F, 20000, 30000, 1000, 1000, 1000}, Mf.CurPanelPicture.Tiff.ImgBuf.Take(6))
+    End Sub
+
+    <Fact>
+    Public Sub MultiChannelLoad_ThreeMonoFilesGiveOneChannelEach()
+        Using dlg As New DlgMultiChannelLoad
+            dlg.FileName1 = MakeMono("c0.tif", 2, 1, 10000)
+            dlg.FileName2 = MakeMono("c1.tif", 2, 1, 20000)
+            dlg.FileName3 = MakeMono("c2.tif", 2, 1, 30000)
+            Mf.CurIndex = 1
+            Assert.Equal(0, Mf.MultiChannelLoadImage(dlg))
+            Assert.Equal({10000.0F, 20000, 30000, 1000, 1000, 1000}, Mf.Tiff2.ImgBuf)
+            Assert.Equal(dlg.FileName, Mf.PanelPicture2.FileName)
+            Assert.StartsWith(Path.Combine(Dir, "c0_"), dlg.FileName)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TileLoad_2x1_JoinsTwoImagesSideBySide()
+        Dim frm As frmTileLoad = FlatAide.My.MyProject.Forms.frmTileLoad
+        frm.nudMosX.Value = 2
+        frm.nudMosY.Value = 1
+        frm.cboRotation.SelectedIndex = 0
+        frm.txtMosaicFileName.Text = ""
+        frm.Item(0, 0) = MakeMono("a.tif", 2, 2, 100)
+        frm.Item(1, 0) = MakeMono("b.tif", 2, 2, 300)
+        Mf.tsmTileLoad.PerformClick()
+        Assert.Contains("frmTileLoad", Shown)
+        Assert.Equal({100.0F, 1000, 300, 1000, 1000, 1000, 1000, 1000}, Mf.Tiff1.ImgBuf)
+        Assert.Equal(Path.Combine(Dir, "a_mosaic.tif"), Mf.PanelPicture1.FileName)
+    End Sub
+
+    <Fact>
+    Public Sub HiddenTestMenu_RunsWithoutItsDeveloperFile()
+        Mf.LoadImage(MakeMono("m.tif", 4, 4, 100), 0)
+        Mf.NarrowColorToolStripMenuItem.PerformClick()
+        Assert.True(Mf.PanelPicture2.IsEmpty)
+    End Sub
+End Class
