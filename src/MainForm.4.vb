@@ -204,7 +204,7 @@ Partial Public Class MainForm
                 Dim result As MsgBoxResult = MsgBox(FileNameWithoutExtension & extension & " は既に存在しています。" & vbCrLf & "上書きしますか?", MsgBoxStyle.YesNo, "名前を付けて保存の確認")
                 If result = MsgBoxResult.No Then Exit Sub
             End If
-            pp.FileName = DirectoryName & "\" & FileNameWithoutExtension & extension
+            pp.FileName = Path.Combine(DirectoryName, FileNameWithoutExtension & extension)
             Try
                 My.Settings.RecentPath = DirectoryName
             Catch ex As Exception

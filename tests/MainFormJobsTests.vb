@@ -23,7 +23,7 @@ Public Class MainFormJobsTests
         Directory.Delete(Dir, True)
     End Sub
 
-    ''' <summary>Presses the OK button of every modal dialog open (a MsgBox, frmTileLoad).</summary>
+    ''' <summary>Presses the OK (or Save) button of every modal dialog open (a MsgBox, frmTileLoad, the save dialog).</summary>
     Private Sub Closer_Tick(sender As Object, e As EventArgs) Handles Closer.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray
             If f Is Mf OrElse Not f.Modal Then Continue For
@@ -35,7 +35,7 @@ Public Class MainFormJobsTests
 
     Private Shared Function FindOK(c As Control) As Button
         For Each x As Control In c.Controls
-            If TypeOf x Is Button AndAlso DirectCast(x, Button).DialogResult = DialogResult.OK Then Return x
+            If TypeOf x Is Button AndAlso (DirectCast(x, Button).DialogResult = DialogResult.OK OrElse x.Text = "Save") Then Return x
             Dim b As Button = FindOK(x)
             If b IsNot Nothing Then Return b
         Next
@@ -95,6 +95,18 @@ Public Class MainFormJobsTests
         Assert.Contains("frmTileLoad", Shown)
         Assert.Equal({100.0F, 1000, 300, 1000, 1000, 1000, 1000, 1000}, Mf.Tiff1.ImgBuf)
         Assert.Equal(Path.Combine(Dir, "a_mosaic.tif"), Mf.PanelPicture1.FileName)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAs_Jpeg_WritesTheFileItIsNamedAfterAndReloads()
+        Mf.LoadImage(MakeMono("s.tif", 6, 4, 60000), 0)
+        Dim jpg As String = Path.Combine(Dir, "s.jpg")
+        Mf.PanelPicture1.FileName = jpg
+        Mf.mnuSaveAs.PerformClick()
+        Assert.Equal(jpg, Mf.PanelPicture1.FileName)
+        Assert.True(Mf.PanelPicture1.IsSaved)
+        Assert.Equal(0, Mf.LoadImage(jpg, 1))
+        Assert.Equal(New Size(6, 4), Mf.Tiff2.Size)
     End Sub
 
     <Fact>
