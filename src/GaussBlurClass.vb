@@ -327,7 +327,7 @@ Public Class GaussBlurClass
         ' read real neighbours.
         Dim rect As New Rectangle(cx - cr - Rm, cy - cr - Rm, cr * 2 + Wm, cr * 2 + Wm)
 
-        ' Only the left and top are clipped. The width or height shrinks by the part that lay off
+        ' The box is clipped to the image: the width or height shrinks by the part that lay off
         ' the image.
         If rect.X < 0 Then
             Dim x As Integer = rect.X
@@ -339,6 +339,7 @@ Public Class GaussBlurClass
             rect.Height += rect.Y
             rect.Y = 0
         End If
+        rect.Intersect(New Rectangle(0, 0, mTiff.Width, mTiff.Height))
 
         Dim srcBuf(rect.Width * rect.Height * sp - 1) As Integer
         Dim i As Integer = 0

@@ -110,6 +110,17 @@ Public Class MainFormJobsTests
     End Sub
 
     <Fact>
+    Public Sub BlurPen_AtTheBottomRightCornerBlursInsideTheImage()
+        Dim t As New cTiff(MakeMono("c.tif", 12, 12, 1000), False, False)
+        t.ImgBuf(10 * 12 + 10) = 60000
+        ' The pen's filter (PanelPicture.PutBlur), its disc reaching past the right and bottom edges.
+        Call New GaussBlurClass(t).CircleGaussFilter(5, 11, 11, 4)
+        Assert.InRange(t.ImgBuf(10 * 12 + 10), 1001, 59999)
+        Assert.True(t.ImgBuf(11 * 12 + 11) > 1000)
+        Assert.Equal(1000, t.ImgBuf(12 * 5 + 5), 0)
+    End Sub
+
+    <Fact>
     Public Sub HiddenTestMenu_RunsWithoutItsDeveloperFile()
         Mf.LoadImage(MakeMono("m.tif", 4, 4, 100), 0)
         Mf.NarrowColorToolStripMenuItem.PerformClick()
