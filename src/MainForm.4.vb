@@ -506,6 +506,8 @@ Partial Public Class MainForm
     Private Sub PanelPicture_FileNameChanged(sender As Object, e As EventArgs) Handles PanelPicture1.FileNameChanged, PanelPicture2.FileNameChanged, PanelPicture3.FileNameChanged
         Dim pp As PanelPicture
         pp = sender
+        ' The status bar tells of the current tab only.
+        If CurPanelPicture IsNot Nothing AndAlso pp IsNot CurPanelPicture Then ChangeStatus() : Exit Sub
         lblFileName.Text = Path.GetFileName(pp.FileName)
         Dim tiff1 As cTiff = pp.Tiff
         Dim Str As String

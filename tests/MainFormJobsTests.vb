@@ -110,6 +110,19 @@ Public Class MainFormJobsTests
     End Sub
 
     <Fact>
+    Public Sub Crop_CutsEverySameSizeTabAndTheStatusBarNamesTheCurrentOne()
+        Mf.LoadImage(MakeMono("a.tif", 20, 10, 500), 0)
+        Mf.LoadImage(MakeMono("b.tif", 20, 10, 700), 1)
+        Mf.mbtTriming.Checked = True
+        Mf.PanelPicture2.SelectedImgRect = New Rectangle(0, 0, 8, 5)
+        Mf.tsmTriming.PerformClick()
+        Assert.Equal(New Size(8, 5), Mf.Tiff1.Size)
+        Assert.Equal(New Size(8, 5), Mf.Tiff2.Size)
+        Assert.Equal(700, Mf.Tiff2.ImgBuf(0), 0)
+        Assert.Equal("b.tif", Mf.lblFileName.Text)
+    End Sub
+
+    <Fact>
     Public Sub BlurPen_AtTheBottomRightCornerBlursInsideTheImage()
         Dim t As New cTiff(MakeMono("c.tif", 12, 12, 1000), False, False)
         t.ImgBuf(10 * 12 + 10) = 60000
