@@ -292,11 +292,13 @@ Partial Public Class MainForm
 
                         .Tiff.Rotate90()
 
+                        .ZoomFit()
                         .Redraw()
                     End If
                 End If
             End With
         Next i
+        TabControl1_SelectedIndexChanged(Me, e)
     End Sub
 
     Private Sub mnuRotate270_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRotate270.Click, tsmRotate270.Click
@@ -311,11 +313,13 @@ Partial Public Class MainForm
 
                         .Tiff.Rotate270()
 
+                        .ZoomFit()
                         .Redraw()
                     End If
                 End If
             End With
         Next i
+        TabControl1_SelectedIndexChanged(Me, e)
     End Sub
 
     Private Sub mnuRotate180_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRotate180.Click, tsmRotate180.Click

@@ -110,6 +110,14 @@ Public Class MainFormJobsTests
     End Sub
 
     <Fact>
+    Public Sub Rotate90_ShowsThePanelInItsNewShape()
+        Mf.LoadImage(MakeMono("r.tif", 40, 10, 500), 0)
+        Mf.mnuRotate90.PerformClick()
+        Assert.StartsWith("10*40 ", Mf.lblFileBppInfo.Text)
+        Assert.True(Mf.PanelPicture1.Pb1.Height > Mf.PanelPicture1.Pb1.Width)
+    End Sub
+
+    <Fact>
     Public Sub Crop_CutsEverySameSizeTabAndTheStatusBarNamesTheCurrentOne()
         Mf.LoadImage(MakeMono("a.tif", 20, 10, 500), 0)
         Mf.LoadImage(MakeMono("b.tif", 20, 10, 700), 1)
