@@ -205,7 +205,7 @@ Partial Public Class MainForm
                 Dim result As MsgBoxResult = MsgBox(FileNameWithoutExtension & extension & " は既に存在しています。" & vbCrLf & "上書きしますか?", MsgBoxStyle.YesNo, "名前を付けて保存の確認")
                 If result = MsgBoxResult.No Then Exit Sub
             End If
-            pp.FileName = DirectoryName & "\" & FileNameWithoutExtension & extension
+            pp.FileName = Path.Combine(DirectoryName, FileNameWithoutExtension & extension)
             Try
                 My.Settings.RecentPath = DirectoryName
             Catch ex As Exception
@@ -507,6 +507,8 @@ Partial Public Class MainForm
     Private Sub PanelPicture_FileNameChanged(sender As Object, e As EventArgs) Handles PanelPicture1.FileNameChanged, PanelPicture2.FileNameChanged, PanelPicture3.FileNameChanged
         Dim pp As PanelPicture
         pp = sender
+        ' The status bar tells of the current tab only.
+        If CurPanelPicture IsNot Nothing AndAlso pp IsNot CurPanelPicture Then ChangeStatus() : Exit Sub
         lblFileName.Text = Path.GetFileName(pp.FileName)
         Dim tiff1 As cTiff = pp.Tiff
         Dim Str As String

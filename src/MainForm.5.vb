@@ -808,6 +808,10 @@ Partial Public Class MainForm
         ' and toolbar items.
         CmdStat.ChangeToMonoEnabled = False
         CmdStat.ChangeToRGBEnabled = True
+        ' Unsaved, and the file label and every item that depends on the sample count follow the
+        ' new image.
+        CurPanelPicture.IsSaved = False
+        PanelPicture_FileNameChanged(CurPanelPicture, EventArgs.Empty)
     End Sub
 
     Private Sub ChangeToRGB(sender As Object, e As EventArgs) Handles tsmChangeToRGB.Click, mnuChangeToRGB.Click
@@ -817,6 +821,8 @@ Partial Public Class MainForm
         Cursor = Cursors.Default
         CmdStat.ChangeToMonoEnabled = True
         CmdStat.ChangeToRGBEnabled = False
+        CurPanelPicture.IsSaved = False
+        PanelPicture_FileNameChanged(CurPanelPicture, EventArgs.Empty)
     End Sub
 
 #End Region
