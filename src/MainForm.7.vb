@@ -551,7 +551,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub cmdFlatCorrect(sender As Object, e As EventArgs) Handles mnuFlatCorrect.Click, tsmFlatCorrect.Click
-        frmFlat.Show()
+        ' frmFlat works only on the images that cmdShadingCorrect hands it (元画像 and the flat in 作業画像).
+        cmdShadingCorrect()
     End Sub
 
     Private Sub cmdBatchCalibration(sender As Object, e As EventArgs) Handles mnuBatchShading.Click, tsmBatchShading.Click

@@ -35,7 +35,7 @@ Public Class MainFormJobsTests
 
     Private Shared Function FindOK(c As Control) As Button
         For Each x As Control In c.Controls
-            If TypeOf x Is Button AndAlso (DirectCast(x, Button).DialogResult = DialogResult.OK OrElse x.Text = "Save") Then Return x
+            If TypeOf x Is Button AndAlso (DirectCast(x, Button).DialogResult = DialogResult.OK OrElse x.Text = "Save" OrElse x.Text = "確定") Then Return x
             Dim b As Button = FindOK(x)
             If b IsNot Nothing Then Return b
         Next
@@ -66,6 +66,26 @@ Public Class MainFormJobsTests
         Assert.Equal(0, Mf.MultiChannelLoadImage(f(0), f(1), f(2)))
         Assert.Empty(Shown)
         Assert.Equal({10000.0F, 20000, 30000, 1000, 1000, 1000}, Mf.CurPanelPicture.Tiff.ImgBuf.Take(6))
+    End Sub
+
+    <Fact>
+    Public Sub FlatCorrectItem_DividesTheSourceByTheFlatInTheThirdTab()
+        Dim light As New cTiff(40, 30, 16, 1), flat As New cTiff(40, 30, 16, 1)
+        For i As Integer = 0 To light.ImgBuf.Length - 1
+            Dim v As Single = 1.0F - 0.5F * (i Mod 40) / 40.0F
+            light.ImgBuf(i) = 20000 * v
+            flat.ImgBuf(i) = 30000 * v
+        Next
+        Assert.False(light.Save(Path.Combine(Dir, "light.tif")))
+        Assert.False(flat.Save(Path.Combine(Dir, "flat.tif")))
+        FlatAide.My.Settings.FlatMode = eFlatCorrectionMode.Division
+        FlatAide.My.Settings.BiasLevel = 0
+        Mf.LoadImage(Path.Combine(Dir, "light.tif"), 0)
+        Mf.LoadImage(Path.Combine(Dir, "flat.tif"), 1)
+        Mf.mnuFlatCorrect.PerformClick()
+        Assert.Contains("frmFlat", Shown)
+        Dim buf = Mf.Tiff3.ImgBuf
+        Assert.InRange(buf.Max - buf.Min, 0, buf.Average * 0.02)
     End Sub
 
     <Fact>
