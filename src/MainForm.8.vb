@@ -88,7 +88,7 @@ Partial Public Class MainForm
 
     ''' <summary>
     ''' Loads a file into the tab Index and selects it. Returns 0, or -1 when the file cannot be
-    ''' read or is above the free-use size.
+    ''' read.
     ''' </summary>
     Public Function LoadImage(FileName As String, Index As Integer, Optional ToMono As Boolean = False) As Integer
         SetWaitCursor()
@@ -97,10 +97,6 @@ Partial Public Class MainForm
             If File.Exists(FileName) Then t = New cTiff(FileName, False, False)
             If t Is Nothing OrElse t.IsEmpty Then
                 MsgBox(FileName & "が読み込めませんでした。", MsgBoxStyle.Exclamation)
-                Return -1
-            End If
-            If t.Width * t.Height > 850 * 10000 AndAlso SerealClass.Authorized <> eLicense.Valid Then
-                MsgBox("ソフトをフリーで使用される場合は800万画素未満の画像のみ扱うことができます。", MsgBoxStyle.Exclamation)
                 Return -1
             End If
             If ToMono AndAlso t.SamplesPerPixel = 3 Then t.ChangeToGrayScale()
