@@ -336,7 +336,7 @@ Partial Class frmLevel
         'btnOK
         '
         Me.btnOK.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
-        Me.btnOK.Location = New System.Drawing.Point(574, 460)
+        Me.btnOK.Location = New System.Drawing.Point(574, 494)
         Me.btnOK.Name = "btnOK"
         Me.btnOK.Size = New System.Drawing.Size(80, 28)
         Me.btnOK.Text = "OK"
@@ -346,7 +346,7 @@ Partial Class frmLevel
         '
         Me.btnCancel.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
-        Me.btnCancel.Location = New System.Drawing.Point(662, 460)
+        Me.btnCancel.Location = New System.Drawing.Point(662, 494)
         Me.btnCancel.Name = "btnCancel"
         Me.btnCancel.Size = New System.Drawing.Size(80, 28)
         Me.btnCancel.Text = "キャンセル"
@@ -356,7 +356,7 @@ Partial Class frmLevel
         '
         Me.AcceptButton = Me.btnOK
         Me.CancelButton = Me.btnCancel
-        Me.ClientSize = New System.Drawing.Size(754, 500)
+        Me.ClientSize = New System.Drawing.Size(754, 534)
         Me.Controls.Add(Me.PictureBox1)
         Me.Controls.Add(Me.Histogram1)
         Me.Controls.Add(Me.lblPlane)
