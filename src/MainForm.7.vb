@@ -496,17 +496,17 @@ Partial Public Class MainForm
         End With
     End Sub
 
-    Private Sub ToneCurveForm_Progress(Description As String, progressValue As Integer) Handles ToneCurveForm.Progress
+    Private Sub ToneCurveForm_Progress(Description As String, progressValue As Integer) Handles ToneCurveForm.Progress, MakeShadingImageForm.Progress
         ' The cancel flag is local and dropped, so the tone curve cannot be stopped from here.
         Dim canceled As Boolean = False
         ProgressHandler(Description, progressValue, canceled)
     End Sub
 
-    Private Sub ToneCurveForm_ProgressEnd() Handles ToneCurveForm.ProgressEnd
+    Private Sub ToneCurveForm_ProgressEnd() Handles ToneCurveForm.ProgressEnd, MakeShadingImageForm.ProgressEnd
         ProgressEndHandler()
     End Sub
 
-    Private Sub ToneCurveForm_ProgressStart(Description As String, total As Integer) Handles ToneCurveForm.ProgressStart
+    Private Sub ToneCurveForm_ProgressStart(Description As String, total As Integer) Handles ToneCurveForm.ProgressStart, MakeShadingImageForm.ProgressStart
         ProgressStartHandler(Description, 0, total, False, True)
     End Sub
 

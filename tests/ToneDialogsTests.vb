@@ -183,4 +183,15 @@ Public Class ToneDialogsTests
             Assert.Equal("保存しますか?", frm.lblMessage.Text)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub FitToReferenceTone_MapsTheImageOntoTheReference()
+        Dim src = MakeMono(64, 64, Function(x, y) 2000 + (x * 64 + y) * 3)
+        Dim ref = MakeMono(64, 64, Function(x, y) 5000 + (x * 64 + y) * 6)
+        Dim fit = frmFitToReferenceTone.FitTone(src, ref)
+        For i = 0 To fit.ImgBuf.Length - 1 Step 97
+            Assert.InRange(fit.ImgBuf(i), ref.ImgBuf(i) - 100, ref.ImgBuf(i) + 100)
+        Next
+        Assert.Equal(2000.0F, src.ImgBuf(0))
+    End Sub
 End Class
