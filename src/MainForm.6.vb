@@ -535,6 +535,7 @@ Partial Public Class MainForm
             With PanelPictures(CurIndex)
                 .LevelEnabled = True
                 .Tiff = Compose.Tiff3
+                .ClearUndo()
                 .FileName = Frm.FinalFileName
                 .ZoomFit()
             End With
@@ -615,6 +616,7 @@ Partial Public Class MainForm
         With PanelPictures(CurIndex)
             .LevelEnabled = True
             .Tiff = tif3
+            .ClearUndo()
             .FileName = Frm.FileName
             .ZoomFit()
         End With
@@ -729,6 +731,7 @@ Partial Public Class MainForm
         With PanelPictures(CurIndex)
             .LevelEnabled = True
             .Tiff = tif3
+            .ClearUndo()
             .FileName = dlg.FileName
             .ZoomFit()
         End With

@@ -105,6 +105,7 @@ Partial Public Class MainForm
             Dim sameSize As Boolean = pp.IsnotEmpty AndAlso pp.Tiff.Size = t.Size
             pp.LevelEnabled = True
             pp.Tiff = t
+            pp.ClearUndo()
             pp.FileName = FileName
             pp.IsSaved = True
             pp.LastWriteTime = File.GetLastWriteTime(FileName)
@@ -488,13 +489,13 @@ Partial Public Class MainForm
 #Region "星像・外部プログラム"
 
     ''' <summary>
-    ''' Detects the stars of the work image (a copy of the current image when the work tab is
-    ''' empty) into its mask, with the star-detection settings.
+    ''' Detects the stars of the current image (copied into the work tab when another tab is
+    ''' current) into the work image's mask, with the star-detection settings.
     ''' </summary>
     Private Sub cmdStarDetect(sender As Object, e As EventArgs) Handles mnuStarDetect.Click, tsmStarDetect.Click, mbtStarDetect.Click
         If CurPanelPicture Is Nothing OrElse CurPanelPicture.IsEmpty Then Exit Sub
         Dim src As Integer = CurIndex
-        If PanelPicture2.IsEmpty Then CopyTo(1)
+        If src <> 1 Then CopyTo(1)
         SetWaitCursor()
         Tiff2.ClearMask()
         Edge.SmallStarSensitive = My.Settings.EdgeThreshold

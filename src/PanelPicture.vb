@@ -825,6 +825,8 @@ Public Class PanelPicture
             mouseDownPoint = New Point(e.X, e.Y)
             mouseDownTiffPos = ピクチャー座標から画像座標に変換(e.X, e.Y)
             Me.SelectAreaDragPart = GetSelectAreaPart(e.X, e.Y)
+            ' A pen click starts a new undo step; the dabs of its stroke join it.
+            If DragMode = EnumDragMode.MaskPen OrElse DragMode = EnumDragMode.BlurPen OrElse DragMode = EnumDragMode.StarRemovePen Then PushUndo()
             ' A selection drag starts only on an edge or corner hit. The blur pen never sets
             ' dragging, so it blurs once per click.
             If DragMode = EnumDragMode.SelectTrimArea Then
@@ -1199,13 +1201,15 @@ Public Class PanelPicture
     Dim UndoStack As New List(Of cUndo)
 
     Public Sub PushUndoRect()
+        PushUndo()
         If Tiff IsNot Nothing Then PushUndoRect(New Rectangle(0, 0, Tiff.Width, Tiff.Height))
     End Sub
 
     Public Sub PushUndoRect(ByVal undorect As Rectangle)
-        ' Zero width means the whole image. A whole-image rectangle stores a full clone and is not
-        ' counted against MAXUNDOSTACKLIST.
+        ' Zero width means the whole image, saved by a command: it starts a new undo step. A
+        ' whole-image rectangle stores a full clone and is not counted against MAXUNDOSTACKLIST.
         If undorect.Width = 0 Then
+            PushUndo()
             undorect = New Rectangle(0, 0, Tiff.Width, Tiff.Height)
         End If
         If undorect.Size = Tiff.Size And undorect.X = 0 And undorect.Y = 0 Then
@@ -1258,12 +1262,13 @@ Public Class PanelPicture
         End If
     End Sub
     ''' <summary>
-    ''' Appends an entry built without a Tiff. When more than MAXUNDOSTACKLIST boundary entries
-    ''' exist, it removes c + 1 entries from the front. It does nothing on an empty stack.
+    ''' Appends a sequence boundary, so that PopUndo stops there. When more than MAXUNDOSTACKLIST
+    ''' boundary entries exist, it removes c + 1 entries from the front. It does nothing on an
+    ''' empty stack.
     ''' </summary>
     Public Sub PushUndo()
         If UndoStack.Count > 0 Then
-            UndoStack.Add(New cUndo(New Rectangle(0, 0, 0, 0), Nothing))
+            UndoStack.Add(New cUndo(New Rectangle(0, 0, 0, 0), Me.Tiff))
             Dim c As Integer = 0
             For n As Integer = 0 To UndoStack.Count - 1
                 If UndoStack(n).IsEndOfSequence Then c += 1
@@ -1348,6 +1353,11 @@ Public Class PanelPicture
     Public Function CanUndo() As Boolean
         Return UndoStack.Count > 0
     End Function
+
+    ''' <summary>Forgets every undo step (the panel got a newly loaded image).</summary>
+    Public Sub ClearUndo()
+        UndoStack.Clear()
+    End Sub
 
     ''' <summary>
     ''' The sender stays the cTiff here. BeginRefreshImage and EndRefreshImage are re-raised with

@@ -446,18 +446,18 @@ Public Class cCalibration
                 FlatPower(i) = 1.0
             Next
 
-            ' Lines are split on CR. LF is removed first so that CRLF text splits into the same
-            ' lines.
-            Dim filters() As String = FlatPowerStr.Replace(vbLf, "").Split(vbCr)
+            ' Lines are split on CR or LF, so CRLF, CR and LF text split into the same lines (the
+            ' empty pieces between CR and LF hold no comma and are skipped).
+            Dim filters() As String = FlatPowerStr.Split(ControlChars.Cr, ControlChars.Lf)
             For Each filter As String In filters
                 If filter.Contains(",") Then
                     Dim ss() As String = filter.Split(",")
                     ' Each line reads name,value[,value,value]. The values are per-channel
                     ' percentages, so "X,80" sets FlatPower(0) to 0.8. A line is used when its
-                    ' name matches FlatTiff(0), ignoring case. A later matching line overrides an
-                    ' earlier one, and a non-numeric value leaves its entry at 1. At most three
-                    ' values fit after the name.
-                    If ss(0).Trim.ToUpper = FlatTiff(0).ToUpper Then
+                    ' name matches the flat's filter, ignoring case. A later matching line
+                    ' overrides an earlier one, and a non-numeric value leaves its entry at 1. At
+                    ' most three values fit after the name.
+                    If ss(0).Trim.ToUpper = FlatTiff.Filter.ToUpper Then
                         For i As Integer = 1 To ss.Length - 1
                             If IsNumeric(ss(i)) Then
                                 FlatPower(i - 1) = Val(ss(i)) / 100.0

@@ -57,6 +57,20 @@ Public Class cTiff
     Public FlatField As Boolean = False
     Public ShadingSubtracted As Boolean = False
 
+    ''' <summary>
+    ''' The four marks above as the letters B, D, F and S, kept in a saved file (FITS card CALSTAT,
+    ''' TIFF ImageDescription "CALSTAT=...") and set again when it is loaded.
+    ''' </summary>
+    Private Property CalStat As String
+        Get
+            Return If(BiasSubtracted, "B", "") & If(DarkSubtracted, "D", "") & If(FlatField, "F", "") & If(ShadingSubtracted, "S", "")
+        End Get
+        Set(value As String)
+            value = value.ToUpperInvariant
+            BiasSubtracted = value.Contains("B") : DarkSubtracted = value.Contains("D") : FlatField = value.Contains("F") : ShadingSubtracted = value.Contains("S")
+        End Set
+    End Property
+
     Private mWidth As Integer = 0
     Private mHeight As Integer = 0
     Private mSamplesPerPixel As Integer = 1
@@ -1696,6 +1710,7 @@ Public Class cTiff
                     End Using
                 End Using
             End If
+            CalStat = HeaderValue("CALSTAT")
             mIsSaved = True
             ClearBmpBuf()
             ClearBitmap()
@@ -1733,6 +1748,8 @@ Public Class cTiff
             Dim planar As Integer = t.GetFieldDefaulted(LT.TiffTag.PLANARCONFIG)(0).ToInt
             Dim photoField As LT.FieldValue() = t.GetField(LT.TiffTag.PHOTOMETRIC)
             Dim photo As Integer = If(photoField Is Nothing, If(spp >= 3, 2, 1), photoField(0).ToInt)
+            Dim desc As LT.FieldValue() = t.GetField(LT.TiffTag.IMAGEDESCRIPTION)
+            If desc IsNot Nothing AndAlso desc(0).ToString.StartsWith("CALSTAT=") Then SetHeaderValue("CALSTAT", desc(0).ToString.Substring(8))
             Dim outSpp As Integer = If(spp >= 3, 3, 1)
             Dim simple As Boolean = Not t.IsTiled AndAlso (bps = 8 OrElse bps = 16 OrElse bps = 32) AndAlso
                                     (photo = LT.Photometric.MINISBLACK OrElse photo = LT.Photometric.RGB OrElse photo = LT.Photometric.MINISWHITE)
@@ -1818,6 +1835,7 @@ Public Class cTiff
             t.SetField(LT.TiffTag.PLANARCONFIG, LT.PlanarConfig.CONTIG)
             t.SetField(LT.TiffTag.PHOTOMETRIC, If(spp = 3, LT.Photometric.RGB, LT.Photometric.MINISBLACK))
             t.SetField(LT.TiffTag.COMPRESSION, LT.Compression.NONE)
+            If CalStat <> "" Then t.SetField(LT.TiffTag.IMAGEDESCRIPTION, "CALSTAT=" & CalStat)
             t.SetField(LT.TiffTag.ROWSPERSTRIP, Math.Max(1, Math.Min(mHeight, 65536 \ Math.Max(1, mWidth * spp * bits \ 8))))
             Dim bytesPer As Integer = bits \ 8
             Dim buf(mWidth * spp * bytesPer - 1) As Byte
@@ -2027,9 +2045,10 @@ Public Class cTiff
             cards.Add(FormatCard("BSCALE", "1", "", "N"))
         End If
         For Each c As String() In mHeader
-            If Array.IndexOf(StructuralKeys, c(0)) >= 0 Then Continue For
+            If Array.IndexOf(StructuralKeys, c(0)) >= 0 OrElse c(0) = "CALSTAT" Then Continue For
             cards.Add(FormatCard(c(0), c(1), c(2), c(3)))
         Next
+        If CalStat <> "" Then cards.Add(FormatCard("CALSTAT", CalStat, "calibrated: B bias, D dark, F flat, S shading", "S"))
         cards.Add("END".PadRight(80))
         Dim bottomUp As Boolean = HeaderValue("ROWORDER").ToUpperInvariant = "BOTTOM-UP"
         Using fs As New FileStream(fileName, FileMode.Create, FileAccess.Write)

@@ -67,6 +67,110 @@ Public Class CalibrationTests
         Return f
     End Function
 
+    ''' <summary>
+    ''' Lists the frames, selects them all and runs the list menu's master item, answering the
+    ''' camera/telescope dialog (camera "Cam1") as soon as it opens.
+    ''' </summary>
+    Private Shared Sub MakeMaster(frames As String(), lv As ListView, menu As ContextMenuStrip, item As ToolStripMenuItem)
+        CType(lv.FindForm(), frmBatchCorrect).ListView_AddFiles(frames, lv)
+        For Each lvi As ListViewItem In lv.Items
+            lvi.Selected = True
+        Next
+        Dim answer As New Timer With {.Interval = 50}
+        AddHandler answer.Tick, Sub()
+                                    For Each frm As Form In Application.OpenForms
+                                        Dim dlg = TryCast(frm, dlgCameraAndTelescope)
+                                        If dlg IsNot Nothing Then
+                                            answer.Stop()
+                                            dlg.txtCamera.Text = "Cam1"
+                                            dlg.DialogResult = DialogResult.OK
+                                            Exit For
+                                        End If
+                                    Next
+                                End Sub
+        answer.Start()
+        ' The list's menu enables its items for the selection as it opens.
+        menu.Show(lv, New Point(5, 5))
+        item.PerformClick()
+        answer.Stop()
+    End Sub
+
+    ''' <summary>Turns the FITS frame's CCD-TEMP card into FILTER = 'name' (cTiff sets no filter).</summary>
+    Private Shared Sub SetFilter(fn As String, name As String)
+        Dim b = File.ReadAllBytes(fn)
+        Dim card = Text.Encoding.ASCII.GetBytes(("FILTER  = '" & name.PadRight(8) & "'").PadRight(80))
+        Array.Copy(card, 0, b, Text.Encoding.ASCII.GetString(b).IndexOf("CCD-TEMP="), 80)
+        File.WriteAllBytes(fn, b)
+    End Sub
+
+    ''' <summary>
+    ''' Masters made the default way (バイアス画像 ticked: dark and flat lose the bias) keep that
+    ''' mark in their file, so the run takes the bias off them only once: lights of sky·f over dark
+    ''' and bias come out flat at sky·mean(f).
+    ''' </summary>
+    <Theory>
+    <InlineData(".fit")>
+    <InlineData(".tif")>
+    Public Sub MastersMadeWithBiasTicked_LoseTheirBiasOnce(ext As String)
+        Dim bias As Func(Of Integer, Integer, Double) = Function(x, y) 500 + (x Mod 3) * 2
+        Dim dark As Func(Of Integer, Integer, Double) = Function(x, y) bias(x, y) + 200 + If((x + 2 * y) Mod 7 = 0, 3000, 0)
+        Dim outDir = Path.Combine(dir, "out")
+        Using f = OpenBatchWindow()
+            Assert.True(f.chkBias.Checked)
+            f.chkOverWrite.Checked = True
+            MakeMaster({MakeFrame("b1" & ext, "0", "Bias Frame", bias)}, f.lvBias, f.ContextMenuStripBias, f.tsmMakeMasterBias)
+            MakeMaster({MakeFrame("d1" & ext, "60", "Dark Frame", dark)}, f.lvDark, f.ContextMenuStripDark, f.tsmMakeMasterDark)
+            MakeMaster({MakeFrame("f1" & ext, "60", "Flat Field", Function(x, y) 20000 * Vignette(x, y) + dark(x, y))}, f.lvFlat, f.ContextMenuStripFlat, f.tsmMakeMasterFlat)
+            Assert.Contains("Master_Flat", f.lvFlat.Items(0).SubItems(1).Text)
+            f.chkDark.Checked = True
+            f.chkFlat.Checked = True
+            f.radFormatFits.Checked = True
+            f.txtOutputFolder.Text = outDir
+            f.txtFlatPowerStr.Text = ",100"
+            f.ListView_AddFiles({MakeFrame("l1" & ext, "60", "Light Frame", Function(x, y) 2600 * Vignette(x, y) + dark(x, y))}, f.lvLight)
+            f.btnExecute.PerformClick()
+        End Using
+        Dim sky = 2600 * Enumerable.Range(0, W * H).Average(Function(i) Vignette(i Mod W, i \ W))
+        For Each v In Pixels(Path.Combine(outDir, "l1.fit"))
+            Assert.InRange(v, sky - 2, sky + 2)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' フィルター別フラット補正強度: a line names the flat's filter, and a bare LF (as Mono's text
+    ''' box types it) ends a line. Red,50 softens the Red flat by half; Green stays at full power.
+    ''' </summary>
+    <Fact>
+    Public Sub FlatPowerLine_AppliesToTheFlatOfItsFilterOnly()
+        Dim outDir = Path.Combine(dir, "out")
+        Using f = OpenBatchWindow()
+            f.chkBias.Checked = False
+            f.chkDark.Checked = False
+            f.chkFlat.Checked = True
+            f.chkOverWrite.Checked = True
+            f.radFormatFits.Checked = True
+            f.txtOutputFolder.Text = outDir
+            f.txtFlatPowerStr.Text = ",100" & vbLf & "Red,50"
+            For Each band In {"Red", "Green"}
+                Dim flat = MakeFrame("flat" & band & ".fit", "10", "Flat Field", Function(x, y) 20000 * Vignette(x, y))
+                Dim light = MakeFrame("light" & band & ".fit", "60", "Light Frame", Function(x, y) 4000 * Vignette(x, y))
+                SetFilter(flat, band)
+                SetFilter(light, band)
+                f.ListView_AddFiles({flat}, f.lvFlat)
+                f.ListView_AddFiles({light}, f.lvLight)
+            Next
+            f.btnExecute.PerformClick()
+        End Using
+        Dim fl = Pixels(Path.Combine(dir, "flatRed.fit")), l = Pixels(Path.Combine(dir, "lightRed.fit"))
+        Dim m = fl.Average(Function(v) CDbl(v))
+        Dim red = Pixels(Path.Combine(outDir, "lightRed.fit")), green = Pixels(Path.Combine(outDir, "lightGreen.fit"))
+        For i = 0 To W * H - 1
+            Dim half = l(i) * (m + m / 2) / (fl(i) + m / 2)
+            Assert.InRange(red(i), half - 1.5, half + 1.5)
+            Assert.InRange(green(i), 4000 * m / 20000 - 1.5, 4000 * m / 20000 + 1.5)
+        Next
+    End Sub
+
     <Fact>
     Public Sub BatchRun_SubtractsBiasAndDark_DividesByFlat_SkipsMissingLight()
         Dim bias = MakeFrame("bias.fit", "0", "Bias Frame", Function(x, y) 100 + (x Mod 3) * 2)
@@ -127,28 +231,7 @@ Public Class CalibrationTests
             f.chkBias.Checked = False
             f.chkDark.Checked = True
             f.chkOverWrite.Checked = True
-            f.ListView_AddFiles(darks, f.lvDark)
-            For Each lvi As ListViewItem In f.lvDark.Items
-                lvi.Selected = True
-            Next
-            ' The camera/telescope dialog is answered as soon as it opens.
-            Dim answer As New Timer With {.Interval = 50}
-            AddHandler answer.Tick, Sub()
-                                        For Each frm As Form In Application.OpenForms
-                                            Dim dlg = TryCast(frm, dlgCameraAndTelescope)
-                                            If dlg IsNot Nothing Then
-                                                answer.Stop()
-                                                dlg.txtCamera.Text = "Cam1"
-                                                dlg.DialogResult = DialogResult.OK
-                                                Exit For
-                                            End If
-                                        Next
-                                    End Sub
-            answer.Start()
-            ' The list's menu enables its items for the selection as it opens.
-            f.ContextMenuStripDark.Show(f.lvDark, New Point(5, 5))
-            f.tsmMakeMasterDark.PerformClick()
-            answer.Stop()
+            MakeMaster(darks, f.lvDark, f.ContextMenuStripDark, f.tsmMakeMasterDark)
 
             Assert.Equal(1, f.lvDark.Items.Count)
             Dim master = f.lvDark.Items(0).SubItems(1).Text

@@ -138,6 +138,36 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub StarDetect_WithTheOriginalTabCurrent_WorksOnACopyOfIt()
+        Mf.LoadImage(MakeImage("mono.tif", 40, 30, 1, New Point(10, 10)), 0)
+        Mf.mnuStarDetect.PerformClick()
+        Mf.LoadImage(MakeImage("rgb.tif", 40, 30, 3, New Point(30, 20)), 0)
+        Mf.mnuStarDetect.PerformClick()
+        Assert.Equal(3, Mf.Tiff2.SamplesPerPixel)
+        Assert.NotEqual(0, Mf.Tiff2.GetMask(30, 20))
+        Assert.Equal(0, Mf.Tiff2.GetMask(10, 10))
+        Assert.Equal("rgb_StarDetect.tif", Path.GetFileName(Mf.PanelPicture2.FileName))
+    End Sub
+
+    ''' <summary>Ctrl+Z undoes one command at a time, and never reaches back past a load.</summary>
+    <Fact>
+    Public Sub CtrlZ_UndoesOneBlurAtATimeAndNotAnEarlierLoad()
+        Dim keyUp As Reflection.MethodInfo = GetType(Form).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Mf.LoadImage(MakeImage("spots.tif", 40, 30, 1, New Point(10, 10)), 0)
+        Mf.mnuBlurAll.PerformClick()
+        Mf.LoadImage(MakeImage("rgb.tif", 40, 30, 3, New Point(30, 20)), 0)
+        Mf.mnuBlurAll.PerformClick()
+        Mf.mnuBlurAll.PerformClick()
+        keyUp.Invoke(Mf, {New KeyEventArgs(Keys.Control Or Keys.Z)})
+        Assert.InRange(Px(Mf.Tiff1, 30, 20), 1001, 59999)
+        For n As Integer = 1 To 2
+            keyUp.Invoke(Mf, {New KeyEventArgs(Keys.Control Or Keys.Z)})
+            Assert.Equal(3, Mf.Tiff1.SamplesPerPixel)
+            Assert.Equal(60000, Px(Mf.Tiff1, 30, 20))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub StarNetPP_StandInOutputIsLoadedIntoTheWorkTab()
         Dim old As String = FlatAide.My.Settings.StarNetFolder
         FlatAide.My.Settings.StarNetFolder = StubFolder("StarNetStub")
