@@ -145,7 +145,7 @@ Public Class BatchCalibrationPresetClass
 
         PresetName = instanceDeserialized.PresetName
 
-        ' A list absent from the file leaves the current list unchanged rather than clearing it.
+        ' A list absent from the file clears the current list to Nothing.
         ' An empty list in the file gives ReDim an upper bound of -1, which makes a zero-length
         ' array.
         If instanceDeserialized.BiasFiles IsNot Nothing Then
@@ -153,6 +153,8 @@ Public Class BatchCalibrationPresetClass
             For i As Integer = 0 To instanceDeserialized.BiasFiles.Length - 1
                 BiasFiles(i) = instanceDeserialized.BiasFiles(i)
             Next i
+        Else
+            BiasFiles = Nothing
         End If
 
 
@@ -163,6 +165,8 @@ Public Class BatchCalibrationPresetClass
             For i As Integer = 0 To instanceDeserialized.DarkFiles.Length - 1
                 DarkFiles(i) = instanceDeserialized.DarkFiles(i)
             Next i
+        Else
+            DarkFiles = Nothing
         End If
         DarkEnabled = instanceDeserialized.DarkEnabled
 
@@ -171,6 +175,8 @@ Public Class BatchCalibrationPresetClass
             For i As Integer = 0 To instanceDeserialized.FlatFiles.Length - 1
                 FlatFiles(i) = instanceDeserialized.FlatFiles(i)
             Next i
+        Else
+            FlatFiles = Nothing
         End If
         FlatEnabled = instanceDeserialized.FlatEnabled
 
@@ -179,6 +185,8 @@ Public Class BatchCalibrationPresetClass
             For i As Integer = 0 To instanceDeserialized.ShadingFiles.Length - 1
                 ShadingFiles(i) = instanceDeserialized.ShadingFiles(i)
             Next i
+        Else
+            ShadingFiles = Nothing
         End If
         ShadingEnabled = instanceDeserialized.ShadingEnabled
 
@@ -187,6 +195,8 @@ Public Class BatchCalibrationPresetClass
             For i As Integer = 0 To instanceDeserialized.LightFiles.Length - 1
                 LightFiles(i) = instanceDeserialized.LightFiles(i)
             Next i
+        Else
+            LightFiles = Nothing
         End If
         LightEnabled = instanceDeserialized.LightEnabled
 
