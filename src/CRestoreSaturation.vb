@@ -31,8 +31,8 @@ Public Class cRestoreSaturation
             Dim inP As New List(Of PointF)
             Dim sum As Double = 0
             ' DIV must be at least 1 and at most the width and height, or Width \ DIV is zero and
-            ' the region index divides by zero. The arrays run 0..DIV, so a leftover edge strip
-            ' with index DIV stays in bounds.
+            ' the region index divides by zero. The arrays run 0..DIV, and the leftover edge strip
+            ' takes index DIV.
             Dim max(DIV, DIV) As Double
             Dim max2(DIV, DIV) As Point
             Dim MaxBright As Double = 0
@@ -42,9 +42,9 @@ Public Class cRestoreSaturation
                 Next
             Next
             For y = 0 To Tiff.Height - 1
-                Dim yr As Integer = y \ (Tiff.Height \ DIV)
+                Dim yr As Integer = Math.Min(DIV, y \ (Tiff.Height \ DIV))
                 For x = 0 To Tiff.Width - 1
-                    Dim xr As Integer = x \ (Tiff.Width \ DIV)
+                    Dim xr As Integer = Math.Min(DIV, x \ (Tiff.Width \ DIV))
                     Dim v As Double = tiff1.GetImgBuf(x, y, i2, False)
                     sum += v
                     If max(xr, yr) < v Then
@@ -57,8 +57,8 @@ Public Class cRestoreSaturation
             sum /= Tiff.Width * Tiff.Height
             MaxBright = tiff1.DDPL(MaxBright)
             sum = tiff1.DDPL(sum)
-            For xx = 0 To DIV - 1
-                For yy = 0 To DIV - 1
+            For xx = 0 To DIV
+                For yy = 0 To DIV
                     max(xx, yy) = tiff1.DDPL(max(xx, yy))
                 Next
             Next
@@ -66,8 +66,8 @@ Public Class cRestoreSaturation
             Dim ThLow(DIV, DIV) As Double
             Dim ThHigh(DIV, DIV) As Double
             Dim tf(DIV, DIV) As Boolean
-            For yy = 0 To DIV - 1
-                For xx = 0 To DIV - 1
+            For yy = 0 To DIV
+                For xx = 0 To DIV
                     ' Thresholds are a percentage of each region's own maximum. For example, a
                     ' maximum of 4000 with ThresholdHigh 95 gives 3800.
                     ThHigh(xx, yy) = max(xx, yy) * ThresholdHigh / 100
@@ -83,9 +83,9 @@ Public Class cRestoreSaturation
             Next
             RaiseEvent Progress("飽和領域スキャン中 " & CType(i2, eRGB).ToString, i1, False)
             For y = 0 To Tiff.Height - 1
-                Dim yr As Integer = y \ (Tiff.Height \ DIV)
+                Dim yr As Integer = Math.Min(DIV, y \ (Tiff.Height \ DIV))
                 For x = 0 To Tiff.Width - 1
-                    Dim xr As Integer = x \ (Tiff.Width \ DIV)
+                    Dim xr As Integer = Math.Min(DIV, x \ (Tiff.Width \ DIV))
                     Dim v As Double = tiff1.GetImgBuf(x, y, i2, True)
                     ' The mask is rebuilt for each channel: 0 means untouched and 1 means a
                     ' candidate. Cells marked 2 inside the fill rectangle are treated as the
@@ -105,9 +105,9 @@ Public Class cRestoreSaturation
                     RaiseEvent Progress("飽和部分復元合成計測中 " & CType(i2, eRGB).ToString, i1, False)
                 End If
                 i1 += 1
-                Dim yr = y \ (Tiff.Height \ DIV)
+                Dim yr = Math.Min(DIV, y \ (Tiff.Height \ DIV))
                 For x = 0 To tiff1.Width - 1
-                    Dim xr = x \ (Tiff.Width \ DIV)
+                    Dim xr = Math.Min(DIV, x \ (Tiff.Width \ DIV))
                     If Out.MaskBuffer(sc) = 1 Then
                         Dim r = seed.SeedFill(x, y, 2)
                         Dim s0 As Double = 0
@@ -173,6 +173,7 @@ Public Class cRestoreSaturation
                                         ' several regions.
                                         Dim rate As Double = (vD - ThLow(xr, yr)) / (ThHigh(xr, yr) - ThLow(xr, yr))
                                         If 1 < rate Then rate = 1
+                                        If rate < 0 Then rate = 0
                                         Dim tc = vD2 * a1 + b1
                                         ' Values are only ever raised, never darkened.
                                         If vD < tc Then
