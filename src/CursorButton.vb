@@ -49,8 +49,8 @@ Public Class CursorButton
             mToolTipCaption = value
             ' Before Load, ToolTip1 is Nothing, so the caption is only stored and Load applies it.
             ' "^M" in the caption becomes a line break.
-            If ToolTip1 IsNot Nothing AndAlso ToolTipCaption <> "" Then
-                ToolTip1.SetToolTip(PictureBox1, ToolTipCaption.Replace("^M", vbNewLine))
+            If ToolTip1 IsNot Nothing Then
+                ToolTip1.SetToolTip(PictureBox1, If(ToolTipCaption, "").Replace("^M", vbNewLine))
             End If
         End Set
     End Property
@@ -291,6 +291,13 @@ Public Class CursorButton
         ToolTip1.ShowAlways = False
         If ToolTipCaption <> "" Then
             ToolTip1.SetToolTip(PictureBox1, ToolTipCaption.Replace("^M", vbNewLine))
+        End If
+    End Sub
+
+    Private Sub CursorButton_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If ToolTip1 IsNot Nothing Then
+            ToolTip1.Dispose()
+            ToolTip1 = Nothing
         End If
     End Sub
 End Class
