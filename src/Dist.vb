@@ -58,14 +58,14 @@ Public Class DistanceClass
                 pointsArray(n) = New List(Of Point)
             Next
             For y = 0 To .Height - 1
-                For x = y To .Width - 1
+                For x = 0 To .Width - 1
                     Dim dist As Integer
                     '
                     dist = .Img0(x, y, 0)
                     pointsArray(dist).Add(New Point(x, y))
-                    pointsArray(dist).Add(New Point(-x, y))
-                    pointsArray(dist).Add(New Point(x, -y))
-                    pointsArray(dist).Add(New Point(-x, -y))
+                    If x <> 0 Then pointsArray(dist).Add(New Point(-x, y))
+                    If y <> 0 Then pointsArray(dist).Add(New Point(x, -y))
+                    If x <> 0 AndAlso y <> 0 Then pointsArray(dist).Add(New Point(-x, -y))
                 Next
             Next
         End With
