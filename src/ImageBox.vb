@@ -310,7 +310,7 @@ Public Class ImageBox
 
     Private Sub PictureBox1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox1.MouseMove
 
-        If ZoomWindowAlignment <> eZoomWindowAlignment.None AndAlso (mDragZoomRect OrElse ZoomPicRect.Contains(e.Location)) Then
+        If ZoomWindowAlignment <> eZoomWindowAlignment.None AndAlso (mDragZoomRect OrElse (Not mDragging AndAlso ZoomPicRect.Contains(e.Location))) Then
             Cursor = Cursors.Hand
             PictureBox1.Cursor = Cursors.Hand
             If mDragging Then
@@ -318,9 +318,14 @@ Public Class ImageBox
                 Dim pos = New Point(mZoomPicPos_StartDrag.X + e.X - mMouseDownPicPoint.X,
                                 mZoomPicPos_StartDrag.Y + e.Y - mMouseDownPicPoint.Y)
                 ZoomPicPos = pos
+                Dim zoomRect = PicPointToZoomReferenceRect(ZoomPicPos)
+                ' The stored center is kept inside the image, and the drag continues from it.
+                mZoomCenterPos = New Point(zoomRect.X + ZoomBoxSize.Width \ 2, zoomRect.Y + ZoomBoxSize.Height \ 2)
+                mZoomPicPos_StartDrag = ZoomPicPos
+                mMouseDownPicPoint = e.Location
                 ' Crop, copy the stretch, then build the bitmap, in that order, so the host
                 ' receives a ready bitmap in ZoomTiffChanged.
-                ZoomTiff = OriginalTiff.Crop(PicPointToZoomReferenceRect(ZoomPicPos), False)
+                ZoomTiff = OriginalTiff.Crop(zoomRect, False)
                 mTiff.CopyStretchParameter(ZoomTiff)
                 ZoomTiff.RefreshBitmap(False, HilightWarning)
                 RaiseEvent ZoomTiffChanged(Me, ZoomTiff)
@@ -382,11 +387,12 @@ Public Class ImageBox
         If TiffSelectedRectangle.Width <> Tiff.Width Or TiffSelectedRectangle.Height <> Tiff.Height Then
 
             Dim SelectedRectangle = ImageSelectedRectangle
-            ' Returning here also skips the zoom overlay below.
-            If SelectedRectangle.Width <= 1 Then Return
-            Dim redPen = New Pen(System.Drawing.Color.Lime)
-            e.Graphics.DrawRectangle(redPen, SelectedRectangle)
-            redPen.Dispose()
+            ' A selection one screen pixel wide or less is not outlined.
+            If SelectedRectangle.Width > 1 Then
+                Dim redPen = New Pen(System.Drawing.Color.Lime)
+                e.Graphics.DrawRectangle(redPen, SelectedRectangle)
+                redPen.Dispose()
+            End If
         End If
 
         If mZoomWindowAlignment <> eZoomWindowAlignment.None AndAlso ZoomTiff IsNot Nothing Then
