@@ -198,6 +198,7 @@ Partial Public Class MainForm
             TabControl1.SelectedIndex = 2
             Cursor = Cursors.Default
         End If
+        frm.Dispose()
     End Sub
 #End Region
 
@@ -305,7 +306,9 @@ Partial Public Class MainForm
 
             StatusStrip1.Refresh()
             Application.DoEvents()
+            Cursor = Cursors.Default
         End If
+        frm.Dispose()
 
         DebugWriteLine("} // cmdLevelStrech ")
     End Sub
@@ -858,6 +861,7 @@ Partial Public Class MainForm
             Cursor = Cursors.Default
             My.Settings.AOO_R_Ha_blend = strHaRatio
             My.Settings.AOO_G_OIII_blend = strOIIIRatio
+            frm.Dispose()
         End If
     End Sub
 #End Region
