@@ -578,6 +578,7 @@ Partial Public Class MainForm
             Result.ClearBitmap()
 
             Dim tabIndex As Integer = d.OutputTabIndex
+            Dim srcIndex As Integer = CurIndex
             Dim pp As PanelPicture = PanelPictures(tabIndex)
             If pp.IsEmpty Then
                 pp.Tiff = Result
@@ -589,7 +590,7 @@ Partial Public Class MainForm
                 TabControl1.SelectedIndex = tabIndex
             End If
             PanelPictures(tabIndex).RefreshImage()
-            SetGeneratedFilename(0, tabIndex, eJob.Debayer)
+            SetGeneratedFilename(srcIndex, tabIndex, eJob.Debayer)
             ' The output tab becomes current, so later commands act on the debayered image.
             CurIndex = tabIndex
             Cursor = Cursors.Default
