@@ -79,8 +79,8 @@ Public Class MyButton
                 If stat <> value Then
                     RaiseEvent CheckedChanged(Me, New System.EventArgs)
                 End If
-                ' Only siblings whose type is exactly MyButton are cleared, and they are matched
-                ' by Name. Clearing a sibling sets it to False, so this loop does not run again
+                ' Only siblings whose type is exactly MyButton are cleared, and this button itself
+                ' is skipped. Clearing a sibling sets it to False, so this loop does not run again
                 ' for that sibling.
                 If RadioButtonMode And value = True AndAlso Me.Parent IsNot Nothing Then
                     Dim controlCollection As Control.ControlCollection
@@ -89,7 +89,7 @@ Public Class MyButton
                         If obj.GetType Is GetType(MyButton) Then
                             Dim btn As MyButton
                             btn = CType(obj, MyButton)
-                            If btn.Name <> Me.Name Then
+                            If btn IsNot Me Then
                                 If btn.RadioButtonMode = True Then
                                     If btn.Checked = True Then
                                         btn.Checked = False
@@ -112,10 +112,10 @@ Public Class MyButton
 
         Set(ByVal value As String)
             mToolTipCaption = value
-            If ToolTip1 IsNot Nothing AndAlso ToolTipCaption <> "" Then
+            If ToolTip1 IsNot Nothing Then
                 ' "^M" in the caption becomes a line break, which allows a multi-line tooltip. An
-                ' empty caption is not applied.
-                ToolTip1.SetToolTip(picButton, ToolTipCaption.Replace("^M", Chr(13) & Chr(10)))
+                ' empty caption removes the tooltip.
+                ToolTip1.SetToolTip(picButton, If(ToolTipCaption, "").Replace("^M", Chr(13) & Chr(10)))
             End If
         End Set
 
@@ -160,7 +160,6 @@ Public Class MyButton
                 Return
             End If
             Checked = True
-            RaiseEvent CheckedChanged(Me, New EventArgs)
         Else
             RaiseEvent Click(Me, New EventArgs)
         End If
@@ -196,10 +195,6 @@ Public Class MyButton
 
     Private Sub picButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles picButton.MouseLeave
 
-        If Enabled = False Then
-            Return
-        End If
-
         mEnter = False
         If ToggleMode = False And RadioButtonMode = False Then
             Checked = False
@@ -209,10 +204,6 @@ Public Class MyButton
     End Sub
 
     Private Sub picButton_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picButton.MouseUp
-
-        If Enabled = False Then
-            Return
-        End If
 
         If ToggleMode = False And RadioButtonMode = False Then
             Checked = False
@@ -339,4 +330,10 @@ Public Class MyButton
 
     End Sub
 
+    Private Sub MyButton_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If ToolTip1 IsNot Nothing Then
+            ToolTip1.Dispose()
+            ToolTip1 = Nothing
+        End If
+    End Sub
 End Class
