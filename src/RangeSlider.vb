@@ -199,7 +199,7 @@ Public Class RangeSlider
         ' Bottom knobs sit just left of the value's pixel and top knobs just right, so a linked
         ' pair meets at one point. With a width of 262, the indicator is X=8, W=246. Value 0 gives
         ' x=0, and value 128 gives 246*128/255 = 123.48, which rounds to 123.
-        Dim x As Integer = indi.X + (indi.Width * MinBottom) / (mMax - mMin) - KNOBWIDTH
+        Dim x As Integer = indi.X + (indi.Width * (MinBottom - mMin)) / (mMax - mMin) - KNOBWIDTH
         ' Knobs hang below the indicator: y=10 with height 16 reaches 26 of the control's 30.
         Dim p As New Point(x, indi.Y + indi.Height)
         Return New Rectangle(p, size)
@@ -210,7 +210,7 @@ Public Class RangeSlider
         Dim size As New Size(KNOBWIDTH, KNOBHEIGHT)
         ' The top knob starts at the value's pixel with no offset. With the same sizes, value 128
         ' gives 8+123.48, which rounds to 131.
-        Dim x As Integer = indi.X + (indi.Width * MinTop) / (mMax - mMin)
+        Dim x As Integer = indi.X + (indi.Width * (MinTop - mMin)) / (mMax - mMin)
         Dim p As New Point(x, indi.Y + indi.Height)
         Return New Rectangle(p, size)
     End Function
@@ -218,7 +218,7 @@ Public Class RangeSlider
     Private Function MaxBottomKnobRect() As Rectangle
         Dim indi As Rectangle = IndicatorRect()
         Dim size As New Size(KNOBWIDTH, KNOBHEIGHT)
-        Dim x As Integer = indi.X + (indi.Width * MaxBottom) / (mMax - mMin) - KNOBWIDTH
+        Dim x As Integer = indi.X + (indi.Width * (MaxBottom - mMin)) / (mMax - mMin) - KNOBWIDTH
         Dim p As New Point(x, indi.Y + indi.Height)
         Return New Rectangle(p, size)
     End Function
@@ -226,7 +226,7 @@ Public Class RangeSlider
     Private Function MaxTopKnobRect() As Rectangle
         Dim indi As Rectangle = IndicatorRect()
         Dim size As New Size(KNOBWIDTH, KNOBHEIGHT)
-        Dim x As Integer = indi.X + (indi.Width * MaxTop) / (mMax - mMin)
+        Dim x As Integer = indi.X + (indi.Width * (MaxTop - mMin)) / (mMax - mMin)
         Dim p As New Point(x, indi.Y + indi.Height)
         Return New Rectangle(p, size)
     End Function
@@ -266,7 +266,7 @@ Public Class RangeSlider
 
         'メインに凹んでいる風に描画
         Dim b As New System.Drawing.Drawing2D.LinearGradientBrush(GRect, mLeftColor, mRightColor, System.Drawing.Drawing2D.LinearGradientMode.Horizontal)
-        g.FillRectangle(b, GRect)
+        g.FillRectangle(b, New Rectangle(GRect.X + 1, GRect.Y + 1, GRect.Width - 1, GRect.Height - 1))
         b.Dispose()
     End Sub
     ''' <summary>コネクタ左側用の多角形の描画</summary>
@@ -381,7 +381,7 @@ Public Class RangeSlider
                 PictureBox1.Invalidate()
             End If
         Else
-            ' This converts the pixel distance from the press point into value units. With W=246
+            ' This converts the pixel distance from the last applied point into value units. With W=246
             ' and a range of 255, a 10 px move gives 10*255/246 = 10.37, which rounds to 10. Moves
             ' too small to reach one unit change nothing.
             Dim moveDepth As Integer = ((e.X - dragStartLocation.X) * (mMax - mMin)) / (IndicatorRect.Width)
@@ -396,6 +396,7 @@ Public Class RangeSlider
                     Case eDragPart.MaxTop
                         MaxTop += moveDepth
                 End Select
+                dragStartLocation = New Point(e.X, e.Y)
                 PictureBox1.Invalidate()
             End If
         End If
