@@ -147,6 +147,9 @@ Public Class SplineControl
                 ' is read for the removal before being reset to -1, and the spline is rebuilt
                 ' afterwards.
                 If .InvalidAnchorIndex >= 0 Then
+                    If DragLockAnchorIndex >= .AnchorList.Count - 1 Then
+                        DragLockAnchorIndex = 0
+                    End If
                     .RemoveAnchorPoint(.InvalidAnchorIndex)
                     .InvalidAnchorIndex = -1
                     .RefreshSpline()
@@ -162,7 +165,9 @@ Public Class SplineControl
             Case eCursorMode.None
             Case eCursorMode.Free
                 With CurDataSet
-                    CurrentAnchorIndex = .InsertAnchorPoint(PlotPoint2ValuePoint(e.Location))
+                    Dim index As Integer = .InsertAnchorPoint(PlotPoint2ValuePoint(e.Location))
+                    If index < 0 Then Return
+                    CurrentAnchorIndex = index
                 End With
         End Select
         If Not CursorMode = eCursorMode.None Then
@@ -341,7 +346,7 @@ Public Class SplineControl
                         Dim y1 As Integer = VIndicatorRect.Y + VIndicatorRect.Height * i \ 36
                         Dim y2 As Integer = VIndicatorRect.Y + VIndicatorRect.Height * (i + 1) \ 36
                         Dim r As New Rectangle(VIndicatorRect.X, y1, VIndicatorRect.Width, y2 - y1)
-                        Dim Brush As New Drawing2D.LinearGradientBrush(r, c1, c2, Drawing2D.LinearGradientMode.Horizontal)
+                        Dim Brush As New Drawing2D.LinearGradientBrush(r, c2, c1, Drawing2D.LinearGradientMode.Vertical)
                         g.FillRectangle(Brush, r)
                         Brush.Dispose()
                     Next
@@ -454,9 +459,11 @@ Public Class SplineControl
     End Function
 
     Private Sub SplineControl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' This goes through the property and unconditionally replaces any data assigned before
-        ' Load.
-        SplineControlData = InitialSplineControlData()
+        ' This goes through the property and sets the default data only when none was assigned
+        ' before Load.
+        If mSplineControlData Is Nothing Then
+            SplineControlData = InitialSplineControlData()
+        End If
     End Sub
 
     Private Sub mSplineControlData_AnchorChanged(sender As Object, anchorIndex As Integer, anchorLocation As PointF) Handles mSplineControlData.AnchorChanged
@@ -468,6 +475,9 @@ Public Class SplineControl
     End Sub
 
     Private Sub mSplineControlData_AnchorListChanged(sender As Object, anchorList As List(Of PointF)) Handles mSplineControlData.AnchorListChanged
+        If DragLockAnchorIndex >= mSplineControlData.AnchorList.Count Then
+            DragLockAnchorIndex = 0
+        End If
         PictureBox1.Refresh()
     End Sub
 
