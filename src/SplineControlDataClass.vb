@@ -137,11 +137,11 @@ Public Class SplineControlDataClass
 			Return mAnchorList
 		End Get
 		Set(value As List(Of PointF))
-			' The given list is stored itself, not copied. Handlers run before the spline is
+			' The given list is stored itself, not copied. Handlers run after the spline is
 			' rebuilt.
 			mAnchorList = value
-			RaiseEvent AnchorListChanged(Me, mAnchorList)
 			RefreshSpline()
+			RaiseEvent AnchorListChanged(Me, mAnchorList)
 		End Set
 	End Property
 
@@ -176,13 +176,14 @@ Public Class SplineControlDataClass
 	Public Sub InsertAnchorPoint(x As Double)
 		Dim index As Integer = 0
 		' If x is not strictly between two neighbouring anchors, for example when it equals an
-		' existing X, index stays 0 and the point goes first.
+		' existing X, no point is inserted.
 		For i As Integer = 0 To AnchorList.Count - 2
 			If AnchorList(i).X < x And x < AnchorList(i + 1).X Then
 				index = i + 1
 				Exit For
 			End If
 		Next
+		If index = 0 Then Exit Sub
 		' The new anchor starts on the current curve.
 		Dim p As New PointF(CSng(x), CSng(SplineValue(x)))
 		mAnchorList.Insert(index, p)
@@ -200,6 +201,7 @@ Public Class SplineControlDataClass
 				Exit For
 			End If
 		Next
+		If index = 0 Then Return -1
 		Dim pp As New PointF(p.X, p.Y)
 		mAnchorList.Insert(index, pp)
 		RefreshSpline()
@@ -210,9 +212,17 @@ Public Class SplineControlDataClass
 
 	Public Sub RemoveAnchorPoint(index As Integer)
 		mAnchorList.RemoveAt(index)
+		If InvalidAnchorIndex = index Then
+			InvalidAnchorIndex = -1
+		ElseIf InvalidAnchorIndex > index Then
+			InvalidAnchorIndex -= 1
+		End If
+		RefreshSpline()
 		RaiseEvent AnchorListChanged(Me, mAnchorList)
 		' The event reports the anchor that has moved into the removed position.
-		RaiseEvent AnchorChanged(Me, index, Me.AnchorList(index))
+		If index < mAnchorList.Count Then
+			RaiseEvent AnchorChanged(Me, index, Me.AnchorList(index))
+		End If
 	End Sub
 
 	Private Sub InitAnchorList()
