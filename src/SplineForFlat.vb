@@ -211,6 +211,7 @@ Public Class SplineForFlat
             Case eCursorMode.Free
                 With CurDataSet
                     Dim index As Integer = .InsertAnchorPoint(PlotPoint2ValuePoint(e.Location))
+                    If index < 0 Then Return
                     CurrentAnchorIndex = index
                 End With
 
@@ -301,6 +302,7 @@ Public Class SplineForFlat
         If e.Button = MouseButtons.Right And Dragging = True Then
             If DragLockAnchorIndex > 0 And DragLockAnchorIndex < CurDataSet.AnchorList.Count - 1 Then
                 CurDataSet.RemoveAnchorPoint(DragLockAnchorIndex)
+                CurDataSet.InvalidAnchorIndex = -1
             Else
                 CurDataSet.MoveAnchor(DragLockAnchorIndex, New PointF(CurDataSet.AnchorList.Item(DragLockAnchorIndex).X, 1.0F))
             End If
@@ -455,7 +457,9 @@ Public Class SplineForFlat
     End Function
 
     Private Sub SplineControl_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        SplineControlData = InitialSplineControlData()
+        If mSplineData Is Nothing Then
+            SplineControlData = InitialSplineControlData()
+        End If
     End Sub
 
     Private Sub mSplineControlData_AnchorChanged(sender As Object, anchorIndex As Integer, anchorLocation As PointF) Handles mSplineData.AnchorChanged
@@ -465,6 +469,9 @@ Public Class SplineForFlat
     End Sub
 
     Private Sub mSplineControlData_AnchorListChanged(sender As Object, anchorList As List(Of PointF)) Handles mSplineData.AnchorListChanged
+        If DragLockAnchorIndex >= mSplineData.AnchorList.Count Then
+            DragLockAnchorIndex = 0
+        End If
         PictureBox1.Refresh()
     End Sub
     ''' <summary>
@@ -538,11 +545,11 @@ Public Class SplineForFlat
                 Return mAnchorList
             End Get
             Set(value As List(Of PointF))
-                ' Replacing the list raises AnchorListChanged before the spline is rebuilt from
-                ' it.
+                ' Replacing the list rebuilds the spline from it before AnchorListChanged is
+                ' raised.
                 mAnchorList = value
-                RaiseEvent AnchorListChanged(Me, mAnchorList)
                 RefreshSpline()
+                RaiseEvent AnchorListChanged(Me, mAnchorList)
             End Set
         End Property
 
@@ -660,7 +667,7 @@ Public Class SplineForFlat
         Public Sub InsertAnchorPoint(x As Double)
             Dim InsertIndex As Integer = 0
             ' Looks for the first gap that strictly contains x. If x equals an existing X or lies
-            ' outside all gaps, the point goes in at index 0.
+            ' outside all gaps, no point is inserted.
             For i As Integer = 0 To AnchorList.Count - 2
 
                 If AnchorList(i).X < x And x < AnchorList(i + 1).X Then
@@ -668,6 +675,7 @@ Public Class SplineForFlat
                     Exit For
                 End If
             Next
+            If InsertIndex = 0 Then Exit Sub
 
             ' The height is taken from the current curve, so inserting does not change the curve
             ' at that point.
@@ -689,6 +697,9 @@ Public Class SplineForFlat
                 End If
             Next
 
+            If InsertIndex = 0 Then
+                Return -1
+            End If
             Dim NewAnchor = New PointF(p.X, p.Y)
             mAnchorList.Insert(InsertIndex, NewAnchor)
             RefreshSpline()
