@@ -32,7 +32,7 @@ Public Class Toggle
             If (ToolTip1 Is Nothing) = False Then
                 ' ToolTip1 exists only after Load, so a caption set earlier is just stored and
                 ' applied there. Each "^M" becomes a line break.
-                If ToolTipCaption <> "" Then ToolTip1.SetToolTip(Me.pictureBox1, ToolTipCaption.Replace("^M", vbNewLine))
+                If ToolTipCaption <> "" Then ToolTip1.SetToolTip(Me.pictureBox1, ToolTipCaption.Replace("^M", vbNewLine)) Else ToolTip1.SetToolTip(Me.pictureBox1, "")
             End If
 
         End Set
@@ -191,5 +191,10 @@ Public Class Toggle
         End Set
     End Property
 
-
+    Private Sub Toggle_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If ToolTip1 IsNot Nothing Then
+            ToolTip1.Dispose()
+            ToolTip1 = Nothing
+        End If
+    End Sub
 End Class
