@@ -59,7 +59,10 @@ Public Class VisualTabControl
         e.Graphics.FillRectangle(back_brush, Me.ClientRectangle)
 
         ' With no pages SelectedIndex is -1, so the page lookup below cannot run.
-        If TabPages.Count = 0 Then Exit Sub
+        If TabPages.Count = 0 Then
+            back_brush.Dispose()
+            Exit Sub
+        End If
         '=============================================================================================================================
         '   正しいタブのページの背景を通常の色の背景となるようにする
         '=============================================================================================================================
