@@ -11,8 +11,8 @@ Module XisfToFitsConverter
         Dim inputFilePath As String = xisfName
         Dim outputFilePath As String = fitsName
 
-        ' The default name has no folder, only the input's base name plus .fit.
-        If outputFilePath = "" Then outputFilePath = System.IO.Path.GetFileNameWithoutExtension(inputFilePath) & ".fit"
+        ' The default name is the input's base name plus .fit, placed in the input's folder.
+        If outputFilePath = "" Then outputFilePath = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(inputFilePath), System.IO.Path.GetFileNameWithoutExtension(inputFilePath) & ".fit")
 
         ' スクリプトの文字列リテラル用にエスケープ
         Dim scriptInputPath As String = inputFilePath.Replace("\", "\\").Replace("""", "\""")
@@ -23,7 +23,9 @@ Module XisfToFitsConverter
                                $"ImageWindow.activeWindow.saveAs(""{scriptOutputPath}"", ""fits"");"
 
         ' スクリプトをファイルに保存
-        Dim scriptFilePath As String = Path.GetTempFileName().Replace(".tmp", ".js")
+        Dim tempFilePath As String = Path.GetTempFileName()
+        Dim scriptFilePath As String = tempFilePath.Replace(".tmp", ".js")
+        File.Delete(tempFilePath)
         File.WriteAllText(scriptFilePath, script)
 
         ' PixInsightをコマンドラインから実行
@@ -36,11 +38,11 @@ Module XisfToFitsConverter
         Try
             Dim proc As Process = Process.Start(processStartInfo)
             proc.WaitForExit()
-
-            ' スクリプトファイルを削除
-            File.Delete(scriptFilePath)
         Catch ex As Exception
             MessageBox.Show("PixInsightの実行中にエラーが発生しました: " & ex.Message)
+        Finally
+            ' スクリプトファイルを削除
+            File.Delete(scriptFilePath)
         End Try
     End Sub
 
