@@ -484,7 +484,7 @@ Public Class cCalibration
                     ' mean and n hold three entries, so at most three samples per pixel are
                     ' handled. The flat must match the target in width, height and samples per
                     ' pixel, because both buffers are read with the target's index.
-                    Dim mean(2) As Single
+                    Dim mean(2) As Double
                     Dim n(2) As Integer
                     For j As Integer = 0 To FlatTiff.SamplesPerPixel - 1
                         For i As Integer = 0 To FlatTiff.ImageWidth * FlatTiff.ImageLength - 1
@@ -536,7 +536,7 @@ Public Class cCalibration
                     If Not FlatTiff.BiasSubtracted Then BiasSubtraction(FlatTiff)
                     If Not FlatTiff.DarkSubtracted Then DarkSubtraction(FlatTiff)
 
-                    Dim mean(2) As Single
+                    Dim mean(2) As Double
                     Dim n(2) As Integer
                     For j As Integer = 0 To FlatTiff.SamplesPerPixel - 1
                         For i As Integer = 0 To FlatTiff.ImageWidth * FlatTiff.ImageLength - 1
@@ -577,7 +577,7 @@ Public Class cCalibration
         If ShadingTiff IsNot Nothing Then
             If ShadingTiff.NoImageData Then ShadingTiff.Reload("", True)
 
-            Dim mean(2) As Single
+            Dim mean(2) As Double
             Dim n(2) As Integer
             For j As Integer = 0 To ShadingTiff.SamplesPerPixel - 1
                 For i As Integer = 0 To ShadingTiff.Width * ShadingTiff.Height - 1
@@ -593,6 +593,11 @@ Public Class cCalibration
                 ' replaced by the converted copy.
                 If ShadingTiff.SamplesPerPixel = 3 And mTargetTiff.SamplesPerPixel = 1 Then
                     ShadingTiff = ShadingTiff.CloneAsMono(eRGB.Luminance)
+                    mean(0) = 0
+                    For i As Integer = 0 To ShadingTiff.Width * ShadingTiff.Height - 1
+                        mean(0) += ShadingTiff.ImgBuf(i)
+                    Next
+                    mean(0) /= ShadingTiff.Width * ShadingTiff.Height
                 End If
                 ' A shading frame of another size is stretched so that its buffer lines up with
                 ' the target's index.
@@ -624,6 +629,10 @@ Public Class cCalibration
     Public Sub ShadingSubtraction()
         If ShadingTiff IsNot Nothing Then
             If ShadingTiff.NoImageData Then ShadingTiff.Reload("", True)
+            If mTargetTiff IsNot Nothing Then
+                If ShadingTiff.SamplesPerPixel = 3 And mTargetTiff.SamplesPerPixel = 1 Then ShadingTiff = ShadingTiff.CloneAsMono(eRGB.Luminance)
+                If ShadingTiff.Size.ToString <> mTargetTiff.Size.ToString Then ShadingTiff = ShadingTiff.Clone(False).CloneAsStretch(mTargetTiff.Size, False)
+            End If
 
             Dim mean(2) As Double
             With ShadingTiff
