@@ -98,6 +98,9 @@ Public Class cCorrectGuideErr
       End If
       RaiseEvent ProgressEnd()
     Catch e As Exception
+      ret = 1
+      MsgBox(e.Message)
+      RaiseEvent ProgressEnd()
     End Try
     Return ret
   End Function
@@ -291,6 +294,7 @@ Public Class cCorrectGuideErr
       ' The third pass samples from this expanded image.
       Tiff.ImgBuf = out.Clone
     Catch e As Exception
+      Throw
     End Try
 
     Try
@@ -362,8 +366,10 @@ Public Class cCorrectGuideErr
           End If
         Next
       Next
+      If scnb Then Return 1
       Tiff.ImgBuf = out.Clone
     Catch e As Exception
+      Throw
     End Try
 
     CompositeMyselfByCompareDark = 0
