@@ -191,7 +191,7 @@ Public Class cEdge
 
     Public Property BrightStarSensitive() As Integer
         Get
-            Return CInt(100 - BrightStarThreshold * 255 / 255)
+            Return CInt(255 - BrightStarThreshold * 255 / 255)
         End Get
         Set(ByVal Value As Integer)
             ' The 255/255 factors cancel, so the stored threshold is 255 - Value: Value 55 gives
@@ -432,7 +432,7 @@ Public Class cEdge
                     If p < 0 Then p = 0
                     ' One-sample images are divided by 256 to reach the same 0..256 range.
                     grayscale(i) = p / 256.0R
-                    v += p
+                    v += p / 256.0R
                     i += 1
                 Next
             End If
@@ -603,7 +603,7 @@ CancelExit:
             Next
             ' Filtered values from 1000 to 33768 give a gain of 65535/32768 = 2, so 1000 becomes 0
             ' and 33768 becomes 65535.
-            Dim gain As Single = 65535 / (minv - maxv)
+            Dim gain As Single = If(minv > maxv, 65535 / (minv - maxv), 0)
             For y As Integer = 0 To Tiff.Height - 1
                 idx = y * Tiff.Width * Tiff.SamplesPerPixel + c
                 For x As Integer = 0 To Tiff.Width - 1
@@ -914,7 +914,7 @@ CancelExit:
                             End If
                         Next
                     Next
-                    starcont /= starcount
+                    If starcount > 0 Then starcont /= starcount
                     stardev2 = Math.Sqrt(starcount)
                     ' Growth in pixels from the area n and the mean excess c over background:
                     ' AutoExpandDotsPercent * (sqrt(n)/20 * c/65535)^1.5, capped at
@@ -1599,6 +1599,7 @@ skip1:
                 Dim background(AntLen) As Double
                 background(0) = mTiff.Img0(mp.X, mp.Y, 0)
                 Dim iMp As Double = 50
+                Dim lastI As Integer = 0
                 For i As Integer = 1 To AntLen
                     Dim field As List(Of Point) = Distance.Array(i)
                     Dim sum As Double = 0.0
@@ -1616,6 +1617,7 @@ skip1:
                         hstv.Sort()
                         sum = hstv(hstv.Count \ 2)
                         background(i) = sum
+                        lastI = i
                         ' The profile ends at the first distance after sy where it drops by less
                         ' than iMp = 50 from the previous distance. sx stays 0 when that never
                         ' happens.
@@ -1625,7 +1627,8 @@ skip1:
                         End If
                     End If
                 Next i
-                Dim ben As Double = background(sx)
+                ' When the profile never ends, the last measured distance gives the level.
+                Dim ben As Double = background(If(sx = 0, lastI, sx))
 
                 ' The spline needs at least four distances, with knots at sy, one third, two
                 ' thirds and sx; sy = 2 and sx = 11 give 2, 5, 8 and 11. Each Normal pixel in that
@@ -1658,6 +1661,7 @@ skip1:
             Next
         Next
         mTiff.ClearMask()
+        Return True
     End Function
 
     '輝星消去ルーチン２（これが標準で使われてる消去方法）
@@ -2343,9 +2347,9 @@ CancelExit:
                 Dim pre As Single = BaseTiff.GetPixelFR(x0, y0)
                 Dim pgr As Single = BaseTiff.GetPixelFG()
                 Dim pbl As Single = BaseTiff.GetPixelFB()
-                For y1 As Integer = y0 - grMaskRadius To y0 + grMaskRadius - 1
+                For y1 As Integer = y0 - grMaskRadius To y0 + grMaskRadius
                     If y1 < 0 Or y1 >= height Then Continue For
-                    For x1 As Integer = x0 - grMaskRadius To x0 + grMaskRadius - 1
+                    For x1 As Integer = x0 - grMaskRadius To x0 + grMaskRadius
                         If x1 < 0 Or x1 >= width Then Continue For
                         Dim g1 As Single = CSng(grMask(x1 - (x0 - grMaskRadius), y1 - (y0 - grMaskRadius)))
                         ' StarBrightLevel 200 leaves the mask weights unscaled.
