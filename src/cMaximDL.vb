@@ -46,6 +46,7 @@ Public Class cMaxImDL
         winCameraExposeEdit.hwnd = 0
         winStartButton.hwnd = 0
         winStopButton.hwnd = 0
+        winCamera1Condition.hwnd = 0
         Dim hProgressBar As Long = 0
 
         wHandles.Clear()
@@ -203,9 +204,9 @@ Public Class CameraInfoClass
             Dim lines() As String = winCamera1Info.Lines
             ' A status line that contains "sec" is appended to the status, so the status changes
             ' as the seconds change. Each change refreshes the running record below. Text with
-            ' fewer than three lines throws, and the empty Catch absorbs the error.
+            ' fewer than three lines has no seconds line to append.
             Camera1Status = lines(1)
-            If lines(2).Contains("sec") Then
+            If lines.Length > 2 AndAlso lines(2).Contains("sec") Then
                 Camera1Status &= lines(2)
             End If
 
