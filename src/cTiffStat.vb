@@ -410,6 +410,7 @@ Public Class cTiffStat
         Next
         ' h2 is exclusive. The fraction is relative to the samples binned in Refresh, before
         ' adjustment.
+        If HistogramTotalCount(col) = 0 Then Return 0
         Return cnt / HistogramTotalCount(col)
     End Function
     ''' <summary>
