@@ -161,7 +161,9 @@ Public Class dlgQualityChart
             Dim bm = New Bitmap(BaseWidth, CaptionBufHeight)
             Dim g = Graphics.FromImage(bm)
             Dim fnt As New Font(FontDialog1.Font.Name, FontDialog1.Font.Size, FontDialog1.Font.Style)
-            g.DrawString(txtCaption.Text, fnt, Brushes.Yellow, 4.0F, CaptionBufHeight \ 12, StringFormat.GenericTypographic)
+            Dim br As New SolidBrush(Color.FromArgb(255, FontDialog1.Color))
+            g.DrawString(txtCaption.Text, fnt, br, 4.0F, CaptionBufHeight \ 12, StringFormat.GenericTypographic)
+            br.Dispose()
 
 
             For y = 0 To bm.Height - 1
