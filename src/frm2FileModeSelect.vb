@@ -77,13 +77,13 @@ Public Class frm2FileModeSelect
         '
         If Tiff1.SamplesPerPixel = 1 And Tiff1.Filter.ToUpper.StartsWith("H") Then
             nudRR1.Value = 100
-            If Tiff2.SamplesPerPixel = 1 And Tiff2.FileName.ToUpper.StartsWith("O") Then
+            If Tiff2.SamplesPerPixel = 1 And Tiff2.Filter.ToUpper.StartsWith("O") Then
                 nudRG2.Value = 100  '側光を混ぜる
                 nudRB2.Value = 100
             End If
         ElseIf Tiff2.SamplesPerPixel = 1 And Tiff2.Filter.ToUpper.StartsWith("H") Then
             nudRR2.Value = 100
-            If Tiff1.SamplesPerPixel = 1 And Tiff1.FileName.ToUpper.StartsWith("O") Then
+            If Tiff1.SamplesPerPixel = 1 And Tiff1.Filter.ToUpper.StartsWith("O") Then
                 nudRG1.Value = 100  '側光を混ぜる
                 nudRB1.Value = 100
             End If
