@@ -80,6 +80,7 @@ Partial Public Class frmBatchCorrect
             Dim Biasload As Boolean = False
             Dim FileNames As New List(Of String)
             Dim CoolpixelTiffs As New List(Of cTiff)
+            Dim CoolpixelFrameNums As New List(Of Integer)
             Dim coolpixelFrameNum = 0
             Dim FlatForCFAfiles As New List(Of cTiff)
 
@@ -299,16 +300,19 @@ Partial Public Class frmBatchCorrect
                     If correntCoolPixelTiff Is Nothing Then
                         correntCoolPixelTiff = target_tiff.Clone(False)
                         CoolpixelTiffs.Add(correntCoolPixelTiff)
+                        CoolpixelFrameNums.Add(0)
                     Else
+                        Dim groupFrameNum = CoolpixelFrameNums(CoolpixelTiffs.IndexOf(correntCoolPixelTiff))
                         For ori As Integer = 0 To target_tiff.ImgBuf.Length - 1
                             ' Running mean without keeping every frame: new = old * n / (n + 1) +
                             ' frame / (n + 1). For example, n = 2, old = 10 and frame = 16 give 10
-                            ' * 2 / 3 + 16 / 3 = 12. n is coolpixelFrameNum, which goes up once
-                            ' per frame that reaches this block.
-                            correntCoolPixelTiff.ImgBuf(ori) = (correntCoolPixelTiff.ImgBuf(ori) * (coolpixelFrameNum) / (coolpixelFrameNum + 1)) +
-                                                (target_tiff.ImgBuf(ori) / (coolpixelFrameNum + 1))
+                            ' * 2 / 3 + 16 / 3 = 12. n is the number of frames already averaged
+                            ' into this group's buffer.
+                            correntCoolPixelTiff.ImgBuf(ori) = (correntCoolPixelTiff.ImgBuf(ori) * (groupFrameNum) / (groupFrameNum + 1)) +
+                                                (target_tiff.ImgBuf(ori) / (groupFrameNum + 1))
                         Next
                     End If
+                    CoolpixelFrameNums(CoolpixelTiffs.IndexOf(correntCoolPixelTiff)) += 1
                     coolpixelFrameNum += 1
                 End If
 
@@ -583,11 +587,10 @@ Partial Public Class frmBatchCorrect
     ''' 横に線が入ったようなノイズを軽減します. 
     ''' </summary>
     Sub ReduceHorizontalStripeNoise(tiff As cTiff, MeanZeroWidth As Integer)
-        Dim AllCounter As Double = 0
-        Dim AllSquareCounter As Double = 0
-        Dim AllPixcels As Integer = 0
-
         For sample_pos As Integer = 0 To tiff.SamplesPerPixel - 1
+            Dim AllCounter As Double = 0
+            Dim AllSquareCounter As Double = 0
+            Dim AllPixcels As Integer = 0
             'まず全域の標準偏差を求める
             For y As Integer = 0 To tiff.Height - 1 Step 8
                 For x As Integer = 0 To tiff.Width - 1 Step 8
