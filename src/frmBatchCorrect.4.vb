@@ -197,7 +197,9 @@ Partial Public Class frmBatchCorrect
                 ' Items are matched by their visible text, so renaming a menu caption removes it
                 ' from this enabling logic.
                 Select Case cms.Items(i).Text
-                    Case "すべて選択", "選択アイテムをリストから削除", "クリアー"
+                    Case "すべて選択", "クリアー"
+                        cms.Items(i).Enabled = (.Items.Count > 0)
+                    Case "選択アイテムをリストから削除"
                         cms.Items(i).Enabled = (.SelectedItems.Count > 0)
                     Case "選択画像の平均画像を作成...",
                          "マスターバイアスを作成...", "マスターダークを作成...", "マスターフラットを作成...", "マスターフラットを作成(傾斜補正)..."
@@ -389,12 +391,13 @@ Partial Public Class frmBatchCorrect
             Exit Sub
         End If
 
-        ' Cancel only logs. Processing continues with empty camera and telescope strings.
+        ' Cancel logs and ends processing.
         If dlg.ShowDialog = DialogResult.OK Then
             camera = dlg.CameraModel
             telescope = dlg.Telescope
         Else
             LogLn("キャンセルしました。", Color.Red)
+            Exit Sub
         End If
 
         ' Biasの場合 -------------------------------------------
@@ -524,7 +527,7 @@ Partial Public Class frmBatchCorrect
                 avgImg.FileName = CreateBiasDarkFlatFileName(avgImg, camera, telescope) 'このファイル名をマスターフレームファイル名とする
                 ' When overwrite is off and the file exists, UniqFileName provides the name used
                 ' instead.
-                If IO.File.Exists(avgImg(False)) And (chkOverWrite.Checked = False) Then '既にファイルがある場合別名保存にするか上書き保存するか
+                If IO.File.Exists(avgImg.FileName) And (chkOverWrite.Checked = False) Then '既にファイルがある場合別名保存にするか上書き保存するか
                     avgImg.FileName = UniqFileName(avgImg.FileName)
                 End If
                 Log(avgImg.FileName & "に保存...", Color.Yellow)
