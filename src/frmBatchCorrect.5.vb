@@ -384,6 +384,7 @@ Partial Public Class frmBatchCorrect
         ' cboPreset.Items and PresetList are kept in the same order, so the combo index addresses
         ' the matching preset.
         Me.SelectedPresetIndex = Me.cboPreset.SelectedIndex
+        If Me.cboPreset.SelectedIndex < 0 Then Exit Sub
         Me.AffectFromPreset(PresetList.Item(Me.cboPreset.SelectedIndex))
     End Sub
 
@@ -420,6 +421,7 @@ Partial Public Class frmBatchCorrect
         Dim s As String = ""
         If Me.cboPreset.SelectedItem IsNot Nothing Then
             s = InputBox("新しいプリセット名", "プリセット名の変更", cboPreset.SelectedItem.ToString)
+            If s = "" Then Exit Sub
             ' The check also covers the current name, so keeping the same name is refused.
             For Each o As Object In cboPreset.Items
                 If s = o Then MsgBox(s & "はすでに存在しています", MsgBoxStyle.Critical) : Exit Sub
@@ -441,6 +443,7 @@ Partial Public Class frmBatchCorrect
             f = current.ToString & "_New"
         End If
         f = InputBox("新しいプリセット名", "プリセットに追加", f)
+        If f = "" Then Exit Sub
         For Each o As Object In cboPreset.Items
             If f = o.ToString Then MsgBox(f & "はすでに存在しています", MsgBoxStyle.Critical) : Exit Sub
         Next
@@ -460,7 +463,7 @@ Partial Public Class frmBatchCorrect
         ' The same index is removed from both lists to keep them aligned.
         PresetList.RemoveAt(cboPreset.SelectedIndex)
         cboPreset.Items.RemoveAt(cboPreset.SelectedIndex)
-        cboPreset.SelectedIndex = newindex
+        If cboPreset.Items.Count > 0 Then cboPreset.SelectedIndex = newindex
         cboPreset.Refresh()
     End Sub
 
@@ -514,6 +517,8 @@ Partial Public Class frmBatchCorrect
                 End If
             Next
         Catch ex As Exception
+            lvLight.Items.Clear()
+            LogLn(ex.Message, Color.Red)
         Finally
             ' Any exception ends this pass, and Finally always re-arms the timer so the next tick
             ' tries again.
