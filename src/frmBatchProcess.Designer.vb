@@ -79,7 +79,7 @@ Partial Class frmBatchProcess
         'OpenFileDialog1
         '
         Me.OpenFileDialog1.FileName = "OpenFileDialog1"
-        Me.OpenFileDialog1.Filter = "FITSファイル|*.fit,*.fts|TIFFファイル|*.tif"
+        Me.OpenFileDialog1.Filter = "FITSファイル|*.fit;*.fts|TIFFファイル|*.tif"
         '
         'cboFileEnzanKind
         '
@@ -149,7 +149,7 @@ Partial Class frmBatchProcess
         'OpenFileDialog2
         '
         Me.OpenFileDialog2.FileName = "OpenFileDialog1"
-        Me.OpenFileDialog2.Filter = "FITSファイル|*.fit,*.fts|TIFFファイル|*.tif"
+        Me.OpenFileDialog2.Filter = "FITSファイル|*.fit;*.fts|TIFFファイル|*.tif"
         Me.OpenFileDialog2.Multiselect = True
         '
         'btnClear
