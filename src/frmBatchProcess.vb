@@ -234,10 +234,12 @@ Public Class frmBatchProcess
         Dim rg2 As Double
         Dim rg3 As Double
         Dim rg4 As Double
+        Dim rgc(,) As Double
 
         fileIndex = 0
         allCount = 0
         coolFile = Nothing
+        rgc = Nothing
 
         ' The global flag is forced for the batch. The old value is restored in Finally, so it is
         ' restored even on an early Exit Sub or an exception.
@@ -334,10 +336,10 @@ Public Class frmBatchProcess
                 If chkPixelPattern.Checked Then
                     lblDescription.Text = "隣接ピクセル輝度差パターン補正中..."
                     Dim dc As Integer
+                    ReDim rgc(average.SamplesPerPixel - 1, 3)
                     For c As Integer = 0 To average.SamplesPerPixel - 1
-                        ' The offsets are reset for each channel. After the loop they hold the
-                        ' values of the last channel, and the per-file correction below adds those
-                        ' to every channel.
+                        ' The offsets are reset for each channel and kept per channel in rgc, so
+                        ' the per-file correction below adds each channel's own values.
                         rg1 = 0
                         rg2 = 0
                         rg3 = 0
@@ -372,6 +374,10 @@ Public Class frmBatchProcess
                         rg2 /= dc
                         rg3 /= dc
                         rg4 /= dc
+                        rgc(c, 0) = rg1
+                        rgc(c, 1) = rg2
+                        rgc(c, 2) = rg3
+                        rgc(c, 3) = rg4
                         For j As Integer = 0 To average.ImageLength - 2 Step 2
                             For i As Integer = 0 To average.ImageWidth - 2 Step 2
                                 Dim pos0 As Integer
@@ -520,8 +526,9 @@ Public Class frmBatchProcess
                 Dim cn As String
                 fn = ListBox1.Items(i)
                 tg = New cTiff(fn, False, False)
-                If Not tg.IsEmpty Then
-                    allCount += 1
+                allCount += 1
+                If tg.IsEmpty Then
+                    Continue For
                 End If
                 ' The output keeps the input file name in the save folder. Inputs with the same
                 ' name from different folders write to the same file, and the last one wins.
@@ -619,10 +626,10 @@ Public Class frmBatchProcess
                                 For x As Integer = 0 To tg.ImageWidth - 2 Step 2
                                     Dim pos As Integer
                                     pos = (j * tg.ImageWidth + x) * tg.SamplesPerPixel + c
-                                    tg.ImgBuf(pos) += rg1
-                                    tg.ImgBuf(pos + tg.SamplesPerPixel) += rg2
-                                    tg.ImgBuf(pos + tg.ImageWidth * tg.SamplesPerPixel) += rg3
-                                    tg.ImgBuf(pos + tg.ImageWidth * tg.SamplesPerPixel + tg.SamplesPerPixel) += rg4
+                                    tg.ImgBuf(pos) += rgc(c, 0)
+                                    tg.ImgBuf(pos + tg.SamplesPerPixel) += rgc(c, 1)
+                                    tg.ImgBuf(pos + tg.ImageWidth * tg.SamplesPerPixel) += rgc(c, 2)
+                                    tg.ImgBuf(pos + tg.ImageWidth * tg.SamplesPerPixel + tg.SamplesPerPixel) += rgc(c, 3)
                                 Next x
                             Next j
                         Next c
@@ -646,7 +653,7 @@ Public Class frmBatchProcess
 
 
         Catch ex As Exception
-            Return
+            MsgBox(ex.Message, vbExclamation)
         Finally
             cTiff.FitsNeverAutoBaseLevel = fitsneverautobaselevel
 
@@ -658,7 +665,7 @@ Public Class frmBatchProcess
             btnExecute.Text = "実行"
 
             Dim s As String
-            ' fileIndex counts saved files and allCount counts files that loaded non-empty. The
+            ' fileIndex counts saved files and allCount counts files that were attempted. The
             ' difference is reported as skipped.
             s = "処理完了: " & fileIndex.ToString & "個のファイル"
             If fileIndex <> allCount Then
