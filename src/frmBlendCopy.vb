@@ -233,8 +233,8 @@ Public Class frmBlendCopy
     End Sub
 
     Private Sub ntxSrc_ntxDst_TextChanged(sender As Object, e As EventArgs) Handles ntxSrc.ValueChanged, ntxDst.ValueChanged
-        ' A zero source count does not re-render in ratio mode.
-        If radRatio2.Checked And ntxSrc.Value > 0 Then
+        ' Any count change, including a zero source count, re-renders in count mode.
+        If radRatio2.Checked Then
             BlendRatio = BlendRatio
         End If
     End Sub
