@@ -189,11 +189,11 @@ Public Class frmCorrectTrackErr
                 DragStartDeltaPoint = delta.CenterPoint
                 CurrentDelta = delta
                 ' CurrentDelta must already point at the clicked delta, because each Value
-                ' assignment fires ValueChanged, which copies both boxes into CurrentDelta.
-                ' Between the two lines DeltaY briefly holds the previous point's Y, so both lines
-                ' are needed.
+                ' assignment fires ValueChanged, which copies both boxes into CurrentDelta. DeltaY
+                ' is read first, as the X assignment copies the old Y box into the point.
+                Dim dy = delta.DeltaY
                 nudMoveX.Value = delta.DeltaX
-                nudMoveY.Value = delta.DeltaY
+                nudMoveY.Value = dy
                 picReferenceImage.Invalidate()
                 RedrawPreview()
             End If
@@ -236,8 +236,8 @@ Public Class frmCorrectTrackErr
                 If delta Is Nothing Then
                     ' A left click outside every frame moves the current point there instead of
                     ' adding a new one.
-                    Dim rate = Tiff1.Width / picReferenceImage.ClientSize.Width
-                    CurrentDelta.CenterPoint = New Point((pos_x * rate), (pos_y - ReferenceImageRect.Y) * rate)
+                    Dim rate = Tiff1.Width / ReferenceImageRect.Width
+                    CurrentDelta.CenterPoint = New Point((pos_x - ReferenceImageRect.X) * rate, (pos_y - ReferenceImageRect.Y) * rate)
 
                     Me.Cursor = Cursors.Hand
                     picReferenceImage.Invalidate()
@@ -364,7 +364,7 @@ Public Class frmCorrectTrackErr
         If My.Computer.Keyboard.ShiftKeyDown Then
             xibunn = 0.5
         End If
-        nudMoveY.Value += xibunn
+        nudMoveY.Value = Math.Min(nudMoveY.Maximum, nudMoveY.Value + CDec(xibunn))
     End Sub
 
     Private Sub cbtDown_Click(sender As System.Object, e As System.EventArgs) Handles cbtDown.Click
@@ -372,7 +372,7 @@ Public Class frmCorrectTrackErr
         If My.Computer.Keyboard.ShiftKeyDown Then
             xibunn = 0.5
         End If
-        nudMoveY.Value -= xibunn
+        nudMoveY.Value = Math.Max(nudMoveY.Minimum, nudMoveY.Value - CDec(xibunn))
     End Sub
 
     Private Sub cbtLeft_Click(sender As System.Object, e As System.EventArgs) Handles cbtLeft.Click
@@ -380,7 +380,7 @@ Public Class frmCorrectTrackErr
         If My.Computer.Keyboard.ShiftKeyDown Then
             xibunn = 0.5
         End If
-        nudMoveX.Value -= xibunn
+        nudMoveX.Value = Math.Max(nudMoveX.Minimum, nudMoveX.Value - CDec(xibunn))
     End Sub
 
     Private Sub cbtRight_Click(sender As System.Object, e As System.EventArgs) Handles cbtRight.Click
@@ -388,7 +388,7 @@ Public Class frmCorrectTrackErr
         If My.Computer.Keyboard.ShiftKeyDown Then
             xibunn = 0.5
         End If
-        nudMoveX.Value += xibunn
+        nudMoveX.Value = Math.Min(nudMoveX.Maximum, nudMoveX.Value + CDec(xibunn))
     End Sub
 
     Private Sub OK_Button_Click(sender As System.Object, e As System.EventArgs) Handles OK_Button.Click
@@ -404,7 +404,7 @@ Public Class frmCorrectTrackErr
     Private Sub tsmAddPoint_Click(sender As System.Object, e As System.EventArgs) Handles tsmAddPoint.Click
         Dim x As Integer = mouseDownPos.X
         Dim y As Integer = mouseDownPos.Y
-        Dim delta As New cDelta((x - ReferenceImageRect.X) * Tiff1.Width \ picReferenceImage.ClientSize.Width, (y - ReferenceImageRect.Y) * Tiff1.Height \ picReferenceImage.ClientSize.Height, 0, 0)
+        Dim delta As New cDelta((x - ReferenceImageRect.X) * Tiff1.Width \ ReferenceImageRect.Width, (y - ReferenceImageRect.Y) * Tiff1.Height \ ReferenceImageRect.Height, 0, 0)
         ' A new point starts with the current point's shift.
         If CurrentDelta IsNot Nothing Then
             delta.DeltaX = CurrentDelta.DeltaX
@@ -430,6 +430,9 @@ Public Class frmCorrectTrackErr
                         ' Selection moves to the last remaining point. The loop ends right after
                         ' RemoveAt because the indices have shifted.
                         CurrentDelta = DeltaPoints.Last
+                        Dim dy = CurrentDelta.DeltaY
+                        nudMoveX.Value = CurrentDelta.DeltaX
+                        nudMoveY.Value = dy
                     End If
                     picReferenceImage.Invalidate()
                     RedrawPreview()
@@ -485,11 +488,11 @@ Public Class frmCorrectTrackErr
             ' NoRedraw stops the two ValueChanged events from each rebuilding the preview. It is
             ' rebuilt once after both values are set.
             NoRedraw = True
-            ' The NumericUpDown Value setter throws outside -10..10. The swallowed exception
-            ' leaves that axis, and any axis after it, at its previous value.
+            ' The NumericUpDown Value setter throws outside -10..10, so each axis is held within
+            ' its box's range.
             Try
-                nudMoveX.Value = newX
-                nudMoveY.Value = newY
+                nudMoveX.Value = Math.Max(nudMoveX.Minimum, Math.Min(nudMoveX.Maximum, CDec(newX)))
+                nudMoveY.Value = Math.Max(nudMoveY.Minimum, Math.Min(nudMoveY.Maximum, CDec(newY)))
             Catch ex As Exception
 
             End Try
