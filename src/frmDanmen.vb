@@ -10,7 +10,7 @@ Public Class frmDanmen
         Dim ypos = Me.YPos
         ' Both ends are inclusive, so X 500 and length 100 give columns 450 to 550, which is 101
         ' values.
-        For x = StartX To EndX
+        For x = Math.Max(StartX, 0) To Math.Min(EndX, RefTiff.Width - 1)
             If cgkApplyBaseLevel.Checked = True Then
                 txtResult.AppendText($"{RefTiff.Img(x, ypos)}" & vbCrLf)
             Else
@@ -25,7 +25,7 @@ Public Class frmDanmen
     End Sub
     Public ReadOnly Property Len As Integer
         Get
-            If IsNumeric(txtLen.Text) Then
+            If Integer.TryParse(txtLen.Text, Nothing) Then
                 Return Integer.Parse(txtLen.Text)
             Else
                 Return 0
@@ -35,7 +35,7 @@ Public Class frmDanmen
 
     Public ReadOnly Property StartX As Integer
         Get
-            If IsNumeric(txtXPos.Text) Then
+            If Integer.TryParse(txtXPos.Text, Nothing) Then
                 ' Integer division halves the length, so a length of 101 covers the same span as
                 ' 100.
                 Dim Sx As Integer = Integer.Parse(txtXPos.Text) - Me.Len \ 2
@@ -47,7 +47,7 @@ Public Class frmDanmen
     End Property
     Public ReadOnly Property EndX As Integer
         Get
-            If IsNumeric(txtXPos.Text) Then
+            If Integer.TryParse(txtXPos.Text, Nothing) Then
                 Dim Ex As Integer = Integer.Parse(txtXPos.Text) + Me.Len \ 2
                 Return Ex
             Else
@@ -57,7 +57,7 @@ Public Class frmDanmen
     End Property
     Public ReadOnly Property YPos As Integer
         Get
-            If IsNumeric(txtYPos.Text) Then
+            If Integer.TryParse(txtYPos.Text, Nothing) Then
                 Return Integer.Parse(txtYPos.Text)
             Else
                 Return 0
