@@ -171,6 +171,10 @@ Public Class frmGradient
             Else
                 ' 計測ポイントを追加
                 Dim p As Point = ピクチャー座標を画像座標に変換(picReferenceMouse)
+                If p.X < 0 Then p.X = 0
+                If p.Y < 0 Then p.Y = 0
+                If p.X >= Gradation.Tiff.Width Then p.X = Gradation.Tiff.Width - 1
+                If p.Y >= Gradation.Tiff.Height Then p.Y = Gradation.Tiff.Height - 1
                 ' The new point is selected, so it draws yellow and a right-click removes it.
                 Gradation.ControlPoints.Add(p)
                 currentPointIndex = Gradation.ControlPoints.Count - 1
@@ -191,7 +195,7 @@ Public Class frmGradient
 
     Private Sub picReference_MouseMove(sender As Object, e As MouseEventArgs) Handles picReference.MouseMove
         picReferenceMouse = New Point(e.X, e.Y)
-        Dim pi As Integer = GetInsidePointIndex()
+        Dim pi As Integer = If(Dragging, currentPointIndex, GetInsidePointIndex())
         Dim preCursor As Cursor = Me.Cursor
         If pi >= 0 Then
             Me.Cursor = Cursors.Hand
