@@ -67,7 +67,7 @@ Public Class frmHeimenKinji
         ' The count table must be parsed first and copied into weight, because the next parse
         ' overwrites data.
         Call AnalizeTable(rtfCountTable.Text)
-        If rowcount > 2 And colcount > 2 Then
+        If rowcount > 0 And colcount > 0 Then
             ReDim weight(colcount - 1, rowcount - 1)
             For col_n As Integer = 0 To colcount - 1 Step 1
                 For row_n As Integer = 0 To rowcount - 1 Step 1
