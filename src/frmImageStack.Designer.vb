@@ -207,7 +207,7 @@ Partial Class frmImageStack
         'OpenFileDialog1
         '
         Me.OpenFileDialog1.FileName = "OpenFileDialog1"
-        Me.OpenFileDialog1.Filter = "FITSファイル|*.fit,*.fts|TIFFファイル|*.tif"
+        Me.OpenFileDialog1.Filter = "FITSファイル|*.fit;*.fts|TIFFファイル|*.tif"
         '
         'nudLiveViewInterval
         '
