@@ -97,9 +97,10 @@ Public Class frmImageStack
         ' Reads x,y pairs. An unpaired last field is ignored and a pair with a non-numeric part is
         ' skipped.
         For i As Integer = 0 To s.Length - 2 Step 2
-            If IsNumeric(s(i)) And IsNumeric(s(i + 1)) Then
-                Dim x As Double = Double.Parse(s(i))
-                Dim y As Double = Double.Parse(s(i + 1))
+            Dim x As Double
+            Dim y As Double
+            If Double.TryParse(s(i), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, x) And
+               Double.TryParse(s(i + 1), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, y) Then
                 Gradation.AnchorList.Add(New PointF(x, y))
             End If
         Next
@@ -115,7 +116,7 @@ Public Class frmImageStack
         ' too short.
         Dim s = ","
         For Each pt As PointF In Gradation.AnchorList
-            s &= pt.X.ToString & "," & pt.Y.ToString & ","
+            s &= pt.X.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & pt.Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ","
         Next
         s = s.Substring(1)
         My.Settings.StackGradationSplineData = s
@@ -233,7 +234,7 @@ Public Class frmImageStack
         '--- スタック実行
         Dim iCount As Integer = 0
         ' Every Exit Sub inside this Try still runs Finally, so abort and size mismatch also
-        ' restore the controls and save settings. Any exception is swallowed here.
+        ' restore the controls and save settings. Any exception is reported here.
         Try
             ' Even-indexed files lighten into AvgTiff and odd-indexed ones into wTiff. The two
             ' buffers are averaged after the loop, which gives the even-odd result.
@@ -276,7 +277,7 @@ Public Class frmImageStack
                         wt = wTiff
                     End If
 
-                    If tiff.Size.ToString <> wt.Size.ToString Then
+                    If tiff.Size.ToString <> AvgTiff.Size.ToString Then
                         Me.Cursor = Cursors.Default
                         MsgBox("画像サイズが同一でないものが含まれています。")
                         Exit Sub
@@ -415,7 +416,8 @@ Public Class frmImageStack
             ' Reached only on success. Abort, size mismatch or an exception leave the form shown.
             Hide()
         Catch ex As Exception
-
+            Me.Cursor = Cursors.Default
+            MsgBox("処理中にエラーが発生しました。" & vbCrLf & ex.Message)
         Finally
             ProgressBar1.Visible = False
             lblDescription.Visible = False
