@@ -60,8 +60,8 @@ Public Class frmLuminanceMeasurement
             If Tiff.SamplesPerPixel = 3 Then
                 text &= String.Format("{0}プレーン ", ColorPlaneName(jj))
             End If
-            For j As Decimal = 0 To nudYDivision.Value - 1
-                For i = 0 To nudXdivision.Value - 1
+            For j As Decimal = 0 To mMeasuredY - 1
+                For i = 0 To mMeasuredX - 1
                     If normalize Then
                         ' Each region's mean is divided by the overall mean of its plane and
                         ' scaled by 100. A region mean of 120 with an overall mean of 80 prints
@@ -70,7 +70,7 @@ Public Class frmLuminanceMeasurement
                     Else
                         text &= String.Format("{0}", FormatDecimal(sum(i, j, jj) / cnt(i, j, jj), CInt(nudDecimalPlace.Value)))
                     End If
-                    If i < nudXdivision.Value - 1 Then
+                    If i < mMeasuredX - 1 Then
                         text &= vbTab
                     End If
                 Next
@@ -85,7 +85,7 @@ Public Class frmLuminanceMeasurement
         Next
         txtResult.Text = text
         ' Re-measuring is disabled until the grid size changes.
-        btnMeasure.Enabled = False
+        btnMeasure.Enabled = (mMeasuredX <> nudXdivision.Value OrElse mMeasuredY <> nudYDivision.Value)
     End Sub
     ''' <summary>
     ''' Indices run from 0 to 15 and planes from 0 to 2, so the grid maximum of 15 and up to 3
@@ -95,12 +95,16 @@ Public Class frmLuminanceMeasurement
     Private cnt(15, 15, 2) As Double ' 各領域の画素値加算数
     Private allsum(2) As Double
     Private allcnt(2) As Double
+    Private mMeasuredX As Decimal = 0 ' 測定時の横分割数
+    Private mMeasuredY As Decimal = 0 ' 測定時の縦分割数
     Public Sub Measure(binning As Integer)
         If Tiff Is Nothing Then
             txtResult.Text = "画像がありません"
             Exit Sub
         End If
 
+        mMeasuredX = nudXdivision.Value
+        mMeasuredY = nudYDivision.Value
         ' Only the cells and planes that the current grid uses are cleared.
         For jj As Integer = 0 To Tiff.SamplesPerPixel - 1
             For j As Decimal = 0 To nudYDivision.Value - 1
