@@ -8,9 +8,9 @@ Public Class frmRestoreSaturatedPixels
 
         Me.DialogResult = DialogResult.OK
 
-        ' Keeps the low bound at least 5 points under the high one; for example, high 95 and low
-        ' 93 becomes low 90.
-        If (nudRSPThresholdLow.Value > nudRSPThresholdHigh.Value - 5) Then nudRSPThresholdLow.Value = nudRSPThresholdHigh.Value - 5
+        ' Keeps the low bound at least 5 points under the high one, but not below its minimum of 0;
+        ' for example, high 95 and low 93 becomes low 90.
+        If (nudRSPThresholdLow.Value > nudRSPThresholdHigh.Value - 5) Then nudRSPThresholdLow.Value = Math.Max(nudRSPThresholdLow.Minimum, nudRSPThresholdHigh.Value - 5)
 
         My.Settings.RSP_ThresholdLow = CInt(nudRSPThresholdLow.Value)
         My.Settings.RSP_ThresholdHigh = CInt(nudRSPThresholdHigh.Value)
