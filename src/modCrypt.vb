@@ -13,17 +13,19 @@ Module modCrypt
     ''' </summary>
     Public Function EncryptString(sourceString As String, ByVal password As String) As String
         If sourceString = "" Then Return sourceString
-        Dim m As RijndaelManaged = New RijndaelManaged()
-        ' Zeros padding must match DecryptString; the padding comes back as NUL characters and is
-        ' trimmed there.
-        m.Padding = PaddingMode.Zeros
-        Dim s As cKeyAndInitialVevtor = GenerateKeyFromPassword(password, m.KeySize, m.BlockSize)
-        m.Key = s.key
-        m.IV = s.iv
-        Dim c = Encoding.UTF8.GetBytes(sourceString)
-        Dim t As ICryptoTransform = m.CreateEncryptor()
-        Dim enc As Byte() = t.TransformFinalBlock(c, 0, c.Length)
-        t.Dispose()
+        Dim enc As Byte()
+        Using m As RijndaelManaged = New RijndaelManaged()
+            ' Zeros padding must match DecryptString; the padding comes back as NUL characters and
+            ' is trimmed there.
+            m.Padding = PaddingMode.Zeros
+            Dim s As cKeyAndInitialVevtor = GenerateKeyFromPassword(password, m.KeySize, m.BlockSize)
+            m.Key = s.key
+            m.IV = s.iv
+            Dim c = Encoding.UTF8.GetBytes(sourceString)
+            Using t As ICryptoTransform = m.CreateEncryptor()
+                enc = t.TransformFinalBlock(c, 0, c.Length)
+            End Using
+        End Using
         Return Convert.ToBase64String(enc)
     End Function
 
@@ -34,15 +36,17 @@ Module modCrypt
     Public Function DecryptString(sourceString As String, ByVal password As String) As String
         If sourceString = "" Then Return sourceString
         Try
-            Dim rijndael As RijndaelManaged = New RijndaelManaged()
-            rijndael.Padding = PaddingMode.Zeros
-            Dim s As cKeyAndInitialVevtor = GenerateKeyFromPassword(password, rijndael.KeySize, rijndael.BlockSize)
-            rijndael.Key = s.key
-            rijndael.IV = s.iv
-            Dim c As Byte() = Convert.FromBase64String(sourceString)
-            Dim e As ICryptoTransform = rijndael.CreateDecryptor()
-            Dim dec As Byte() = e.TransformFinalBlock(c, 0, c.Length)
-            e.Dispose()
+            Dim dec As Byte()
+            Using rijndael As RijndaelManaged = New RijndaelManaged()
+                rijndael.Padding = PaddingMode.Zeros
+                Dim s As cKeyAndInitialVevtor = GenerateKeyFromPassword(password, rijndael.KeySize, rijndael.BlockSize)
+                rijndael.Key = s.key
+                rijndael.IV = s.iv
+                Dim c As Byte() = Convert.FromBase64String(sourceString)
+                Using e As ICryptoTransform = rijndael.CreateDecryptor()
+                    dec = e.TransformFinalBlock(c, 0, c.Length)
+                End Using
+            End Using
             Dim sRtn As String = Encoding.UTF8.GetString(dec)
             ' Holds control characters 0 to 31 except tab, LF and CR: 32 - 3 = 29 entries, index 0
             ' to 28.
