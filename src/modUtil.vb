@@ -378,7 +378,7 @@ Module modUtil
             ' overwrites them with the plane.
             a = -(a1 - b1) / (a2 - b2)
             b = y0 - a * x0
-            x3 = (a1 + b1) / 2
+            x3 = x0 + 1
             y3 = a * x3 + b
             z3 = 0
         End If
@@ -418,7 +418,10 @@ Module modUtil
                     Dim area As Integer = 0
                     For yy As Integer = rc.Top To rc.Top + rc.Height - 1
                         For xx As Integer = rc.Left To rc.Left + rc.Width - 1
-                            If buf(yy * Tiff.Width + xx) = 2 Then area += 1
+                            If buf(yy * Tiff.Width + xx) = 2 Then
+                                area += 1
+                                buf(yy * Tiff.Width + xx) = 3
+                            End If
                         Next
                     Next
                     If maxArea < area Then maxArea = area
@@ -476,6 +479,7 @@ Module modUtil
         Dim hsv As PointF3D = RGB2HSV(New PointF3D(R, G, B))
         ' Sat is a percentage, so 100 keeps the saturation and 50 halves it.
         hsv.Y = hsv.Y * Sat / 100
+        If hsv.Y > 100 Then hsv.Y = 100
         Return HSV2RGB(hsv)
     End Function
 
@@ -557,7 +561,7 @@ Module modUtil
             Dim newName As String
             Do
                 num += 1
-                newName = folder & "\" & baseName & "(" & num.ToString() & ")" & ext
+                newName = System.IO.Path.Combine(folder, baseName & "(" & num.ToString() & ")" & ext)
             Loop While System.IO.File.Exists(newName)
             UniqFileName = newName
         End If
