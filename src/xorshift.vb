@@ -5,12 +5,12 @@ Public Class xorshift
     Private w As Integer = 88675123
 
     Public Function seed(ByVal sx As Integer, sy As Integer, sz As Integer, sw As Integer) As Integer
+        If sx = 0 AndAlso sy = 0 AndAlso sz = 0 AndAlso sw = 0 Then Return 1
+
         x = sx
         y = sy
         z = sz
         w = sw
-
-        If x + y + z + w <= 0 Then Return 1
     End Function
     Public Function randint(ByVal a As Integer, ByVal b As Integer) As Integer
         Dim t As Integer
@@ -19,8 +19,8 @@ Public Class xorshift
         x = y
         y = z
         z = w
-        w = w Xor w >> 19 Xor t Xor t >> 8
-        ' The result takes the sign of a + w, so it ranges from -(b-1) to b-1. A b of 0 throws.
-        Return ((a + w) Mod b)
+        w = w Xor ((w >> 19) And &H1FFF) Xor t Xor ((t >> 8) And &HFFFFFF)
+        ' The result ranges from a to b inclusive; b must not be less than a.
+        Return CInt(a + ((CLng(w) And &HFFFFFFFFL) Mod (CLng(b) - a + 1)))
     End Function
 End Class
