@@ -184,8 +184,8 @@ Public Class Slider
         Set(value As String)
             mToolTipCaption = value
             ' Before Load the caption is only stored; Load applies it. "^M" becomes a line break.
-            If ToolTip1 IsNot Nothing AndAlso ToolTipCaption <> "" Then
-                ToolTip1.SetToolTip(picTrack, ToolTipCaption.Replace("^M", vbNewLine))
+            If ToolTip1 IsNot Nothing Then
+                ToolTip1.SetToolTip(picTrack, If(ToolTipCaption, "").Replace("^M", vbNewLine))
             End If
         End Set
     End Property
@@ -415,4 +415,10 @@ Public Class Slider
         LayoutParts()
     End Sub
 
+    Private Sub Slider_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If ToolTip1 IsNot Nothing Then
+            ToolTip1.Dispose()
+            ToolTip1 = Nothing
+        End If
+    End Sub
 End Class
