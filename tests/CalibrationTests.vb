@@ -244,6 +244,55 @@ Public Class CalibrationTests
         End Using
     End Sub
 
+    ''' <summary>With 上書き off, a second master flat of the same name goes to another file.</summary>
+    <Fact>
+    Public Sub MasterFlat_WithOverwriteOff_KeepsTheExistingMaster()
+        Using f = OpenBatchWindow()
+            f.chkBias.Checked = False
+            f.chkOverWrite.Checked = False
+            MakeMaster({MakeFrame("f1.fit", "10", "Flat Field", Function(x, y) 20000)}, f.lvFlat, f.ContextMenuStripFlat, f.tsmMakeMasterFlat)
+            Dim first = f.lvFlat.Items(0).SubItems(1).Text
+            f.lvFlat.Items.Clear()
+            MakeMaster({MakeFrame("f2.fit", "10", "Flat Field", Function(x, y) 30000)}, f.lvFlat, f.ContextMenuStripFlat, f.tsmMakeMasterFlat)
+            Assert.NotEqual(first, f.lvFlat.Items(0).SubItems(1).Text)
+            Assert.Equal(2, Directory.GetFiles(dir, "*Master_Flat*").Length)
+            Assert.Equal(20000.0F, Pixels(first)(0))
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' シェーディング (除算) of a mono light by an RGB shading frame of even channels: the frame is
+    ''' flat, so the light keeps its level.
+    ''' </summary>
+    <Fact>
+    Public Sub ShadingDivision_ByEvenRgbFrame_KeepsMonoLightLevel()
+        Dim shading As New cTiff(W, H, 16, 3)
+        For i = 0 To W * H - 1
+            shading.ImgBuf(3 * i) = 2000 : shading.ImgBuf(3 * i + 1) = 1000 : shading.ImgBuf(3 * i + 2) = 500
+        Next
+        Dim sfn = Path.Combine(dir, "shading.tif")
+        shading.FileName = sfn
+        Assert.False(shading.Save(sfn), shading.ErrorDescription)
+        Dim outDir = Path.Combine(dir, "out")
+        Using f = OpenBatchWindow()
+            f.chkBias.Checked = False
+            f.chkDark.Checked = False
+            f.chkFlat.Checked = False
+            f.chkShading.Checked = True
+            f.chkShadingByDivide.Checked = True
+            f.nudShadingPower.Value = 100
+            f.chkOverWrite.Checked = True
+            f.radFormatFits.Checked = True
+            f.txtOutputFolder.Text = outDir
+            f.ListView_AddFiles({sfn}, f.lvShading)
+            f.ListView_AddFiles({MakeFrame("light.fit", "60", "Light Frame", Function(x, y) 1000)}, f.lvLight)
+            f.btnExecute.PerformClick()
+        End Using
+        For Each v In Pixels(Path.Combine(outDir, "light.fit"))
+            Assert.InRange(v, 999, 1001)
+        Next
+    End Sub
+
     <Fact>
     Public Sub BiasListDelete_RemovesEverySelectedItem()
         Using f = OpenBatchWindow()

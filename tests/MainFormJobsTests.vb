@@ -35,7 +35,7 @@ Public Class MainFormJobsTests
 
     Private Shared Function FindOK(c As Control) As Button
         For Each x As Control In c.Controls
-            If TypeOf x Is Button AndAlso (DirectCast(x, Button).DialogResult = DialogResult.OK OrElse x.Text = "Save" OrElse x.Text = "確定") Then Return x
+            If TypeOf x Is Button AndAlso (DirectCast(x, Button).DialogResult = DialogResult.OK OrElse x.Text = "Save" OrElse x.Text = "確定" OrElse x.Text = "実行") Then Return x
             Dim b As Button = FindOK(x)
             If b IsNot Nothing Then Return b
         Next
@@ -159,6 +159,38 @@ Public Class MainFormJobsTests
         Assert.InRange(t.ImgBuf(10 * 12 + 10), 1001, 59999)
         Assert.True(t.ImgBuf(11 * 12 + 11) > 1000)
         Assert.Equal(1000, t.ImgBuf(12 * 5 + 5), 0)
+    End Sub
+
+    <Fact>
+    Public Sub RestoreSaturation_RestoresAStarInTheRightEdgeStrip()
+        ' 500 wide with DIV 32 (15 px regions) leaves the strip x 480..499; the star at x 490 clips at
+        ' 30000 in the long exposure and is 4 times fainter, unclipped, in the short one.
+        Dim t1 As New cTiff(500, 500, 16, 1), t2 As New cTiff(500, 500, 16, 1)
+        For y As Integer = 0 To 499
+            For x As Integer = 0 To 499
+                Dim s As Double = 20000 * Math.Exp(-((x - 490) ^ 2 + (y - 247) ^ 2) / 18)
+                t1.ImgBuf(y * 500 + x) = CSng(Math.Min(30000, 1000 + 4 * s))
+                t2.ImgBuf(y * 500 + x) = CSng(1000 + s)
+            Next
+        Next
+        Assert.False(t1.Save(Path.Combine(Dir, "long.tif")))
+        Assert.False(t2.Save(Path.Combine(Dir, "short.tif")))
+        Dim oldDiv As Integer = FlatAide.My.Settings.RSP_DIV, oldOut As Integer = FlatAide.My.Settings.RSP_Output
+        Dim oldMask As Boolean = FlatAide.My.Settings.RSP_OnlyMaskArea
+        FlatAide.My.Settings.RSP_DIV = 32
+        FlatAide.My.Settings.RSP_Output = 2
+        FlatAide.My.Settings.RSP_OnlyMaskArea = False
+        Try
+            Mf.LoadImage(Path.Combine(Dir, "long.tif"), 0)
+            Mf.LoadImage(Path.Combine(Dir, "short.tif"), 1)
+            Mf.mnuRestoreSaturation.PerformClick()
+            Assert.Contains("frmRestoreSaturatedPixels", Shown)
+            Assert.InRange(Mf.Tiff3.ImgBuf(247 * 500 + 490), 60000, 100000)
+        Finally
+            FlatAide.My.Settings.RSP_DIV = oldDiv
+            FlatAide.My.Settings.RSP_Output = oldOut
+            FlatAide.My.Settings.RSP_OnlyMaskArea = oldMask
+        End Try
     End Sub
 
     <Fact>

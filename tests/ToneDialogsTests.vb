@@ -54,11 +54,18 @@ Public Class ToneDialogsTests
         Using frm As New frmToneCurve
             frm.SplineControl1.SplineControlData.AnchorList = New List(Of PointF) From {
                 New PointF(0, 0), New PointF(32768, 49152), New PointF(65535, 65535)}
+            ' A click near the curve on the plot's left edge (X = XMin), 20 px above the first anchor,
+            ' must add no anchor: the curve stays as it was.
+            Dim plot = CType(GetType(SplineControl).GetField("PlotArea", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(frm.SplineControl1), Rectangle)
+            For Each m In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+                GetType(Control).GetMethod(m, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.SplineControl1.PictureBox1, {New MouseEventArgs(MouseButtons.Left, 1, plot.X, plot.Bottom - 20, 0)})
+            Next
             AddHandler frm.ProgressStart, Sub(d, total) starts += 1
             AddHandler frm.Progress, Sub(d, v) lastRow = v
             AddHandler frm.ProgressEnd, Sub() ends += 1
             frm.Apply(t)
         End Using
+        Assert.DoesNotContain(t.ImgBuf, Function(v) Single.IsNaN(v))
         Assert.InRange(t.ImgBuf(0), 0, 1)
         Assert.InRange(t.ImgBuf(1), 49151, 49153)
         Assert.InRange(t.ImgBuf(2), 65534, 65535)

@@ -219,6 +219,35 @@ Public Class WindowsTests
             For i As Integer = 0 To 8 * 6 - 1
                 Assert.Equal({1000.0F, 2000.0F, 3000.0F}, {rgb.ImgBuf(i * 3), rgb.ImgBuf(i * 3 + 1), rgb.ImgBuf(i * 3 + 2)})
             Next
+            ' The frame in the second tab, debayered into the third, is named after its own file, not the first tab's.
+            Dim cfa2 As String = Path.Combine(Dir, "cfa2.tif")
+            File.Copy(cfa, cfa2)
+            Assert.Equal(0, mf.LoadImage(cfa2, 1))
+            AnswerDialog(Of frmSelectBayerPattern)(Sub(d)
+                                                        d.RadioButtonTab2.Checked = True
+                                                        d.Button1.PerformClick()
+                                                    End Sub, Sub() mf.mnuDebayer.PerformClick())
+            Assert.Equal(Path.Combine(Dir, "cfa2_Debayer.tif"), mf.PanelPicture3.FileName)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CorrectTrackErr_ArrowAtLimitHoldsAndClickedPointShowsBothShifts()
+        Dim raise = Sub(c As Control, name As String, e As EventArgs) GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+        Using frm As New frmCorrectTrackErr
+            ' MainForm.6.vb CmdCorrectTrackError: Init on the image, then the dialog is shown.
+            frm.Init(MakeTiff(800, 600, 1000, Function(x, y) 0), Nothing)
+            frm.DeltaPoints.Add(New cDelta(120, 130, 2.5, -1.5))
+            frm.Show()
+            frm.picReferenceImage.Refresh()
+            ' A left click on the second point's frame shows both of its shifts.
+            Dim r As Rectangle = Field(Of Rectangle)(frm, "ReferenceImageRect")
+            raise(frm.picReferenceImage, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width * 120 \ 800, r.Y + r.Height * 130 \ 600, 0))
+            Assert.Equal({2.5D, -1.5D}, {frm.nudMoveX.Value, frm.nudMoveY.Value})
+            ' The up arrow with the Y shift already at its limit keeps it there.
+            frm.nudMoveY.Value = frm.nudMoveY.Maximum
+            raise(frm.cbtUp.PictureBox1, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+            Assert.Equal(frm.nudMoveY.Maximum, frm.nudMoveY.Value)
         End Using
     End Sub
 End Class
