@@ -573,10 +573,10 @@ CancelExit:
 
         TiffMax = Tiff.Clone(False)
         For c As Integer = 0 To Tiff.SamplesPerPixel - 1
-            ' maxv starts at the largest Single and collects the smallest filtered value, and minv
-            ' does the reverse. The stretch below maps maxv to 0 and minv to 65535.
-            Dim maxv As Single = Single.MaxValue
-            Dim minv As Single = Single.MinValue
+            ' minv collects the smallest filtered value and maxv the largest. The stretch below maps
+            ' minv to 0 and maxv to 65535.
+            Dim minv As Single = Single.MaxValue
+            Dim maxv As Single = Single.MinValue
             For y As Integer = 0 To Tiff.Height - 1
                 idx = y * Tiff.Width * Tiff.SamplesPerPixel + c
                 For x As Integer = 0 To Tiff.Width - 1
@@ -595,19 +595,19 @@ CancelExit:
                     Next
                     If gv > 65535 Then gv = 65535
                     TiffMax.ImgBuf(idx) = gv
-                    If maxv > gv Then maxv = gv
-                    If minv < gv Then minv = gv
+                    If minv > gv Then minv = gv
+                    If maxv < gv Then maxv = gv
 
                     idx += Tiff.SamplesPerPixel
                 Next
             Next
             ' Filtered values from 1000 to 33768 give a gain of 65535/32768 = 2, so 1000 becomes 0
             ' and 33768 becomes 65535.
-            Dim gain As Single = If(minv > maxv, 65535 / (minv - maxv), 0)
+            Dim gain As Single = If(maxv > minv, 65535 / (maxv - minv), 0)
             For y As Integer = 0 To Tiff.Height - 1
                 idx = y * Tiff.Width * Tiff.SamplesPerPixel + c
                 For x As Integer = 0 To Tiff.Width - 1
-                    TiffMax.ImgBuf(idx) = (TiffMax.ImgBuf(idx) - maxv) * gain
+                    TiffMax.ImgBuf(idx) = (TiffMax.ImgBuf(idx) - minv) * gain
                     idx += TiffMax.SamplesPerPixel
                 Next
             Next
@@ -829,10 +829,10 @@ CancelExit:
                     Dim averCount As Integer = 0
                     Dim maxValue As Double = 0
                     Dim stardev As Double = 0 'no-star画像のなかでstarの部分に生じる雑音
-                    For mx_ As Integer = rect.Y To rect.Y + rect.Height - 1
-                        For my_ As Integer = rect.X To rect.X + rect.Width - 1
-                            If mTiff.Mask(my_, mx_) = eMask.Ditect2 Then
-                                Dim v As Double = Tiff3.ImgBuf(mx_ * Tiff3.Width + my_)
+                    For y_ As Integer = rect.Y To rect.Y + rect.Height - 1
+                        For x_ As Integer = rect.X To rect.X + rect.Width - 1
+                            If mTiff.Mask(x_, y_) = eMask.Ditect2 Then
+                                Dim v As Double = Tiff3.ImgBuf(y_ * Tiff3.Width + x_)
                                 averValue += v
                                 averCount += 1
                                 If v > maxValue Then maxValue = v
@@ -850,13 +850,13 @@ CancelExit:
                     rectSize.Add(rect)
                     ' These lists are filled only after the size check, so rectSize, ResultPoint
                     ' and StdevBuf share one index per kept star.
-                    ResultPoint.Add(sf.MaxValuePos(3))
+                    ResultPoint.Add(sf.MaxValuePos(eRGB.Luminance))
 
                     Dim isThreshold As Boolean = False
-                    For am_ As Integer = rect.Y To rect.Y + rect.Height - 1
-                        For am2_ As Integer = rect.X To rect.X + rect.Width - 1
-                            If mTiff.Mask(am2_, am_) = eMask.Normal And Tiff3.ImgBuf(am2_ + Tiff3.Width * am_) >= averRange Then
-                                mTiff.Mask(am2_, am_) = eMask.Threshold
+                    For y_ As Integer = rect.Y To rect.Y + rect.Height - 1
+                        For x_ As Integer = rect.X To rect.X + rect.Width - 1
+                            If mTiff.Mask(x_, y_) = eMask.Normal And Tiff3.ImgBuf(x_ + Tiff3.Width * y_) >= averRange Then
+                                mTiff.Mask(x_, y_) = eMask.Threshold
                                 isThreshold = True
                             End If
                         Next
@@ -868,36 +868,36 @@ CancelExit:
                     ' component returns to Normal.
                     If isThreshold Then
                         'This routine examines whether a star have one or more cores.
-                        Dim flab_ As Boolean = False
-                        Dim flab2_ As Boolean = False
-                        For afe_ As Integer = rect.Y To rect.Y + rect.Height - 1
-                            For afe2_ As Integer = rect.X To rect.X + rect.Width - 1
-                                If mTiff.Mask(afe2_, afe_) = eMask.Threshold Then
-                                    Dim brect As Rectangle = sf.SeedFill(afe2_, afe_, 4)
+                        Dim anyBlobCleared As Boolean = False
+                        Dim anyBlobMerged As Boolean = False
+                        For y_ As Integer = rect.Y To rect.Y + rect.Height - 1
+                            For x_ As Integer = rect.X To rect.X + rect.Width - 1
+                                If mTiff.Mask(x_, y_) = eMask.Threshold Then
+                                    Dim brect As Rectangle = sf.SeedFill(x_, y_, eMask.Expand2)
                                     Dim outx As Integer = 0
-                                    For xx1 As Integer = brect.Y To brect.Y + brect.Height - 1
+                                    For yy As Integer = brect.Y To brect.Y + brect.Height - 1
                                         For xx As Integer = brect.X To brect.X + brect.Width - 1
-                                            If mTiff.Mask(xx, xx1) = eMask.Expand2 Then
-                                                If xx = rect.X Or xx = rect.X + rect.Width - 1 Or xx1 = rect.Y Or xx1 = rect.Y + rect.Height - 1 Then
+                                            If mTiff.Mask(xx, yy) = eMask.Expand2 Then
+                                                If xx = rect.X Or xx = rect.X + rect.Width - 1 Or yy = rect.Y Or yy = rect.Y + rect.Height - 1 Then
                                                     outx += 1
                                                 End If
                                             End If
                                         Next
                                     Next
                                     If outx > rect.Width Or outx > rect.Height Then
-                                        flab_ = True
-                                        sf.SeedFill(afe2_, afe_, 0)
+                                        anyBlobCleared = True
+                                        sf.SeedFill(x_, y_, eMask.Normal)
                                     Else
-                                        flab2_ = True
-                                        sf.SeedFill(afe2_, afe_, eMask.Ditect2)
+                                        anyBlobMerged = True
+                                        sf.SeedFill(x_, y_, eMask.Ditect2)
                                     End If
                                 End If
                             Next
                         Next
-                        If flab_ And Not flab2_ Then
-                            For amv_ As Integer = rect.Y To rect.Y + rect.Height - 1
-                                For amv2_ As Integer = rect.X To rect.X + rect.Width - 1
-                                    If mTiff.Mask(amv2_, amv_) = eMask.Ditect2 Then mTiff.Mask(amv2_, amv_) = eMask.Normal
+                        If anyBlobCleared And Not anyBlobMerged Then
+                            For y_ As Integer = rect.Y To rect.Y + rect.Height - 1
+                                For x_ As Integer = rect.X To rect.X + rect.Width - 1
+                                    If mTiff.Mask(x_, y_) = eMask.Ditect2 Then mTiff.Mask(x_, y_) = eMask.Normal
                                 Next
                             Next
                         End If
@@ -906,10 +906,10 @@ CancelExit:
                     Dim starcont As Double = 0
                     Dim starcount As Integer = 0
                     Dim stardev2 As Double = 0
-                    For mg1_ As Integer = rect.Y To rect.Y + rect.Height - 1
-                        For mg0_ As Integer = rect.X To rect.X + rect.Width - 1
-                            If mTiff.Mask(mg0_, mg1_) = eMask.Ditect2 Then
-                                starcont += Tiff3.Img(mg0_, mg1_, 0) - b
+                    For y_ As Integer = rect.Y To rect.Y + rect.Height - 1
+                        For x_ As Integer = rect.X To rect.X + rect.Width - 1
+                            If mTiff.Mask(x_, y_) = eMask.Ditect2 Then
+                                starcont += Tiff3.Img(x_, y_, 0) - b
                                 starcount += 1
                             End If
                         Next
@@ -944,10 +944,10 @@ CancelExit:
                                 If x4 >= r.X + r.Width Then x4 = r.X + r.Width - 1
                                 If y3 < r.Y Then y3 = r.Y
                                 If y4 >= r.Y + r.Height Then y4 = r.Y + r.Height - 1
-                                For amro_ As Integer = y3 To y4
-                                    For amroro2_ As Integer = x3 To x4
-                                        If mTiff.Mask(amroro2_, amro_) = eMask.Expand2 Then
-                                            If (x2 - amroro2_) * (x2 - amroro2_) + (y2 - amro_) * (y2 - amro_) <= (expand2) Then
+                                For y_ As Integer = y3 To y4
+                                    For x_ As Integer = x3 To x4
+                                        If mTiff.Mask(x_, y_) = eMask.Expand2 Then
+                                            If (x2 - x_) * (x2 - x_) + (y2 - y_) * (y2 - y_) <= (expand2) Then
                                                 mTiff.Mask(x2, y2) = eMask.Expand
                                                 ' The first hit is enough, so the jump skips the
                                                 ' rest of this pixel's search window.
@@ -964,9 +964,9 @@ HH1:
                         sf.SeedFill(x, y, eMask.Ditect2)
 
                     End If
-                    For amvr_ As Integer = rect.Y To rect.Y + rect.Height - 1
-                        For mvra2_ As Integer = rect.X To rect.X + rect.Width - 1
-                            If mTiff.Mask(mvra2_, amvr_) = eMask.Ditect2 Then mTiff.Mask(mvra2_, amvr_) = eMask.Edge
+                    For y_ As Integer = rect.Y To rect.Y + rect.Height - 1
+                        For x_ As Integer = rect.X To rect.X + rect.Width - 1
+                            If mTiff.Mask(x_, y_) = eMask.Ditect2 Then mTiff.Mask(x_, y_) = eMask.Edge
                         Next
                     Next
                 End If
@@ -975,11 +975,11 @@ HH1:
 
         ' Runs after all detection, so a protected pixel ends Normal whatever was marked there.
         ' The protect buffer is indexed with this class's width, which must match mTiff.
-        For amronjs_ As Integer = 0 To mTiff.Height - 1
-            For mms2_ As Integer = 0 To mTiff.Width - 1
+        For y_ As Integer = 0 To mTiff.Height - 1
+            For x_ As Integer = 0 To mTiff.Width - 1
                 If Tiff.ProtectMapBuffer IsNot Nothing Then
-                    If Tiff.ProtectMapBuffer(mms2_ + amronjs_ * width) > 0 Then
-                        mTiff.Mask(mms2_, amronjs_) = eMask.Normal
+                    If Tiff.ProtectMapBuffer(x_ + y_ * width) > 0 Then
+                        mTiff.Mask(x_, y_) = eMask.Normal
                     End If
                 End If
             Next
@@ -1204,13 +1204,12 @@ CancelExit:
 
     ''' <summary>
     ''' Scan-line flood fill on mTiff's mask: the 4-connected region sharing the seed's mask value
-    ''' becomes fillcolor. Returns the region's bounding box, with over holding the left edge and
-    ''' xmin the right edge. A seed already equal to fillcolor returns a width-0 rectangle at X =
-    ''' -1, so loops over it do not run.
+    ''' becomes fillcolor. Returns the region's bounding box. A seed already equal to fillcolor
+    ''' returns a width-0 rectangle at X = -1, so loops over it do not run.
     ''' </summary>
     Private Function SeedFill(ByVal x As Integer, ByVal y As Integer, ByVal fillcolor As Integer) As Rectangle
-        Dim over As Integer = -1
-        Dim xmin As Integer = 0
+        Dim xmin As Integer = -1
+        Dim xmax As Integer = 0
         Dim ymin As Integer = 0
         Dim ymax As Integer = 0
         Dim m0 As Integer = CInt(mTiff.Mask(x, y))
@@ -1240,14 +1239,14 @@ CancelExit:
             For ix As Integer = lx To rx
                 mTiff.Mask(ix, cp.Y) = CType(fillcolor, eMask)
             Next
-            If over = -1 Then
-                over = lx
-                xmin = rx
+            If xmin = -1 Then
+                xmin = lx
+                xmax = rx
                 ymin = cp.Y
                 ymax = cp.Y
             Else
-                If lx < over Then over = lx
-                If rx > xmin Then xmin = rx
+                If lx < xmin Then xmin = lx
+                If rx > xmax Then xmax = rx
                 If cp.Y < ymin Then ymin = cp.Y
                 If cp.Y > ymax Then ymax = cp.Y
             End If
@@ -1262,7 +1261,7 @@ CancelExit:
 skip1:
         Loop
 
-        Return New Rectangle(over, ymin, xmin - over + 1, ymax - ymin + 1)
+        Return New Rectangle(xmin, ymin, xmax - xmin + 1, ymax - ymin + 1)
     End Function
 
     ''' <summary>
@@ -1289,8 +1288,8 @@ skip1:
     ''' Same fill on a byte buffer of width*height entries, using this class's width and height.
     ''' </summary>
     Private Function SeedFill(ByRef buf() As Byte, ByVal x As Integer, ByVal y As Integer, ByVal fillcolor As Integer) As Rectangle
-        Dim over As Integer = -1
-        Dim xmin As Integer = 0
+        Dim xmin As Integer = -1
+        Dim xmax As Integer = 0
         Dim ymin As Integer = 0
         Dim ymax As Integer = 0
         Dim m0 As Integer = buf(x + y * width)
@@ -1317,14 +1316,14 @@ skip1:
             For ix As Integer = lx To rx
                 buf((ix + cp.Y * width)) = CByte(fillcolor)
             Next
-            If over = -1 Then
-                over = lx
-                xmin = rx
+            If xmin = -1 Then
+                xmin = lx
+                xmax = rx
                 ymin = cp.Y
                 ymax = cp.Y
             Else
-                If lx < over Then over = lx
-                If rx > xmin Then xmin = rx
+                If lx < xmin Then xmin = lx
+                If rx > xmax Then xmax = rx
                 If cp.Y < ymin Then ymin = cp.Y
                 If cp.Y > ymax Then ymax = cp.Y
             End If
@@ -1337,7 +1336,7 @@ skip1:
 skip1:
         Loop
 
-        Return New Rectangle(over, ymin, xmin - over + 1, ymax - ymin + 1)
+        Return New Rectangle(xmin, ymin, xmax - xmin + 1, ymax - ymin + 1)
     End Function
 
     Private Sub scanLine(ByRef buf() As Byte, ByVal x1 As Integer, ByVal x2 As Integer, ByVal y As Integer, ByVal targetcolor As Integer, ByRef Q As Queue(Of System.Drawing.Point))
@@ -1479,13 +1478,13 @@ skip1:
                 Dim py As Integer = sf.OutBoundList(i1).Y
                 cp.AddPoint(px, py, mTiff.Img(px, py, ipx))
             Next
-            Dim minDiff As Single = 65535
-            Dim maxDiff As Single = 0
+            Dim minNeighbour As Single = 65535
+            Dim maskedSum As Single = 0
             Dim cntDiff As Integer = 0
             For y1_ As Integer = 0 To mTiff.Height - 1
                 For x1_ As Integer = 0 To mTiff.Width - 1
                     If mTiff.GetMask(x1_, y1_) = eMask.Threshold Then
-                        ' Mean of the 5x5 neighbourhood without the centre. minDiff collects the
+                        ' Mean of the 5x5 neighbourhood without the centre. minNeighbour collects the
                         ' smallest neighbour value over the whole channel.
                         Dim sum As Single = 0
                         Dim cntSum As Integer = 0
@@ -1494,23 +1493,23 @@ skip1:
                             For x2_ As Integer = x1_ - 2 To x1_ + 2
                                 If x2_ < 0 Or x2_ >= mTiff.Width Then Continue For
                                 If x2_ = x1_ And y2_ = y1_ Then Continue For
-                                Dim Diff As Single = mTiff.Img(x2_, y2_, ipx)
-                                If minDiff > Diff Then minDiff = Diff
-                                sum += Diff
+                                Dim neighbour As Single = mTiff.Img(x2_, y2_, ipx)
+                                If minNeighbour > neighbour Then minNeighbour = neighbour
+                                sum += neighbour
                                 cntSum += 1
                             Next x2_
                         Next y2_
                         If cntSum > 0 Then tgTiff0.Img(x1_, y1_, ipx) = sum / cntSum
-                        ' maxDiff is a sum of the masked pixels' own values, and aveDiff below is
+                        ' maskedSum is a sum of the masked pixels' own values, and aveDiff below is
                         ' their mean.
-                        maxDiff += mTiff.Img(x1_, y1_, ipx)
+                        maskedSum += mTiff.Img(x1_, y1_, ipx)
                         cntDiff += 1
                     End If
                 Next x1_
             Next y1_
             Dim cz0 As Single = CSng(cp.GetZ(mTiff.Width / 2, mTiff.Height / 2))
             Dim aveDiff As Single
-            If cntDiff > 0 Then aveDiff = maxDiff / cntDiff Else aveDiff = cz0
+            If cntDiff > 0 Then aveDiff = maskedSum / cntDiff Else aveDiff = cz0
             Dim brightstar As Boolean = False
             If RepairMode = eRepairMode.Bright Then
                 brightstar = True
@@ -1521,7 +1520,7 @@ skip1:
                 ' image centre.
                 brightstar = (aveDiff > cz0)
             End If
-            Dim pDiff As Single = cz0 - minDiff
+            Dim pDiff As Single = cz0 - minNeighbour
             For y1_ As Integer = 0 To mTiff.Height - 1
                 For x1_ As Integer = 0 To mTiff.Width - 1
                     If mTiff.GetMask(x1_, y1_) = eMask.Threshold Then
