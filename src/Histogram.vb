@@ -262,7 +262,7 @@ Public Class Histogram
                 End If
             Next
             Dim lx As Integer = CInt(Math.Floor(mImg0Pos + lum / spp * scale))
-            If lx >= 0 AndAlso lx < w Then mHist(3, lx) += 1
+            If lx >= 0 AndAlso lx < w Then mHist(eRGB.Luminance, lx) += 1
         Next
     End Sub
 
@@ -286,7 +286,7 @@ Public Class Histogram
         Dim p As Integer = PlaneIndex
         ' A mono image has only plane 0, which is also its luminance.
         Dim src As Integer = p
-        If mTiff IsNot Nothing AndAlso mTiff.SamplesPerPixel = 1 Then src = 3
+        If mTiff IsNot Nothing AndAlso mTiff.SamplesPerPixel = 1 Then src = eRGB.Luminance
         Dim penColor, brushColor As Color
         Select Case p
             Case 0 : penColor = mPenColorR : brushColor = mBrushColorR

@@ -117,10 +117,10 @@ Public Class PanelPicture
     End Property
     Private Sub ResizePb1()
         If Tiff IsNot Nothing Then
-            ' Pb1 is the scaled image plus MGX and MGY on each side, so the 32 must equal MGX * 2
-            ' or ImageRect no longer matches the drawn area. Example: 4000 x 3000 at 0.25 gives
-            ' 1032 x 782. The Double product is rounded by the implicit conversion to Integer.
-            Pb1.Size = New Size(Tiff.Width * Me.ZoomRatio + 32, Tiff.Height * Me.ZoomRatio + 32)
+            ' Pb1 is the scaled image plus MGX and MGY on each side, so ImageRect matches the drawn
+            ' area. Example: 4000 x 3000 at 0.25 gives 1032 x 782. The Double product is rounded
+            ' by the implicit conversion to Integer.
+            Pb1.Size = New Size(Tiff.Width * Me.ZoomRatio + MGX * 2, Tiff.Height * Me.ZoomRatio + MGY * 2)
         End If
     End Sub
 
@@ -279,7 +279,7 @@ Public Class PanelPicture
             ' Example: panel 459 x 348 and image 4000 x 3000 give 427/4000 = 0.1068 and 316/3000 =
             ' 0.1053, so 0.1053 is returned.
             Dim x_ratio As Double = (Panel1.ClientSize.Width - MGX * 2) / Tiff.Width
-            Dim y_ratio As Double = (Panel1.ClientSize.Height - MGX * 2) / Tiff.Height
+            Dim y_ratio As Double = (Panel1.ClientSize.Height - MGY * 2) / Tiff.Height
             If x_ratio < y_ratio Then
                 Return x_ratio
             Else

@@ -1918,7 +1918,7 @@ CancelExit:
         Next y
         For y = rect.Y To rect.Y + rect.Height - 1
             For x = rect.X To rect.X + rect.Width - 1
-                If mTiff.GetMask(x, y) = 5 Then
+                If mTiff.GetMask(x, y) = eMask.Extended Then
                     ' A stored alpha of 0 gives 1 here, and 255 gives 0.
                     Dim alpha As Double = 1 - (mTiff.GetAlphaBlend(x, y) / 255.0#)
                     Dim tr As Double = tgTiff0.GetPixelFR(x, y)

@@ -786,7 +786,7 @@ Public Class cTiff
         Dim lo As Double = mLevelMin(c), hi As Double = mLevelMax(c)
         Dim n As Double = If(hi <> lo, (v - lo) / (hi - lo), If(v >= hi, 1, 0))
         ' マスター（輝度）レベル
-        Dim lo3 As Double = mLevelMin(3), hi3 As Double = mLevelMax(3)
+        Dim lo3 As Double = mLevelMin(eRGB.Luminance), hi3 As Double = mLevelMax(eRGB.Luminance)
         If lo3 <> 0 OrElse hi3 <> 65535 Then
             n = If(hi3 <> lo3, (n * 65535 - lo3) / (hi3 - lo3), If(n * 65535 >= hi3, 1, 0))
         End If
@@ -910,8 +910,8 @@ Public Class cTiff
                 mLevelMax(c) = CSng(st.RangeMax(c))
             End If
         Next
-        mLevelMin(3) = 0
-        mLevelMax(3) = 65535
+        mLevelMin(eRGB.Luminance) = 0
+        mLevelMax(eRGB.Luminance) = 65535
         ClearBmpBuf()
         RaiseEvent LevelChanged(Me, EventArgs.Empty)
     End Sub

@@ -201,7 +201,7 @@ Public Class cTiffStat
                         ' 1000 and maxValue 3000, a=2000 falls in bin 2500. Values outside the
                         ' window give an index outside 0..RES and are skipped. a=maxValue lands in
                         ' bin RES, which exists because HistogramCount is sized to RES.
-                        Dim idx As Integer = 5000 * (a - minValue) / RangeValue
+                        Dim idx As Integer = RES * (a - minValue) / RangeValue
                         If idx > RES OrElse idx < 0 Then
                             Continue For
                         End If

@@ -28,8 +28,8 @@ Public Class frmFlat
 
         ' Setting 0 checks division and 1 checks subtraction; any other value leaves both
         ' unchecked.
-        Me.radByDivision.Checked = IIf(My.Settings.FlatMode = 0, True, False)
-        Me.radBySubstruction.Checked = IIf(My.Settings.FlatMode = 1, True, False)
+        Me.radByDivision.Checked = (My.Settings.FlatMode = eFlatCorrectionMode.Division)
+        Me.radBySubstruction.Checked = (My.Settings.FlatMode = eFlatCorrectionMode.Substruction)
         Me.chkKeepLuminance.Checked = My.Settings.KeepLuminance
 
         Me.sliBiasLevel.Value = My.Settings.BiasLevel
