@@ -333,8 +333,7 @@ Public Class SplineControlDataClass
 			Dim ww As Double = FirstAnchor.X + 0.01
 			Dim hh As Double = mSpline(ww)
 			'mSplineはx=0.1の地点を大きく超える点がある。
-			Dim y As Double = (hh - FirstAnchor.Y) / (ww - FirstAnchor.X) * (x - FirstAnchor.X) + FirstAnchor.Y
-			Return y
+			Return (hh - FirstAnchor.Y) / (ww - FirstAnchor.X) * (x - FirstAnchor.X) + FirstAnchor.Y
 		End If
 		' Right of the last anchor the line runs through the spline 0.01 to the left and the last
 		' anchor. Both extrapolated branches return before ApplyPercent is applied.
@@ -342,8 +341,7 @@ Public Class SplineControlDataClass
 			Dim ww As Double = LastAnchor.X - 0.01
 			Dim hh As Double = mSpline(ww)
 			'mSplineはx=0.1の地点を大きく超える点がある。
-			Dim y As Double = (LastAnchor.Y - hh) / (LastAnchor.X - ww) * (x - ww) + hh
-			Return y
+			Return (LastAnchor.Y - hh) / (LastAnchor.X - ww) * (x - ww) + hh
 		End If
 		If UseApplyPercent = True Then
 			If ApplyPercent = 100 Then Return mSpline(x)

@@ -139,8 +139,7 @@ Public Class cColorMapping
       G = resultTiff.ImgBuf(i + 1)
       B = resultTiff.ImgBuf(i + 2)
       HSV = RGB2HSV(New PointF3D(R, G, B))
-      Dim x As Double = HSV.X
-      HSV.X = sp(x - 0)
+      HSV.X = sp(HSV.X)
       If HSV.X < 0 Then HSV.X += 360
       RGB = HSV2RGB(HSV)
       ' Unlike the other Add methods, the result is written without an opacity blend.

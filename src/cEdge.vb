@@ -1949,8 +1949,7 @@ CancelExit:
     ''' </summary>
     Private Function CubicCurve(ByVal inputValue As Double) As Double
         Dim x As Double = inputValue * 16 + 1
-        Dim ysurface As Double = (((x * x * x * -0.0102) - (x * 0.8648) + (x * x * 0.2767) + 0.8484)) / 16
-        Return ysurface
+        Return (((x * x * x * -0.0102) - (x * 0.8648) + (x * x * 0.2767) + 0.8484)) / 16
     End Function
     ''' <summary>
     ''' Adds a soft halo around each masked star of NoStarTiff into dstTiff. Mask bytes are set to 1
@@ -2374,8 +2373,7 @@ CancelExit:
     ''' exp(-x*x/2) times a constant. Callers that divide by its value at 0 drop the constant.
     ''' </summary>
     Public Function NormalDistributionFunction(ByVal x As Double) As Double
-        Dim r As Double = 0.5641895835477563 * Math.Exp(-x * x / 2)
-        Return r
+        Return 0.5641895835477563 * Math.Exp(-x * x / 2)
     End Function
 
     ''' <summary>

@@ -594,7 +594,7 @@ Partial Public Class frmBatchCorrect
             'まず全域の標準偏差を求める
             For y As Integer = 0 To tiff.Height - 1 Step 8
                 For x As Integer = 0 To tiff.Width - 1 Step 8
-                    Dim dp As Double = CDbl(tiff.ImgBuf((x + y * tiff.Width) * tiff.SamplesPerPixel + sample_pos))
+                    Dim dp As Double = tiff.ImgBuf((x + y * tiff.Width) * tiff.SamplesPerPixel + sample_pos)
                     AllCounter += dp
                     AllSquareCounter += dp * dp
                     AllPixcels += 1
@@ -613,7 +613,7 @@ Partial Public Class frmBatchCorrect
             For y As Integer = 0 To tiff.Height - 1
                 Dim pix As Integer = 0
                 For x As Integer = 0 To tiff.Width - 1
-                    Dim ndp As Double = CDbl(tiff.ImgBuf((x + y * tiff.Width) * tiff.SamplesPerPixel + sample_pos))
+                    Dim ndp As Double = tiff.ImgBuf((x + y * tiff.Width) * tiff.SamplesPerPixel + sample_pos)
                     ' Only pixels within one standard deviation of the mean count toward a row's
                     ' average, so stars and hot pixels do not lift it.
                     If System.Math.Abs(ndp - AllAve) <= 1.0 * AllStd Then

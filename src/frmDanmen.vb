@@ -38,8 +38,7 @@ Public Class frmDanmen
             If Integer.TryParse(txtXPos.Text, Nothing) Then
                 ' Integer division halves the length, so a length of 101 covers the same span as
                 ' 100.
-                Dim Sx As Integer = Integer.Parse(txtXPos.Text) - Me.Len \ 2
-                Return Sx
+                Return Integer.Parse(txtXPos.Text) - Me.Len \ 2
             Else
                 Return 0
             End If
@@ -48,8 +47,7 @@ Public Class frmDanmen
     Public ReadOnly Property EndX As Integer
         Get
             If Integer.TryParse(txtXPos.Text, Nothing) Then
-                Dim Ex As Integer = Integer.Parse(txtXPos.Text) + Me.Len \ 2
-                Return Ex
+                Return Integer.Parse(txtXPos.Text) + Me.Len \ 2
             Else
                 Return 0
             End If

@@ -79,8 +79,7 @@ Public Class frmGradient
 
             ' The bitmap is built on first paint if it does not exist yet.
             If Tiff.Bmp Is Nothing Then Tiff.RefreshBitmap(True, False)
-            Dim pb As PictureBox = picGradient
-            e.Graphics.DrawImage(Tiff.Bmp, GetDstRectangle(pb, Tiff.Rectangle), Tiff.Rectangle, GraphicsUnit.Pixel)
+            e.Graphics.DrawImage(Tiff.Bmp, GetDstRectangle(picGradient, Tiff.Rectangle), Tiff.Rectangle, GraphicsUnit.Pixel)
         Catch ex As Exception
 
         End Try
@@ -90,9 +89,8 @@ Public Class frmGradient
         Dim Tiff As cTiff = Gradation.PreviewTiff
         If Tiff IsNot Nothing Then
             If Tiff.Bmp Is Nothing Then Tiff.RefreshBitmap(True, False)
-            Dim pb As PictureBox = picPreview
             e.Graphics.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
-            e.Graphics.DrawImage(Tiff.Bmp, GetDstRectangle(pb, Tiff.Rectangle), Tiff.Rectangle, GraphicsUnit.Pixel)
+            e.Graphics.DrawImage(Tiff.Bmp, GetDstRectangle(picPreview, Tiff.Rectangle), Tiff.Rectangle, GraphicsUnit.Pixel)
         End If
     End Sub
 
@@ -241,8 +239,7 @@ Public Class frmGradient
         Dim refTiff As cTiff = Gradation.RefTiff
         If refTiff IsNot Nothing Then
             If refTiff.Bmp Is Nothing Then refTiff.RefreshBitmap(True, False)
-            Dim pb As PictureBox = picReference
-            Dim drawRect As Rectangle = GetDstRectangle(pb, refTiff.Rectangle)
+            Dim drawRect As Rectangle = GetDstRectangle(picReference, refTiff.Rectangle)
             e.Graphics.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
             e.Graphics.DrawImage(refTiff.Bmp, drawRect, refTiff.Rectangle, GraphicsUnit.Pixel)
 

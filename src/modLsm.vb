@@ -25,7 +25,7 @@ Module modLsm
                 For z As Integer = 0 To p_InputElementList.Count - 1
                     ' Sum of x^(y+x) over all points. For x = 1 and 2 with a straight-line fit,
                     ' this gives [[2, 3], [3, 5]].
-                    A(y, x) += CDbl(p_InputElementList(z).XElement ^ CDbl(y + x))
+                    A(y, x) += p_InputElementList(z).XElement ^ (y + x)
                 Next
             Next
         Next
@@ -33,7 +33,7 @@ Module modLsm
         For y As Integer = 0 To p_Dimension - 1
             For z As Integer = 0 To p_InputElementList.Count - 1
                 ' The right-hand side is the sum of x^y times the point's Y value.
-                A(y, p_Dimension) += CDbl(CDbl(p_InputElementList(z).XElement ^ y) * p_InputElementList(z).YElement)
+                A(y, p_Dimension) += p_InputElementList(z).XElement ^ y * p_InputElementList(z).YElement
             Next
         Next
 

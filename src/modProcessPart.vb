@@ -22,8 +22,8 @@ Module modProcessPart
         Dim y As Integer
         Dim lastp As ProcessPart
         For y = 0 To partCount - 1
-            lastp.Start = CType(Math.Floor(CDbl(y * height / partCount)), Integer)
-            lastp.EndLine = CType(Math.Floor(CDbl((y + 1) * height / partCount)) - 1, Integer)
+            lastp.Start = CType(Math.Floor(y * height / partCount), Integer)
+            lastp.EndLine = CType(Math.Floor((y + 1) * height / partCount) - 1, Integer)
             lastp.Length = lastp.EndLine - lastp.Start + 1
             ret.Add(lastp)
         Next
