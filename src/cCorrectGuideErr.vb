@@ -187,7 +187,7 @@ Public Class cCorrectGuideErr
     Dim tpx(sw * sh - 1) As Short
     Dim rgtx_(sw * sh - 1) As Short
     Dim dlta(sw * sh - 1) As Single
-    Dim scnb As Boolean = False
+    Dim cancel As Boolean = False
     Dim f_ As Single
     Dim startch As Integer, endch As Integer
     ' Luminance processes channels 0 through eRGB.Blue, and a single-sample image uses only
@@ -206,9 +206,9 @@ Public Class cCorrectGuideErr
     For iy = 0 To sh - 1
       posy = iy * samplingsize
       If iy Mod 200 = 0 Then
-        ' The Progress handler sets scnb ByRef, and it is only seen at the next 200-row check.
-        If scnb Then Return 1
-        RaiseEvent Progress("流れ補正パラメータマッピング中...", posy, scnb)
+        ' The Progress handler sets cancel ByRef, and it is only seen at the next 200-row check.
+        If cancel Then Return 1
+        RaiseEvent Progress("流れ補正パラメータマッピング中...", posy, cancel)
       End If
       For ix = 0 To sw - 1
         pos = iy * sw + ix
@@ -250,8 +250,8 @@ Public Class cCorrectGuideErr
       samplebit = Tiff.SamplesPerPixel : pos = 0
       For iy = 0 To Tiff.Height - 1
         If iy Mod 100 = 0 Then
-          If scnb Then Return 1
-          RaiseEvent Progress("星領域比較明拡張中...", iy, scnb)
+          If cancel Then Return 1
+          RaiseEvent Progress("星領域比較明拡張中...", iy, cancel)
         End If
         For ix = 0 To Tiff.Width - 1
           If IgnoreMask OrElse Tiff.GetMask(ix, iy) > 0 Then
@@ -305,8 +305,8 @@ Public Class cCorrectGuideErr
       samplebit = Tiff.SamplesPerPixel : pos = 0
       For iy = 0 To Tiff.Height - 1
         If iy Mod 100 = 0 Then
-          If scnb Then Return 1
-          RaiseEvent Progress("ガイドエラー補正中...", iy, scnb)
+          If cancel Then Return 1
+          RaiseEvent Progress("ガイドエラー補正中...", iy, cancel)
           Application.DoEvents()
         End If
         For ix = 0 To Tiff.Width - 1
@@ -366,7 +366,7 @@ Public Class cCorrectGuideErr
           End If
         Next
       Next
-      If scnb Then Return 1
+      If cancel Then Return 1
       Tiff.ImgBuf = out.Clone
     Catch e As Exception
       Throw

@@ -588,21 +588,21 @@ Partial Public Class frmBatchCorrect
     ''' </summary>
     Sub ReduceHorizontalStripeNoise(tiff As cTiff, MeanZeroWidth As Integer)
         For sample_pos As Integer = 0 To tiff.SamplesPerPixel - 1
-            Dim AllCounter As Double = 0
-            Dim AllSquareCounter As Double = 0
+            Dim AllSum As Double = 0
+            Dim AllSquareSum As Double = 0
             Dim AllPixcels As Integer = 0
             'まず全域の標準偏差を求める
             For y As Integer = 0 To tiff.Height - 1 Step 8
                 For x As Integer = 0 To tiff.Width - 1 Step 8
                     Dim dp As Double = tiff.ImgBuf((x + y * tiff.Width) * tiff.SamplesPerPixel + sample_pos)
-                    AllCounter += dp
-                    AllSquareCounter += dp * dp
+                    AllSum += dp
+                    AllSquareSum += dp * dp
                     AllPixcels += 1
                 Next
             Next
-            Dim AllAve As Double = AllCounter / AllPixcels
+            Dim AllAve As Double = AllSum / AllPixcels
             ' Variance is computed as mean of squares minus square of mean.
-            Dim AllStd As Double = System.Math.Sqrt(AllSquareCounter / AllPixcels - AllAve * AllAve)
+            Dim AllStd As Double = System.Math.Sqrt(AllSquareSum / AllPixcels - AllAve * AllAve)
 
             'まず行ごとの輝度平均を求める. 各行のインデックスyに平均輝度が入る
             Dim YBaseAve(tiff.Height - 1) As Double
@@ -633,7 +633,7 @@ Partial Public Class frmBatchCorrect
             Next
 
             Dim LoopNum As Integer = 3
-            Dim percentile As Integer = 4
+            Dim brightestCount As Integer = 4
 
             ' Each row is compared with up to 7 rows, itself and 3 on each side. The row is moved
             ' toward the mean of the 4 brightest of them. For example, 10,11,12,13,14,15,16 with
@@ -648,8 +648,8 @@ Partial Public Class frmBatchCorrect
                     End If
                 Next
                 lines.Sort(Function(a, b) b.CompareTo(a)) ' 降順
-                Dim percentilecount = Math.Min(percentile, lines.Count)
-                Dim average = lines.Take(percentilecount).Average()
+                Dim takeCount = Math.Min(brightestCount, lines.Count)
+                Dim average = lines.Take(takeCount).Average()
                 offset(y) = average - YBaseAve(y)
             Next
 
