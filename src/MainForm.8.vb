@@ -1,9 +1,8 @@
 Imports System.IO
 
 ''' <summary>
-''' The members the other parts of MainForm call and nobody declared: panel access, loading and
-''' naming, the command status, progress, the form's start and end, and the menu items that had
-''' no handler.
+''' Panel access, loading and naming, the command status, progress, the form's start and end,
+''' and the star, copy, zoom and external-editor menu items.
 ''' </summary>
 Partial Public Class MainForm
     Inherits Form

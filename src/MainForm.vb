@@ -55,12 +55,12 @@ Partial Public Class MainForm
     Friend WithEvents SectionChartForm As frmSectionChart
 
     ''' <summary>
-    ''' 製造検出済みなら0
+    ''' 星像検出済みなら True
     ''' </summary>
     ''' <remarks></remarks>
     Private mSeizoKenshutuZumi As Boolean
     ''' <summary>
-    ''' 製造初期化済みなら0
+    ''' 星像消去済みなら True
     ''' </summary>
     ''' <remarks></remarks>
     Private mSeizoShokyoZumi As Boolean

@@ -475,8 +475,8 @@ Public Class frmImageStack
     '----------------------------------------------------------------------
     '=== 加算平均
     Public Sub 加算平均(ByRef tiff1 As cTiff, ByRef tiff2 As cTiff)
-        ' k is a tenth of a thirtieth... no: k is the sample count divided by 30, so the loop
-        ' yields to the UI about 30 times per pass. For 1000 x 1000 x 3 samples, k = 100000.
+        ' k is the sample count divided by 30, so the loop yields to the UI about 30 times per
+        ' pass. For 1000 x 1000 x 3 samples, k = 100000.
         Dim k As Integer = tiff1.ImageLength * tiff1.ImageWidth * tiff1.SamplesPerPixel \ 30
         For i As Integer = 0 To tiff1.ImageLength * tiff1.ImageWidth * tiff1.SamplesPerPixel - 1
             If i Mod k = 0 Then
