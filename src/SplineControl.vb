@@ -147,9 +147,6 @@ Public Class SplineControl
                 ' is read for the removal before being reset to -1, and the spline is rebuilt
                 ' afterwards.
                 If .InvalidAnchorIndex >= 0 Then
-                    If DragLockAnchorIndex >= .AnchorList.Count - 1 Then
-                        DragLockAnchorIndex = 0
-                    End If
                     .RemoveAnchorPoint(.InvalidAnchorIndex)
                     .InvalidAnchorIndex = -1
                     .RefreshSpline()

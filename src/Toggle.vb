@@ -32,7 +32,7 @@ Public Class Toggle
             If (ToolTip1 Is Nothing) = False Then
                 ' ToolTip1 exists only after Load, so a caption set earlier is just stored and
                 ' applied there. Each "^M" becomes a line break.
-                If ToolTipCaption <> "" Then ToolTip1.SetToolTip(Me.pictureBox1, ToolTipCaption.Replace("^M", vbNewLine)) Else ToolTip1.SetToolTip(Me.pictureBox1, "")
+                ToolTip1.SetToolTip(Me.pictureBox1, If(ToolTipCaption, "").Replace("^M", vbNewLine))
             End If
 
         End Set

@@ -576,6 +576,9 @@ Public Class cCalibration
     Public Sub ShadingDivision()
         If ShadingTiff IsNot Nothing Then
             If ShadingTiff.NoImageData Then ShadingTiff.Reload("", True)
+            ' A colour shading frame is reduced to luminance for a mono target before its mean is
+            ' taken. ShadingTiff is replaced by the converted copy.
+            If mTargetTiff IsNot Nothing AndAlso ShadingTiff.SamplesPerPixel = 3 AndAlso mTargetTiff.SamplesPerPixel = 1 Then ShadingTiff = ShadingTiff.CloneAsMono(eRGB.Luminance)
 
             Dim mean(2) As Double
             Dim n(2) As Integer
@@ -589,16 +592,6 @@ Public Class cCalibration
 
             If mTargetTiff IsNot Nothing Then
                 If mTargetTiff.NoImageData Then mTargetTiff.Reload("", True)
-                ' A colour shading frame is reduced to luminance for a mono target. ShadingTiff is
-                ' replaced by the converted copy.
-                If ShadingTiff.SamplesPerPixel = 3 And mTargetTiff.SamplesPerPixel = 1 Then
-                    ShadingTiff = ShadingTiff.CloneAsMono(eRGB.Luminance)
-                    mean(0) = 0
-                    For i As Integer = 0 To ShadingTiff.Width * ShadingTiff.Height - 1
-                        mean(0) += ShadingTiff.ImgBuf(i)
-                    Next
-                    mean(0) /= ShadingTiff.Width * ShadingTiff.Height
-                End If
                 ' A shading frame of another size is stretched so that its buffer lines up with
                 ' the target's index.
                 If ShadingTiff.Size.ToString <> mTargetTiff.Size.ToString Then
