@@ -278,6 +278,9 @@ Public Class GaussBlurClass
                                      total += g2(g)
                                  End If
                              Next
+                             ' In place at full size, Circle leaves the pixels on or outside the circle as
+                             ' they are, as BitmapResize does on the reduced path.
+                             If Circle AndAlso dstTiff Is mTiff AndAlso (j - CircleCenterX) * (j - CircleCenterX) + (i - CircleCenterY) * (i - CircleCenterY) >= CircleRadius * CircleRadius Then Return
                              Dim d As Integer = dstTiff.PixelIndex(j, i)
                              dstTiff.ImgBuf(d) = vR / total
                              ' A one-sample image gets only the first channel back.
@@ -456,7 +459,7 @@ Public Class GaussBlurClass
 
         ' This variant always works at one eighth size, so the radius is divided by 8 before the
         ' kernel is sized.
-        Dim s = (GaussRadius \ 8 * 2 - 1) / 6
+        Dim s = ((GaussRadius \ 8) * 2 - 1) / 6
         Wm = (-Math.Floor(-(s * 3)) * 2 + 1)
         Rm = ((Wm - 1) \ 2)
 

@@ -427,10 +427,10 @@ Public Class PanelPicture
     End Sub
 
     Private Function パネル座標からピクチャー座標に変換(ByVal パネル座標 As Point) As Point
-        Return New Point(パネル座標.X - Pb1.Location.X - MGX, パネル座標.Y - Pb1.Location.Y - MGY)
+        Return New Point(パネル座標.X - Pb1.Location.X, パネル座標.Y - Pb1.Location.Y)
     End Function
     Private Function パネル座標からピクチャー座標に変換(ByVal パネル座標x As Integer, ByVal パネル座標y As Integer) As Point
-        Return New Point(パネル座標x - Pb1.Location.X - MGX, パネル座標y - Pb1.Location.Y - MGY)
+        Return New Point(パネル座標x - Pb1.Location.X, パネル座標y - Pb1.Location.Y)
     End Function
 
     ''' <summary>
@@ -438,10 +438,10 @@ Public Class PanelPicture
     ''' cursor this way and the ZoomRatio setter converts it back.
     ''' </summary>
     Private Function ピクチャー座標からパネル座標に変換(ByVal ピクチャー座標 As Point) As Point
-        Return New Point(ピクチャー座標.X + Pb1.Location.X + MGX, ピクチャー座標.Y + Pb1.Location.Y + MGY)
+        Return New Point(ピクチャー座標.X + Pb1.Location.X, ピクチャー座標.Y + Pb1.Location.Y)
     End Function
     Private Function ピクチャー座標からパネル座標に変換(ByVal ピクチャー座標x As Integer, ByVal ピクチャー座標y As Integer) As Point
-        Return New Point(ピクチャー座標x + Pb1.Location.X + MGX, ピクチャー座標y + Pb1.Location.Y + MGY)
+        Return New Point(ピクチャー座標x + Pb1.Location.X, ピクチャー座標y + Pb1.Location.Y)
     End Function
 
     ''' <summary>
@@ -854,7 +854,7 @@ Public Class PanelPicture
     End Sub
 
     <Category("独自プロパティ")>
-    Public Event MouseLeave(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Public Event MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
     Private Sub Pb2_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Pb2.MouseLeave
         PenCursorDispEnabled = False
         ' Hides the pen circle and resets the cursor that the selection hover set on the control.

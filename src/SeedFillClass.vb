@@ -142,6 +142,7 @@ Public Class SeedFillClass
                     ' tot becomes the mean of the channels for this pixel, e.g. (30 + 60 + 90) / 3
                     ' = 60. Its extremes are kept in the Luminance slot.
                     tot /= RefTiff.SamplesPerPixel
+                    InBoundValueSum(eRGB.Luminance) += tot
                     If tot > MaxValue(eRGB.Luminance) Then
                         MaxValue(eRGB.Luminance) = tot
                         MaxValuePos(eRGB.Luminance) = New Point(i, n.Y)
@@ -294,6 +295,7 @@ Public Class SeedFillClass
                         InBoundPixelCount += 1
                     Next
                     tot /= RefTiff.SamplesPerPixel
+                    InBoundValueSum(eRGB.Luminance) += tot
                     If tot > MaxValue(eRGB.Luminance) Then
                         MaxValue(eRGB.Luminance) = tot
                         MaxValuePos(eRGB.Luminance) = New Point(i, n.Y)
@@ -396,10 +398,12 @@ Public Class SeedFillClass
             If OutBoundPixelCount = 0 Then
                 Return 0
             End If
+            ' The count, like the Luminance sum, takes every channel sample, so a channel's sum
+            ' is divided by the count in pixels and the Luminance sum by the count itself.
             If c = eRGB.Luminance Then
-                Return OutBoundValueSum(c) / RefTiff.SamplesPerPixel / OutBoundPixelCount
+                Return OutBoundValueSum(c) / OutBoundPixelCount
             End If
-            Return OutBoundValueSum(c) / OutBoundPixelCount
+            Return OutBoundValueSum(c) / (OutBoundPixelCount / RefTiff.SamplesPerPixel)
         End Get
     End Property
     ReadOnly Property InBoundMeanGrayValue8bit(Optional Channel As eRGB = eRGB.None) As Single

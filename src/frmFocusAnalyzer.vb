@@ -170,8 +170,12 @@ Public Class frmFocusAnalyzer
         ' Positions are assigned in sorted name order, so names must sort in focuser order. For
         ' example, "Sample-10" sorts before "Sample-2".
         li.Sort()
-        Dim FocusPosition As Integer = Integer.Parse(txtFocusStart.Text)
-        Dim Step_Focus_Pos As Integer = Integer.Parse(txtFocusStep.Text)
+        Dim FocusPosition As Integer, Step_Focus_Pos As Integer
+        If Not Integer.TryParse(txtFocusStart.Text, FocusPosition) OrElse Not Integer.TryParse(txtFocusStep.Text, Step_Focus_Pos) Then
+            Me.Cursor = Cursors.Default
+            MsgBox("フォーカス位置の開始値と間隔には整数を入力してください。")
+            Return
+        End If
         FocusSampleImages.Clear()
         For cnt As Integer = 0 To li.Count - 1
             Dim tiff As New cFocusSampleImage(li(cnt), If(chkBayer.Checked, BayerNumber, -1))
@@ -305,9 +309,9 @@ Public Class frmFocusAnalyzer
             Dim pt As PointF = 座標変換(itm.FocusPosition, itm.FWHM)
             polyLine(cnt) = pt
             ' The smallest FWHM gets the brightest yellow (255) and the largest gets 63. Dot
-            ' radius runs from 3 to 8 pixels.
-            Dim col As Single = 63 + 192 * (fwhm_max - itm.FWHM) / (fwhm_max - fwhm_min)
-            Dim sz As Single = 3 + (5 * (itm.FWHM - fwhm_min) / (fwhm_max - fwhm_min))
+            ' radius runs from 3 to 8 pixels. When every FWHM is the same, each dot is the smallest.
+            Dim col As Single = If(fwhm_max = fwhm_min, 255, 63 + 192 * (fwhm_max - itm.FWHM) / (fwhm_max - fwhm_min))
+            Dim sz As Single = If(fwhm_max = fwhm_min, 3, 3 + (5 * (itm.FWHM - fwhm_min) / (fwhm_max - fwhm_min)))
             Dim sld As New SolidBrush(Color.FromArgb(col, col, 0))
             g.FillEllipse(sld, New RectangleF(pt.X - sz, pt.Y - sz, sz * 2, sz * 2))
             sld.Dispose()
@@ -368,8 +372,10 @@ Public Class frmFocusAnalyzer
     End Sub
 
     Private Sub picResult_Paint(sender As Object, e As PaintEventArgs) Handles picResult.Paint
-        ' With no samples there is nothing to scale the axes from, so nothing is drawn.
-        If FocusSampleImages.Count = 0 Then Return
+        ' With fewer than two samples there is no focus range to scale the axis to and no line to
+        ' draw, and the axis is read from the two boxes, so nothing is drawn while either is not a
+        ' number.
+        If FocusSampleImages.Count < 2 OrElse Not IsNumeric(txtFocusStart.Text) OrElse Not IsNumeric(txtFocusStep.Text) Then Return
         DispGraph(e.Graphics)
     End Sub
 
@@ -393,8 +399,10 @@ Public Class frmFocusAnalyzer
         My.Settings.FocusAnalyzerBayerNumber = BayerNumber
         My.Settings.FocusAnalyzerFolder = txtFolder.Text
         My.Settings.FocusAnalyzerFilename = txtFileName.Text
-        My.Settings.FocusAnalyzerStartPosition = Integer.Parse(txtFocusStart.Text)
-        My.Settings.FocusAnalyzerFocusStep = Integer.Parse(txtFocusStep.Text)
+        ' A box that does not hold a whole number keeps the saved value.
+        Dim v As Integer
+        If Integer.TryParse(txtFocusStart.Text, v) Then My.Settings.FocusAnalyzerStartPosition = v
+        If Integer.TryParse(txtFocusStep.Text, v) Then My.Settings.FocusAnalyzerFocusStep = v
     End Sub
 
     Private Sub txtFocusStart_TextChanged(sender As Object, e As EventArgs) Handles txtFocusStart.TextChanged, txtFocusStep.TextChanged

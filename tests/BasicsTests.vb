@@ -49,4 +49,36 @@ Public Class BasicsTests
         Assert.Equal(-0.5, c(1), 6)
         Assert.Equal(1.5, c(2), 6)
     End Sub
+    <Fact>
+    Public Sub SeedFill_OnAnRgbImage_GivesChannelAndLuminanceMeansInsideAndOnTheBorder()
+        ' A 3×3 block (R 100, G 200, B 300) marked for the fill, in a border of R 10, G 20, B 30.
+        Dim t As New cTiff(7, 7, 16, 3)
+        For y As Integer = 0 To 6
+            For x As Integer = 0 To 6
+                Dim inside As Boolean = x >= 2 AndAlso x <= 4 AndAlso y >= 2 AndAlso y <= 4
+                For c As Integer = 0 To 2
+                    t.ImgBuf((y * 7 + x) * 3 + c) = If(inside, 100, 10) * (c + 1)
+                Next
+                If inside Then t.Mask(x, y) = eMask.ditect
+            Next
+        Next
+        Dim sf As New SeedFillClass(t)
+        sf.SeedFill(3, 3, eMask.Ditect2)
+        Assert.Equal(20.0, sf.BorderMeanValue(eRGB.Green), 3)
+        Assert.Equal(20.0, sf.BorderMeanValue(eRGB.Luminance), 3)
+        Assert.Equal(200.0, sf.InBoundMeanValue(eRGB.Green), 3)
+        Assert.Equal(200.0, sf.InBoundMeanValue(eRGB.Luminance), 3)
+    End Sub
+
+    <Fact>
+    Public Sub GuideInfo_KeepsAnErrorLineWithItsTrailingPair()
+        Dim g As New cGuideInfo
+        Dim appended As Integer = 0
+        AddHandler g.DataAppended, Sub() appended += 1
+        g.Add("X Err: -1.28, Y Err: +1.30,(  -1.08,   0.94)")
+        Assert.Equal(1, appended)
+        Assert.Equal(-1.28, g.GuideList(0).XError, 3)
+        Assert.Equal(1.3, g.GuideList(0).YError, 3)
+    End Sub
+
 End Class

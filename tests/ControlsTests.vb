@@ -167,4 +167,38 @@ Public Class ControlsTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PanelPicture_ZoomKeepsTheImagePointUnderTheCentreAndTheWheelCursor()
+        Using f As New Form With {.Size = New Size(400, 300)}
+            Dim pp As New PanelPicture With {.Dock = DockStyle.Fill}
+            f.Controls.Add(pp)
+            f.Show()
+            pp.Tiff = New cTiff(800, 600, 16, 1)
+            pp.ZoomRatio = 1
+            Application.DoEvents()
+            ' The image point under a panel point: the picture's offset and its 16-pixel margin off, over the zoom.
+            Dim imageAt = Function(p As Point) New PointF(CSng((p.X - pp.Pb1.Left - 16) / pp.ZoomRatio), CSng((p.Y - pp.Pb1.Top - 16) / pp.ZoomRatio))
+            Dim centre As New Point(pp.Panel1.ClientSize.Width \ 2, pp.Panel1.ClientSize.Height \ 2)
+            Dim before As PointF = imageAt(centre)
+            pp.ZoomUp()
+            Assert.Equal(1.25, pp.ZoomRatio, 3)
+            Dim after As PointF = imageAt(centre)
+            Assert.True(Math.Abs(after.X - before.X) <= 1 AndAlso Math.Abs(after.Y - before.Y) <= 1, before.ToString & " " & after.ToString)
+
+            Dim cursor As New Point(100, 80)
+            before = imageAt(cursor)
+            Dim wheel As New HandledMouseEventArgs(MouseButtons.None, 0, cursor.X - pp.Pb1.Left, cursor.Y - pp.Pb1.Top, -120)
+            GetType(PanelPicture).GetMethod("Pb2_MouseWheel", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pp, {pp.Pb2, wheel})
+            Assert.Equal(1.0, pp.ZoomRatio, 3)
+            after = imageAt(cursor)
+            Assert.True(Math.Abs(after.X - before.X) <= 1 AndAlso Math.Abs(after.Y - before.Y) <= 1, before.ToString & " " & after.ToString)
+
+            ' The cursor leaving the picture reaches the panel's MouseLeave listeners.
+            Dim left As Integer = 0
+            AddHandler pp.MouseLeave, Sub(o, e) left += 1
+            GetType(Control).GetMethod("OnMouseLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(pp.Pb2, {EventArgs.Empty})
+            Assert.Equal(1, left)
+        End Using
+    End Sub
+
 End Class

@@ -162,6 +162,23 @@ Public Class MainFormJobsTests
     End Sub
 
     <Fact>
+    Public Sub GaussFilter_InACircle_BlursInsideTheCircleOnly()
+        ' At full size (radius below 8) a spot in the rectangle's corner lies outside its circle.
+        Dim t As New cTiff(MakeMono("g.tif", 40, 40, 60000), False, False)
+        t.ImgBuf(20 * 40 + 20) = 60000
+        Call New GaussBlurClass(t).GaussFilter(3, New Rectangle(0, 0, 40, 40), True)
+        Assert.Equal(60000, t.ImgBuf(0), 0)
+        Assert.InRange(t.ImgBuf(20 * 40 + 20), 1001, 59999)
+        ' The disc filter that works at one eighth size, with a blur radius of 24 (3 there).
+        Dim t2 As New cTiff(MakeMono("h.tif", 64, 64, 1000), False, False)
+        t2.ImgBuf(32 * 64 + 32) = 60000
+        t2.GetBitmap()
+        Call New GaussBlurClass(t2).CircleGaussFilter0(24, 32, 32, 16)
+        Assert.NotEqual(60000, t2.ImgBuf(32 * 64 + 32))
+        Assert.Equal(1000, t2.ImgBuf(0), 0)
+    End Sub
+
+    <Fact>
     Public Sub RestoreSaturation_RestoresAStarInTheRightEdgeStrip()
         ' 500 wide with DIV 32 (15 px regions) leaves the strip x 480..499; the star at x 490 clips at
         ' 30000 in the long exposure and is 4 times fainter, unclipped, in the short one.

@@ -83,6 +83,51 @@ Public Class WindowsTests
     End Sub
 
     <Fact>
+    Public Sub FocusAnalyzer_EqualOrSingleSamplesAndNonIntegerBoxes_NeitherThrowNorLoseSettings()
+        Dim star As Func(Of Integer, Integer, Single) = Function(x, y) CSng(30000 * Math.Exp(-((x - 32) ^ 2 + (y - 32) ^ 2) / 8))
+        For i As Integer = 0 To 2
+            SaveTiff(MakeTiff(64, 64, 1000, star), "same" & i & ".tif")
+        Next
+        SaveTiff(MakeTiff(64, 64, 1000, star), "single0.tif")
+        Dim oldStart As Integer = FlatAide.My.Settings.FocusAnalyzerStartPosition, oldStep As Integer = FlatAide.My.Settings.FocusAnalyzerFocusStep
+        Try
+            Using frm As New frmFocusAnalyzer, bmp As New Bitmap(300, 200), g As Graphics = Graphics.FromImage(bmp)
+                frm.Show()
+                Dim paint As Action = Sub() GetType(frmFocusAnalyzer).GetMethod("picResult_Paint", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {frm.picResult, New PaintEventArgs(g, New Rectangle(0, 0, 300, 200))})
+                frm.chkBayer.Checked = False
+                frm.txtFolder.Text = Dir
+                frm.txtFileName.Text = "same*.tif"
+                frm.txtFocusStart.Text = "100.5"
+                frm.txtFocusStep.Text = "100"
+                ' A start that is not a whole number is told, and nothing is analysed.
+                AnswerMessageBoxes(Sub() frm.Button1.PerformClick())
+                Assert.Equal(Cursors.Default, frm.Cursor)
+                Assert.True(File.Exists(Path.Combine(Dir, "same0.tif")))
+                ' Three samples of one FWHM are drawn, and nothing while the start box is cleared.
+                frm.txtFocusStart.Text = "100"
+                frm.Button1.PerformClick()
+                paint()
+                frm.txtFocusStart.Text = ""
+                paint()
+                ' A single sample.
+                frm.txtFocusStart.Text = "100"
+                frm.txtFileName.Text = "single*.tif"
+                frm.Button1.PerformClick()
+                paint()
+                ' Closing keeps the saved start for a box that is not a whole number, and saves the step.
+                frm.txtFocusStart.Text = "abc"
+                frm.txtFocusStep.Text = "7"
+                frm.Close()
+                Assert.Equal(oldStart, FlatAide.My.Settings.FocusAnalyzerStartPosition)
+                Assert.Equal(7, FlatAide.My.Settings.FocusAnalyzerFocusStep)
+            End Using
+        Finally
+            FlatAide.My.Settings.FocusAnalyzerStartPosition = oldStart
+            FlatAide.My.Settings.FocusAnalyzerFocusStep = oldStep
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FocusAnalyzer_UpButtonMovesFocuserOneStep()
         Using frm As New frmFocusAnalyzer
             frm.Show()
